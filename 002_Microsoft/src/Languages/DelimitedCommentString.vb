@@ -1,0 +1,21 @@
+Imports Microsoft.Modeling
+Imports Microsoft.Modeling.Grammars
+Imports Microsoft.Modeling.Languages
+
+Namespace Languages
+<Token(TokenModifiers.None, "DelimitedCommentString", "")> _
+Friend Class [DelimitedCommentString]
+    Public Shared __ReturnType As ParseTokenReference
+    Public Class __Production0
+        <Term(0)> Friend Shared __Term0 As __lit5
+    End Class
+    ''' <summary>
+    ''' Second alternative is a two-literal sequence, __lit6 then __lit7; both must match in that
+    ''' order.
+    ''' </summary>
+    Public Class __Production1
+        <Term(0)> Friend Shared __Term0 As __lit6
+        <Term(1)> Friend Shared __Term1 As __lit7
+    End Class
+End Class
+End Namespace
