@@ -3,6 +3,8 @@ Namespace Modeling.Languages
 ''' <summary>An expression: a value computed at run time.</summary>
 Public Interface IExpression
     Inherits IAst
+    ''' <summary>Set on the expression of an expression statement, whose value is discarded.</summary>
+    Property ValueNotUsed() As Boolean
 End Interface
 
 ''' <summary>A literal constant: its value is decoded to the .NET value it stands for.</summary>
