@@ -1188,6 +1188,7 @@ Namespace Languages
         ''' The Token attribute gives each keyword's token name and text. Its one production matches
         ''' a single literal term.
         ''' </summary>
+#If False Then ' One copy is built: CSharpModule's InKeyword, NewKeyword, ThisKeyword and WhereKeyword (same texts)
         <Token(TokenModifiers.Final, "InKeyword", "in"), Keyword()> _
         Friend Class InKeyword
             Public Shared __ReturnType As Lang.ParseTokenReference
@@ -1227,6 +1228,7 @@ Namespace Languages
                 Friend Shared __Term0 As __lit92
             End Class
         End Class
+#End If
 
         <Token(TokenModifiers.Final, "FromKeyword", "from"), Keyword()> _
         Friend Class FromKeyword

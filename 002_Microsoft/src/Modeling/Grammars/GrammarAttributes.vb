@@ -151,9 +151,10 @@ Public Class TermAttribute
 End Class
 
 ''' <summary>
-''' Marks a method as a production of its rule; the argument is the production's precedence.
+''' Marks a method (or a __ProductionN class) as a production of its rule; the argument is the
+''' production's precedence.
 ''' </summary>
-<System.AttributeUsage(System.AttributeTargets.Method)> _
+<System.AttributeUsage(System.AttributeTargets.Method Or System.AttributeTargets.Class)> _
 Public Class ProductionAttribute
     Inherits System.Attribute
 
