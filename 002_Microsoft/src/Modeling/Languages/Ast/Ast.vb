@@ -99,7 +99,7 @@ Public MustInherit Class Ast
 
     ''' <summary>
     ''' Prints the node's class name, then each of its own values one level deeper: a node or a list
-    ''' of nodes as a subtree, anything else as "Name: value". Empty values are left out.
+    ''' of nodes as a subtree, anything else as "Name: value". Empty values and False are left out.
     ''' </summary>
     Public Overridable Sub Print(ByVal writer As TextWriter, ByVal indent As Integer) Implements IAst.Print
         writer.WriteLine(New String(" "c, indent * 2) & Me.GetType().Name & If(_isError, " (error)", ""))
@@ -111,7 +111,7 @@ Public MustInherit Class Ast
 
     Friend Shared Sub PrintValue(ByVal writer As TextWriter, ByVal indent As Integer, ByVal name As String, ByVal value As Object)
         Dim pad As String = New String(" "c, indent * 2)
-        If value Is Nothing Then Return
+        If value Is Nothing OrElse False.Equals(value) Then Return
         If TypeOf value Is IAst Then
             writer.WriteLine(pad & name & ":")
             DirectCast(value, IAst).Print(writer, indent + 1)
