@@ -442,178 +442,178 @@ Public Class CSharpPreprocessorParser
         Select Case termId
 
             Case 0
-                result = GetType(Directive.__Production0).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Directive.__Production0).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 1
-                result = GetType(Directive.__Production1).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Directive.__Production1).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 2
-                result = GetType(Directive.__Production2).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Directive.__Production2).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 3
-                result = GetType(Directive.__Production3).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Directive.__Production3).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 4
-                result = GetType(Directive.__Production4).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Directive.__Production4).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 5
-                result = GetType(Directive.__Production5).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Directive.__Production5).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 6
-                result = GetType(Directive.__Production6).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Directive.__Production6).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 7
-                result = GetType(Directive.__Production7).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Directive.__Production7).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 8
-                result = GetType(Directive.__Production8).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Directive.__Production8).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 9
-                result = GetType(Directive.__Production9).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Directive.__Production9).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 10
-                result = GetType(IfDirective.__Production0).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(IfDirective.__Production0).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 11
-                result = GetType(IfDirective.__Production0).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(IfDirective.__Production0).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 12
-                result = GetType(IfDirective.__Production0).GetField("__Term2", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(IfDirective.__Production0).GetField("__Term2", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 13
-                result = GetType(ElifDirective.__Production0).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(ElifDirective.__Production0).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 14
-                result = GetType(ElifDirective.__Production0).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(ElifDirective.__Production0).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 15
-                result = GetType(ElifDirective.__Production0).GetField("__Term2", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(ElifDirective.__Production0).GetField("__Term2", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 16
-                result = GetType(ElseDirective.__Production0).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(ElseDirective.__Production0).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 17
-                result = GetType(ElseDirective.__Production0).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(ElseDirective.__Production0).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 18
-                result = GetType(EndifDirective.__Production0).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(EndifDirective.__Production0).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 19
-                result = GetType(EndifDirective.__Production0).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(EndifDirective.__Production0).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 20
-                result = GetType(RegionDirective.__Production0).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(RegionDirective.__Production0).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 21
-                result = GetType(RegionDirective.__Production0).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(RegionDirective.__Production0).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 22
-                result = GetType(RegionDirective.__Production0).GetField("__Term2", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(RegionDirective.__Production0).GetField("__Term2", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 23
-                result = GetType(EndRegionDirective.__Production0).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(EndRegionDirective.__Production0).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 24
-                result = GetType(EndRegionDirective.__Production0).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(EndRegionDirective.__Production0).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 25
-                result = GetType(EndRegionDirective.__Production0).GetField("__Term2", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(EndRegionDirective.__Production0).GetField("__Term2", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 26
-                result = GetType(DefineDirective.__Production0).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(DefineDirective.__Production0).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 27
-                result = GetType(DefineDirective.__Production0).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(DefineDirective.__Production0).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 28
-                result = GetType(DefineDirective.__Production0).GetField("__Term2", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(DefineDirective.__Production0).GetField("__Term2", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 29
-                result = GetType(UndefDirective.__Production0).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(UndefDirective.__Production0).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 30
-                result = GetType(UndefDirective.__Production0).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(UndefDirective.__Production0).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 31
-                result = GetType(UndefDirective.__Production0).GetField("__Term2", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(UndefDirective.__Production0).GetField("__Term2", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 32
-                result = GetType(WarningDirective.__Production0).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(WarningDirective.__Production0).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 33
-                result = GetType(WarningDirective.__Production0).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(WarningDirective.__Production0).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 34
-                result = GetType(WarningDirective.__Production0).GetField("__Term2", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(WarningDirective.__Production0).GetField("__Term2", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 35
-                result = GetType(ErrorDirective.__Production0).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(ErrorDirective.__Production0).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 36
-                result = GetType(ErrorDirective.__Production0).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(ErrorDirective.__Production0).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 37
-                result = GetType(ErrorDirective.__Production0).GetField("__Term2", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(ErrorDirective.__Production0).GetField("__Term2", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 38
-                result = GetType(Expression.__Production0).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production0).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 39
-                result = GetType(Expression.__Production0).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production0).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 40
-                result = GetType(Expression.__Production0).GetField("__Term2", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production0).GetField("__Term2", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 41
-                result = GetType(Expression.__Production1).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production1).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 42
-                result = GetType(Expression.__Production1).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production1).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 43
-                result = GetType(Expression.__Production1).GetField("__Term2", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production1).GetField("__Term2", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 44
-                result = GetType(Expression.__Production2).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production2).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 45
-                result = GetType(Expression.__Production2).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production2).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 46
-                result = GetType(Expression.__Production2).GetField("__Term2", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production2).GetField("__Term2", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 47
-                result = GetType(Expression.__Production3).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production3).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 48
-                result = GetType(Expression.__Production3).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production3).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 49
-                result = GetType(Expression.__Production3).GetField("__Term2", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production3).GetField("__Term2", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 50
-                result = GetType(Expression.__Production4).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production4).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 51
-                result = GetType(Expression.__Production4).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production4).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 52
-                result = GetType(Expression.__Production5).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production5).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 53
-                result = GetType(Expression.__Production5).GetField("__Term1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production5).GetField("__Term1", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 54
-                result = GetType(Expression.__Production5).GetField("__Term2", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production5).GetField("__Term2", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 55
-                result = GetType(Expression.__Production6).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production6).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 56
-                result = GetType(Expression.__Production7).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production7).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 57
-                result = GetType(Expression.__Production8).GetField("__Term0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetCustomAttributes(True)
+                result = GetType(Expression.__Production8).GetField("__Term0", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static).GetCustomAttributes(True)
 
             Case 58
                 result = Nothing
@@ -835,60 +835,70 @@ Public Class CSharpPreprocessorParser
         Public Shared __ReturnType As Object
 
         Public Class __Production0
+            <TermAttribute(0, "d")> Private Shared __Term0 As IfDirective
             Public Shared Function __Action(ByVal d As Object) As Object
                 Return d
             End Function
         End Class
 
         Public Class __Production1
+            <TermAttribute(0, "d")> Private Shared __Term0 As ElifDirective
             Public Shared Function __Action(ByVal d As Object) As Object
                 Return d
             End Function
         End Class
 
         Public Class __Production2
+            <TermAttribute(0, "d")> Private Shared __Term0 As ElseDirective
             Public Shared Function __Action(ByVal d As Object) As Object
                 Return d
             End Function
         End Class
 
         Public Class __Production3
+            <TermAttribute(0, "d")> Private Shared __Term0 As EndifDirective
             Public Shared Function __Action(ByVal d As Object) As Object
                 Return d
             End Function
         End Class
 
         Public Class __Production4
+            <TermAttribute(0, "d")> Private Shared __Term0 As RegionDirective
             Public Shared Function __Action(ByVal d As Object) As Object
                 Return d
             End Function
         End Class
 
         Public Class __Production5
+            <TermAttribute(0, "d")> Private Shared __Term0 As EndRegionDirective
             Public Shared Function __Action(ByVal d As Object) As Object
                 Return d
             End Function
         End Class
 
         Public Class __Production6
+            <TermAttribute(0, "d")> Private Shared __Term0 As DefineDirective
             Public Shared Function __Action(ByVal d As Object) As Object
                 Return d
             End Function
         End Class
 
         Public Class __Production7
+            <TermAttribute(0, "d")> Private Shared __Term0 As UndefDirective
             Public Shared Function __Action(ByVal d As Object) As Object
                 Return d
             End Function
         End Class
 
         Public Class __Production8
+            <TermAttribute(0, "d")> Private Shared __Term0 As WarningDirective
             Public Shared Function __Action(ByVal d As Object) As Object
                 Return d
             End Function
         End Class
 
         Public Class __Production9
+            <TermAttribute(0, "d")> Private Shared __Term0 As ErrorDirective
             Public Shared Function __Action(ByVal d As Object) As Object
                 Return d
             End Function
