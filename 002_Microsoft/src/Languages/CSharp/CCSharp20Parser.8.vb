@@ -11,7 +11,7 @@ Partial Public Class CCSharp20Parser
     ''' rule's last symbol, so changing the rule's length shifts every index here.
     ''' </summary>
     Private Function ExecProduction472(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(7, stack, ConversionOperatorDeclarator.__Production1.__Action(
+        Return SetSourceInfo(7, stack, CSharpModule.ConversionOperatorDeclarator.__Production1.__Action(
                 CType(stack.Peek(4), IScopeExpression),
                 CType(stack.Peek(2), IScopeExpression),
                 CType(stack.Peek(1), ParseTokenReference)
@@ -23,7 +23,7 @@ Partial Public Class CCSharp20Parser
     ''' InvalidCastException during the reduction.
     ''' </summary>
     Private Function ExecProduction473(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(7, stack, UnaryOperatorDeclarator.__Production0.__Action(
+        Return SetSourceInfo(7, stack, CSharpModule.UnaryOperatorDeclarator.__Production0.__Action(
                 CType(stack.Peek(6), IScopeExpression),
                 CType(stack.Peek(4), PrimitiveOperator),
                 CType(stack.Peek(2), IScopeExpression),
@@ -35,78 +35,78 @@ Partial Public Class CCSharp20Parser
     ''' action builds, so each __Production index must stay paired with this method's rule.
     ''' </summary>
     Private Function ExecProduction474(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableUnaryOperator.__Production0.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableUnaryOperator.__Production0.__Action())
     End Function
     Private Function ExecProduction475(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableUnaryOperator.__Production1.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableUnaryOperator.__Production1.__Action())
     End Function
     Private Function ExecProduction476(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableUnaryOperator.__Production2.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableUnaryOperator.__Production2.__Action())
     End Function
     Private Function ExecProduction477(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableUnaryOperator.__Production3.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableUnaryOperator.__Production3.__Action())
     End Function
     Private Function ExecProduction478(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableUnaryOperator.__Production4.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableUnaryOperator.__Production4.__Action())
     End Function
     Private Function ExecProduction479(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableUnaryOperator.__Production5.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableUnaryOperator.__Production5.__Action())
     End Function
     ''' <summary>
     ''' Binary operators follow the same pattern as the unary ones: one symbol, no values read, and
     ''' the operator chosen by which __Production is called.
     ''' </summary>
     Private Function ExecProduction480(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production0.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production0.__Action())
     End Function
     Private Function ExecProduction481(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production1.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production1.__Action())
     End Function
     Private Function ExecProduction482(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production2.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production2.__Action())
     End Function
     Private Function ExecProduction483(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production3.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production3.__Action())
     End Function
     Private Function ExecProduction484(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production4.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production4.__Action())
     End Function
     Private Function ExecProduction485(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production5.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production5.__Action())
     End Function
     Private Function ExecProduction486(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production6.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production6.__Action())
     End Function
     Private Function ExecProduction487(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production7.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production7.__Action())
     End Function
     Private Function ExecProduction488(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production8.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production8.__Action())
     End Function
     ''' <summary>
     ''' This is the only binary-operator rule here that spans two symbols. Its count of 2 must stay
     ''' in step with the rule's length, or the source position is taken over the wrong symbols.
     ''' </summary>
     Private Function ExecProduction489(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(2, stack, OverloadableBinaryOperator.__Production9.__Action())
+        Return SetSourceInfo(2, stack, CSharpModule.OverloadableBinaryOperator.__Production9.__Action())
     End Function
     Private Function ExecProduction490(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production10.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production10.__Action())
     End Function
     Private Function ExecProduction491(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production11.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production11.__Action())
     End Function
     Private Function ExecProduction492(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production12.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production12.__Action())
     End Function
     Private Function ExecProduction493(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production13.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production13.__Action())
     End Function
     Private Function ExecProduction494(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production14.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production14.__Action())
     End Function
     Private Function ExecProduction495(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, OverloadableBinaryOperator.__Production15.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.OverloadableBinaryOperator.__Production15.__Action())
     End Function
     ''' <summary>
     ''' SetSourceInfo gets 9, one more than the deepest slot read, Peek(8). Slots 3 and 1 are
@@ -114,7 +114,7 @@ Partial Public Class CCSharp20Parser
     ''' InvalidCastException from CType, never at compile time.
     ''' </summary>
     Private Function ExecProduction496(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(9, stack, MethodHeader.__Production0.__Action(
+        Return SetSourceInfo(9, stack, CSharpModule.MethodHeader.__Production0.__Action(
                 CType(stack.Peek(8), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.AttributeSection)),
                 CType(stack.Peek(7), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.MemberModifierCode)),
                 CType(stack.Peek(6), IScopeExpression),
@@ -129,7 +129,7 @@ Partial Public Class CCSharp20Parser
     ''' slots 1 and 0 are not.
     ''' </summary>
     Private Function ExecProduction497(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(7, stack, MethodHeader.__Production1.__Action(
+        Return SetSourceInfo(7, stack, CSharpModule.MethodHeader.__Production1.__Action(
                 CType(stack.Peek(6), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.AttributeSection)),
                 CType(stack.Peek(5), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.MemberModifierCode)),
                 CType(stack.Peek(4), IScopeExpression),
@@ -142,7 +142,7 @@ Partial Public Class CCSharp20Parser
     ''' unread, and the signature still comes from slot 2.
     ''' </summary>
     Private Function ExecProduction498(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(9, stack, MethodHeader.__Production2.__Action(
+        Return SetSourceInfo(9, stack, CSharpModule.MethodHeader.__Production2.__Action(
                 CType(stack.Peek(8), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.AttributeSection)),
                 CType(stack.Peek(7), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.MemberModifierCode)),
                 CType(stack.Peek(6), IScopeExpression),
@@ -164,13 +164,13 @@ Partial Public Class CCSharp20Parser
     ''' No values are read. The rule has one symbol, and the action takes nothing from it.
     ''' </summary>
     Private Function ExecProduction500(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, MethodBody.__Production1.__Action())
+        Return SetSourceInfo(1, stack, CSharpModule.MethodBody.__Production1.__Action())
     End Function
     ''' <summary>
     ''' Of two symbols, the type list is the last one, slot 0, and slot 1 is left unread.
     ''' </summary>
     Private Function ExecProduction501(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(2, stack, ClassBase.__Production0.__Action(
+        Return SetSourceInfo(2, stack, CSharpModule.ClassBase.__Production0.__Action(
                 CType(stack.Peek(0), System.Collections.Generic.List(Of IScopeExpression))
                 ))
     End Function
@@ -179,12 +179,12 @@ Partial Public Class CCSharp20Parser
     ''' ExecProduction503 has the same shape and differs only in the __Production it calls.
     ''' </summary>
     Private Function ExecProduction502(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(3, stack, ClassBody.__Production0.__Action(
+        Return SetSourceInfo(3, stack, CSharpModule.ClassBody.__Production0.__Action(
                 CType(stack.Peek(1), System.Collections.Generic.List(Of IMemberDeclaration))
                 ))
     End Function
     Private Function ExecProduction503(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(3, stack, ClassBody.__Production1.__Action(
+        Return SetSourceInfo(3, stack, CSharpModule.ClassBody.__Production1.__Action(
                 CType(stack.Peek(1), System.Collections.Generic.List(Of IMemberDeclaration))
                 ))
     End Function
@@ -233,7 +233,7 @@ Partial Public Class CCSharp20Parser
     ''' and the block (slot 0). Slots 5, 4, 2 and 1 are consumed unread.
     ''' </summary>
     Private Function ExecProduction514(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(7, stack, DestructorDeclaration.__Production0.__Action(
+        Return SetSourceInfo(7, stack, CSharpModule.DestructorDeclaration.__Production0.__Action(
                 CType(stack.Peek(6), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.AttributeSection)),
                 CType(stack.Peek(3), ParseTokenReference),
                 CType(stack.Peek(0), Microsoft.Modeling.Languages.Statements.Block)
@@ -243,7 +243,7 @@ Partial Public Class CCSharp20Parser
     ''' This one-type start means a list built through these two rules is never empty.
     ''' </summary>
     Private Function ExecProduction515(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, ClassTypeList.__Production0.__Action(
+        Return SetSourceInfo(1, stack, CSharpModule.ClassTypeList.__Production0.__Action(
                 CType(stack.Peek(0), IScopeExpression)
                 ))
     End Function
@@ -253,18 +253,18 @@ Partial Public Class CCSharp20Parser
     ''' a, then this rule reduces twice, appending b and then c.
     ''' </summary>
     Private Function ExecProduction516(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(3, stack, ClassTypeList.__Production1.__Action(
+        Return SetSourceInfo(3, stack, CSharpModule.ClassTypeList.__Production1.__Action(
                 CType(stack.Peek(2), System.Collections.Generic.List(Of IScopeExpression)),
                 CType(stack.Peek(0), IScopeExpression)
                 ))
     End Function
     Private Function ExecProduction517(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, NamespaceName.__Production0.__Action(
+        Return SetSourceInfo(1, stack, CSharpModule.NamespaceName.__Production0.__Action(
                 CType(stack.Peek(0), IScopeExpression)
                 ))
     End Function
     Private Function ExecProduction518(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, NamespaceName.__Production1.__Action(
+        Return SetSourceInfo(1, stack, CSharpModule.NamespaceName.__Production1.__Action(
                 CType(stack.Peek(0), ParseTokenReference)
                 ))
     End Function
@@ -273,7 +273,7 @@ Partial Public Class CCSharp20Parser
     ''' 1). Slots 3 and 0 are unread.
     ''' </summary>
     Private Function ExecProduction519(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(4, stack, NamespaceBody.__Production0.__Action(
+        Return SetSourceInfo(4, stack, CSharpModule.NamespaceBody.__Production0.__Action(
                 CType(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.Namespaces.UsingDirective)),
                 CType(stack.Peek(1), System.Collections.Generic.List(Of IDeclaration))
                 ))
@@ -282,7 +282,7 @@ Partial Public Class CCSharp20Parser
     ''' Of five symbols, the tokens at slots 4 and 0 bracket the two lists, and slot 1 is unread.
     ''' </summary>
     Private Function ExecProduction520(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(5, stack, NamespaceBody.__Production1.__Action(
+        Return SetSourceInfo(5, stack, CSharpModule.NamespaceBody.__Production1.__Action(
                 CType(stack.Peek(4), ParseTokenReference),
                 CType(stack.Peek(3), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.Namespaces.UsingDirective)),
                 CType(stack.Peek(2), System.Collections.Generic.List(Of IDeclaration)),
@@ -294,14 +294,14 @@ Partial Public Class CCSharp20Parser
     ''' slot 0 is not read.
     ''' </summary>
     Private Function ExecProduction521(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(4, stack, NamespaceBody.__Production2.__Action(
+        Return SetSourceInfo(4, stack, CSharpModule.NamespaceBody.__Production2.__Action(
                 CType(stack.Peek(3), ParseTokenReference),
                 CType(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.Namespaces.UsingDirective)),
                 CType(stack.Peek(1), System.Collections.Generic.List(Of IDeclaration))
                 ))
     End Function
     Private Function ExecProduction522(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, QualifiedName.__Production0.__Action(
+        Return SetSourceInfo(1, stack, CSharpModule.QualifiedName.__Production0.__Action(
                 CType(stack.Peek(0), ParseTokenReference)
                 ))
     End Function
@@ -311,18 +311,18 @@ Partial Public Class CCSharp20Parser
     ''' for a.b. Slot 1 is unread.
     ''' </summary>
     Private Function ExecProduction523(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(3, stack, QualifiedName.__Production1.__Action(
+        Return SetSourceInfo(3, stack, CSharpModule.QualifiedName.__Production1.__Action(
                 CType(stack.Peek(2), IScopeExpression),
                 CType(stack.Peek(0), ParseTokenReference)
                 ))
     End Function
     Private Function ExecProduction524(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, NamespacesStringLiteral.__Production0.__Action(
+        Return SetSourceInfo(1, stack, CSharpModule.NamespacesStringLiteral.__Production0.__Action(
                 CType(stack.Peek(0), ParseTokenReference)
                 ))
     End Function
     Private Function ExecProduction525(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, NamespacesStringLiteral.__Production1.__Action(
+        Return SetSourceInfo(1, stack, CSharpModule.NamespacesStringLiteral.__Production1.__Action(
                 CType(stack.Peek(0), ParseTokenReference)
                 ))
     End Function
@@ -330,7 +330,7 @@ Partial Public Class CCSharp20Parser
     ''' Of three symbols, only the name at slot 1 is passed.
     ''' </summary>
     Private Function ExecProduction526(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(3, stack, UsingNamespaceDirective.__Production0.__Action(
+        Return SetSourceInfo(3, stack, CSharpModule.UsingNamespaceDirective.__Production0.__Action(
                 CType(stack.Peek(1), IScopeExpression)
                 ))
     End Function
@@ -339,18 +339,18 @@ Partial Public Class CCSharp20Parser
     ''' 0 are not.
     ''' </summary>
     Private Function ExecProduction527(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(5, stack, UsingAliasDirective.__Production0.__Action(
+        Return SetSourceInfo(5, stack, CSharpModule.UsingAliasDirective.__Production0.__Action(
                 CType(stack.Peek(3), ParseTokenReference),
                 CType(stack.Peek(1), IScopeExpression)
                 ))
     End Function
     Private Function ExecProduction528(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, NamespacesTypeReference.__Production0.__Action(
+        Return SetSourceInfo(1, stack, CSharpModule.NamespacesTypeReference.__Production0.__Action(
                 CType(stack.Peek(0), IScopeExpression)
                 ))
     End Function
     Private Function ExecProduction529(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Return SetSourceInfo(1, stack, NamespacesTypeReference.__Production1.__Action(
+        Return SetSourceInfo(1, stack, CSharpModule.NamespacesTypeReference.__Production1.__Action(
                 CType(stack.Peek(0), ParseTokenReference)
                 ))
     End Function
