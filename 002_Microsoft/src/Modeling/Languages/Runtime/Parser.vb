@@ -364,41 +364,35 @@ Friend NotInheritable Class ParseRun
         End If
         _shiftsSinceError = 0
         Dim errorId As Integer = _grammar.ErrorSymbol.Id
-        Dim candidates As New List(Of StackNode)
+        ' No token shifted since the last recovery: drop the lookahead so that parsing moves on.
+        Dim from As Integer = _level
+        If _level = _lastRecovery Then
+            If _lookahead.Tag = _eof Then Return False
+            from += 1
+        End If
+        ' Going down the stacks one symbol at a time, the first states that shift the error
+        ' symbol and can then go on with a later token.
+        Dim candidates As New List(Of StackNode), states As New List(Of Integer)
         Dim frontier As New List(Of StackNode)(_nodes)
         Dim seen As New HashSet(Of StackNode)(_nodes)
-        While frontier.Count > 0 AndAlso candidates.Count = 0
+        While frontier.Count > 0
+            candidates.Clear()
+            states.Clear()
             Dim below As New List(Of StackNode)
             For Each v As StackNode In frontier
-                If _tables.Shift(v.State)(errorId) >= 0 Then candidates.Add(v)
+                If _tables.Shift(v.State)(errorId) >= 0 Then
+                    candidates.Add(v)
+                    states.Add(_tables.Shift(v.State)(errorId))
+                End If
                 For Each l As StackLink In v.Links
                     If seen.Add(l.Target) Then below.Add(l.Target)
                 Next
             Next
             frontier = below
+            If candidates.Count > 0 AndAlso CanResume(states, from) Then Exit While
+            candidates.Clear()
         End While
         If candidates.Count = 0 Then Return False
-        ' No token shifted since the last recovery: drop the lookahead so that parsing moves on.
-        If _level = _lastRecovery Then
-            If _lookahead.Tag = _eof Then Return False
-            _level += 1
-        End If
-        Dim states As New List(Of Integer)
-        For Each v As StackNode In candidates
-            states.Add(_tables.Shift(v.State)(errorId))
-        Next
-        Do
-            If _level >= Tokens.Count Then LexFor(states)
-            _lookahead = Tokens(_level)
-            Dim able As Boolean = False
-            For Each s As Integer In states
-                If _tables.Shift(s)(_lookahead.Tag) >= 0 OrElse _tables.Reduce(s)(_lookahead.Tag) IsNot Nothing Then able = True
-            Next
-            If able Then Exit Do
-            If _lookahead.Tag = _eof Then Return False
-            If _verbose Then Console.Out.WriteLine("skip " & Describe(_lookahead))
-            _level += 1
-        Loop
         Dim leaves As New Dictionary(Of Integer, ForestNode)
         Dim byState As New Dictionary(Of Integer, StackNode), nodes As New List(Of StackNode)
         For i As Integer = 0 To candidates.Count - 1
@@ -420,6 +414,30 @@ Friend NotInheritable Class ParseRun
         _lastRecovery = _level
         NextLevel(nodes)
         Return True
+    End Function
+
+    ''' <summary>
+    ''' Skips tokens from index from until one that one of the states can act on; then makes it the
+    ''' lookahead at its level. False (nothing changed) when the end of file comes first.
+    ''' </summary>
+    Private Function CanResume(ByVal states As List(Of Integer), ByVal from As Integer) As Boolean
+        Dim saved As Integer = _level
+        _level = from
+        Do
+            If _level >= Tokens.Count Then LexFor(states)
+            Dim token As ParseTokenReference = Tokens(_level)
+            For Each s As Integer In states
+                If _tables.Shift(s)(token.Tag) >= 0 OrElse _tables.Reduce(s)(token.Tag) IsNot Nothing Then
+                    _lookahead = token
+                    Return True
+                End If
+            Next
+            If token.Tag = _eof Then Exit Do
+            If _verbose Then Console.Out.WriteLine("skip " & Describe(token))
+            _level += 1
+        Loop
+        _level = saved
+        Return False
     End Function
 
     Private Sub LexFor(ByVal states As List(Of Integer))

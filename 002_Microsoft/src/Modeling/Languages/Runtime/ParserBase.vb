@@ -287,7 +287,12 @@ Public Class ParserFactory
             For Each a As Object In info
                 If TypeOf a Is Microsoft.Modeling.Grammars.TokenAttribute Then name = DirectCast(a, Microsoft.Modeling.Grammars.TokenAttribute).Name
             Next
-            If name IsNot Nothing AndAlso Not g.Symbols(tag).TokenTypes.Exists(Function(t As Type) t.Name = name OrElse g.Symbols(tag).Name = name) Then
+            Dim known As Boolean = name Is Nothing
+            For Each t As Type In g.Symbols(tag).TokenTypes
+                Dim a As Microsoft.Modeling.Grammars.TokenAttribute = DirectCast(Attribute.GetCustomAttribute(t, GetType(Microsoft.Modeling.Grammars.TokenAttribute), False), Microsoft.Modeling.Grammars.TokenAttribute)
+                If a.Name = name Then known = True
+            Next
+            If Not known Then
                 Throw New InvalidOperationException(where & "token tag " & tag & " is " & g.Symbols(tag).Name & " in the grammar, " & name & " in the parser.")
             End If
         Next
