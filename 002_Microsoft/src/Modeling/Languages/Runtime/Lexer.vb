@@ -58,7 +58,6 @@ Public Class Lexer
     ' The automaton: NFA states with character edges, class edges and empty edges.
     Private _edgeChar As New List(Of Char)
     Private _edgeClass As New List(Of LiteralAttribute)
-    Private _edgeFrom As New List(Of Integer)
     Private _edgeTo As New List(Of Integer)
     Private _out As New List(Of List(Of Integer))
     Private _empty As New List(Of List(Of Integer))
@@ -101,7 +100,6 @@ Public Class Lexer
 
     Private Sub AddEdge(ByVal source As Integer, ByVal target As Integer, ByVal c As Char, ByVal cls As LiteralAttribute)
         _out(source).Add(_edgeTo.Count)
-        _edgeFrom.Add(source)
         _edgeTo.Add(target)
         _edgeChar.Add(c)
         _edgeClass.Add(cls)

@@ -38,8 +38,6 @@ Friend NotInheritable Class ParseTables
     Public Acceptable As Boolean()()
     ''' <summary>Whether the lexer may skip interleave tokens in a state.</summary>
     Public AllowsInterleave As Boolean()
-    Public Conflicts As Integer
-    Public ResolvedConflicts As Integer
 
     Private _productions As List(Of GrammarProduction)
     Private _itemBase As Integer()
@@ -323,8 +321,6 @@ Friend NotInheritable Class ParseTables
         For t As Integer = 0 To _terminals - 1
             Dim reductions As Reduction() = Reduce(state)(t)
             If reductions Is Nothing Then Continue For
-            If Shift(state)(t) < 0 AndAlso reductions.Length < 2 Then Continue For
-            Conflicts += 1
             If Shift(state)(t) < 0 Then Continue For
             ' The precedence of the shifted token: that of an operator term at a dot before it.
             Dim level As Integer = -1
@@ -343,10 +339,7 @@ Friend NotInheritable Class ParseTables
                 For Each r As Reduction In reductions
                     If r.Production.Lhs.LeftAssociative Then keepShift = False
                 Next
-                If Not keepShift Then
-                    Shift(state)(t) = -1
-                    ResolvedConflicts += 1
-                End If
+                If Not keepShift Then Shift(state)(t) = -1
                 Continue For
             End If
             Dim kept As New List(Of Reduction)
@@ -363,7 +356,6 @@ Friend NotInheritable Class ParseTables
                     kept.Add(r)
                 End If
             Next
-            If kept.Count <> reductions.Length OrElse Not keepShift Then ResolvedConflicts += 1
             If Not keepShift Then Shift(state)(t) = -1
             Reduce(state)(t) = If(kept.Count = 0, Nothing, kept.ToArray())
         Next
