@@ -8,7 +8,7 @@ Namespace Modeling.Languages
 ''' The back end: type checks the parsed forest against the loaded assemblies and generates an
 ''' assembly, an IL listing or C# source from it.
 ''' </summary>
-Public Class LanguageCompiler
+Partial Public Class LanguageCompiler
     Private _forest As CompilationForest
     Private _reporter As ErrorReporter
     Private _clrImporter As ClrImporter
@@ -17,6 +17,7 @@ Public Class LanguageCompiler
     Private _threadsPerPass As Integer = 1
     Private _passTimer As Microsoft.Modeling.Timer
     Private _assemblyName As String
+    Private _module As ModuleBuilder
 
     Public Sub New(ByVal forest As CompilationForest, ByVal reporter As ErrorReporter)
         _forest = forest
@@ -24,6 +25,13 @@ Public Class LanguageCompiler
         _clrImporter = New ClrImporter()
         _context = New CompilerContext()
     End Sub
+
+    ''' <summary>The C# rules in use.</summary>
+    Public ReadOnly Property Provider() As Microsoft.Modeling.CSharp.CSharpProvider
+        Get
+            Return _provider
+        End Get
+    End Property
 
     Public ReadOnly Property ClrImporter() As ClrImporter
         Get
@@ -68,15 +76,43 @@ Public Class LanguageCompiler
         _provider = provider
     End Sub
 
-    ''' <summary>Type checks every compilation unit; False when an error was reported.</summary>
+    ''' <summary>
+    ''' Declares the types and members the sources declare, binds every name and checks every
+    ''' expression and statement by the C# rules; False when an error was reported.
+    ''' </summary>
     Public Function TypeCheck() As Boolean
-        Dim fileName As String = If(_forest.CompUnits.Count > 0, _forest.CompUnits(0).FileName, "")
-        _reporter.ReportError(fileName, 1, 1, "type checking is not implemented yet")
-        Return False
+        If _provider Is Nothing Then _provider = New Microsoft.Modeling.CSharp.CSharpProvider()
+        _provider.Compiler = Me
+        Dim errorsBefore As Integer = _reporter.ErrorCount
+        Pass("Declare", AddressOf DeclareAll)
+        Pass("Type Check", AddressOf CheckAll)
+        Return _reporter.ErrorCount = errorsBefore
     End Function
 
+    ''' <summary>Defines every declared type and member in the module and emits the IL of every body.</summary>
     Public Sub GenerateCode(ByVal m As ModuleBuilder)
-        Throw New NotImplementedException("code generation is not implemented yet")
+        _module = m
+        Pass("Generate Code", AddressOf EmitAll)
+    End Sub
+
+    Private Sub Pass(ByVal name As String, ByVal work As Action)
+        If _passTimer IsNot Nothing Then _passTimer.Enter(name)
+        work()
+        If _passTimer IsNot Nothing Then _passTimer.Exit(True)
+    End Sub
+
+    ''' <summary>Reports an error at the node's position.</summary>
+    Friend Sub ReportError(ByVal node As IAst, ByVal message As String)
+        _reporter.ReportError(node.FileName, node.StartLine, node.StartColumn, message)
+    End Sub
+
+    Friend Sub ReportError(ByVal token As ParseTokenReference, ByVal message As String)
+        _reporter.ReportError(token.FileName, token.StartLine, token.StartColumn, message)
+    End Sub
+
+    ''' <summary>A construct of a later section of the language: reported, never compiled.</summary>
+    Friend Sub NotSupported(ByVal node As IAst, ByVal what As String)
+        ReportError(node, what & " are not supported yet")
     End Sub
 
     Public Sub GenerateAsm(ByVal asmFile As String, ByVal assemblyName As String, ByVal moduleName As String)
@@ -136,16 +172,42 @@ Public Class ClrImporter
     End Sub
 End Class
 
-''' <summary>What the passes share: the compiler extensions and the symbols declared.</summary>
+''' <summary>What the passes share: the compiler extensions and the types the sources declare.</summary>
 Public Class CompilerContext
     Private _extensions As New List(Of Tools.QueryRewrite.QueryTranslator)
+    Private _types As New List(Of SourceType)
 
     Public Sub RegisterCompilerExtension(ByVal extension As Tools.QueryRewrite.QueryTranslator)
         _extensions.Add(extension)
     End Sub
 
+    ''' <summary>The declared types, enclosing types before their nested ones, in source order.</summary>
+    Public ReadOnly Property Types() As List(Of SourceType)
+        Get
+            Return _types
+        End Get
+    End Property
+
+    ''' <summary>Lists each declared type (kind, name, base types) and under it each member with its signature.</summary>
     Public Sub PrintSymbols(ByVal writer As TextWriter)
-        Throw New NotImplementedException("the symbol listing is not implemented yet")
+        For Each t As SourceType In _types
+            Dim bases As New List(Of String)
+            If t.Kind = TypeKind.Enum Then
+                bases.Add(MemberSymbol.TypeName(t.EnumUnderlyingType))
+            ElseIf t.Kind = TypeKind.Class AndAlso t.BaseType IsNot GetType(Object) Then
+                bases.Add(MemberSymbol.TypeName(t.BaseType))
+            End If
+            For Each i As Type In t.Interfaces
+                bases.Add(MemberSymbol.TypeName(i))
+            Next
+            writer.WriteLine(t.Kind.ToString().ToLowerInvariant() & " " & MemberSymbol.TypeName(t) & If(bases.Count > 0, " : " & String.Join(", ", bases.ToArray()), ""))
+            For Each m As MemberSymbol In t.Members
+                Dim f As FieldSymbol = TryCast(m, FieldSymbol)
+                Dim value As String = ""
+                If f IsNot Nothing AndAlso f.IsConstant AndAlso f.State = 2 Then value = " = " & Convert.ToString(f.ConstantValue, Globalization.CultureInfo.InvariantCulture)
+                writer.WriteLine("    " & m.ToString() & value)
+            Next
+        Next
     End Sub
 End Class
 

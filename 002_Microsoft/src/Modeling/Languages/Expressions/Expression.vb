@@ -6,6 +6,11 @@ Public MustInherit Class Expression
     Implements IExpression
 
     Private _valueNotUsed As Boolean
+    Private _resultType As System.Type
+    Private _convertedType As System.Type
+    Private _symbol As Object
+    Private _isConstant As Boolean
+    Private _constantValue As Object
 
     Public Property ValueNotUsed() As Boolean Implements IExpression.ValueNotUsed
         Get
@@ -13,6 +18,55 @@ Public MustInherit Class Expression
         End Get
         Set(ByVal value As Boolean)
             _valueNotUsed = value
+        End Set
+    End Property
+
+    ''' <summary>Set by type checking: the type of the value (Nothing for a name of a type or namespace, a method group, or after an error).</summary>
+    Public Property ResultType() As System.Type
+        Get
+            Return _resultType
+        End Get
+        Set(ByVal value As System.Type)
+            _resultType = value
+        End Set
+    End Property
+
+    ''' <summary>Set by type checking when the value is converted implicitly where it is used: the type it becomes.</summary>
+    Public Property ConvertedType() As System.Type
+        Get
+            Return _convertedType
+        End Get
+        Set(ByVal value As System.Type)
+            _convertedType = value
+        End Set
+    End Property
+
+    ''' <summary>Set by type checking: what the expression stands for (local, parameter, field, property, event, method, type, namespace).</summary>
+    Public Property Symbol() As Object
+        Get
+            Return _symbol
+        End Get
+        Set(ByVal value As Object)
+            _symbol = value
+        End Set
+    End Property
+
+    ''' <summary>Set by type checking on a constant expression, whose value is ConstantValue (Nothing for null).</summary>
+    Public Property IsConstant() As Boolean
+        Get
+            Return _isConstant
+        End Get
+        Set(ByVal value As Boolean)
+            _isConstant = value
+        End Set
+    End Property
+
+    Public Property ConstantValue() As Object
+        Get
+            Return _constantValue
+        End Get
+        Set(ByVal value As Object)
+            _constantValue = value
         End Set
     End Property
 End Class
