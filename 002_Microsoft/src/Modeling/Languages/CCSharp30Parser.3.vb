@@ -57,19 +57,19 @@ Partial Public Class CCSharp30Parser
         ' - 1). If a grammar edit changes a production's length, change the span and every Peek
         ' index together. A mismatch moves the casts onto the wrong symbols, and DirectCast then
         ' throws InvalidCastException.
-        Dim result As Object = SetSourceInfo(1, stack, CCSharp30Parser.CompilationUnit.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Namespaces.CompilationUnit)))
+        Dim result As Object = SetSourceInfo(1, stack, CCSharp30Parser.CompilationUnit.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.Namespaces.CompilationUnit)))
         Return result
     End Function
 
     Private Function ExecProduction1(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' The argument type is the same as in production 0, so the grammar alone decides whether
         ' this action or production 0's action runs.
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharp30Module.CompilationUnit.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Namespaces.CompilationUnit)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharp30Module.CompilationUnit.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.Namespaces.CompilationUnit)))
         Return result
     End Function
 
     Private Function ExecProduction2(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.CompilationUnit.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Namespaces.CompilationUnit)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.CompilationUnit.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.Namespaces.CompilationUnit)))
         Return result
     End Function
 
@@ -77,7 +77,7 @@ Partial Public Class CCSharp30Parser
         ' Peek(1) must be the using-directive list and Peek(0) the declaration list. If the order
         ' is swapped, both casts fail with InvalidCastException. A Nothing entry passes DirectCast
         ' unchanged and reaches the action as Nothing.
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.NamespacesCompilationUnit.__Production0.__Action(DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Namespaces.UsingDirective)), DirectCast(stack.Peek(0), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Namespaces.IDeclaration))))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.NamespacesCompilationUnit.__Production0.__Action(DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.Namespaces.UsingDirective)), DirectCast(stack.Peek(0), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.IDeclaration))))
         Return result
     End Function
 
@@ -85,34 +85,34 @@ Partial Public Class CCSharp30Parser
         ' This spans three symbols but passes only Peek(2) and Peek(1). Those have the same types
         ' as the two lists in production 3. The trailing symbol at Peek(0) adds only to the source
         ' range, so this node's span is one symbol longer than production 3's.
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.NamespacesCompilationUnit.__Production1.__Action(DirectCast(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Namespaces.UsingDirective)), DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Namespaces.IDeclaration))))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.NamespacesCompilationUnit.__Production1.__Action(DirectCast(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.Namespaces.UsingDirective)), DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.IDeclaration))))
         Return result
     End Function
 
     Private Function ExecProduction5(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.UsingDirective.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Namespaces.UsingDirective)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.UsingDirective.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.Namespaces.UsingDirective)))
         Return result
     End Function
 
     Private Function ExecProduction6(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.UsingDirective.__Production1.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Namespaces.UsingDirective)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.UsingDirective.__Production1.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.Namespaces.UsingDirective)))
         Return result
     End Function
 
     Private Function ExecProduction7(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.NamespaceMemberDeclaration.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Namespaces.NamespaceDeclaration)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.NamespaceMemberDeclaration.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.Namespaces.NamespaceDeclaration)))
         Return result
     End Function
 
     Private Function ExecProduction8(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.NamespaceMemberDeclaration.__Production1.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Namespaces.IDeclaration)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.NamespaceMemberDeclaration.__Production1.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IDeclaration)))
         Return result
     End Function
 
     Private Function ExecProduction9(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' Four symbols are spanned, but only Peek(2) and Peek(1) reach the action. The first
         ' symbol, Peek(3), and the last, Peek(0), affect only the recorded source range.
-        Dim result As Object = SetSourceInfo(4, stack, Microsoft.Languages.CSharpModule.NamespaceDeclaration.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression), DirectCast(stack.Peek(1), Microsoft.Languages.CSharpModule.Namespaces.NamespaceBody)))
+        Dim result As Object = SetSourceInfo(4, stack, Microsoft.Languages.CSharpModule.NamespaceDeclaration.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Modeling.Languages.IScopeExpression), DirectCast(stack.Peek(1), Microsoft.Modeling.Languages.Namespaces.NamespaceBody)))
         Return result
     End Function
 
@@ -158,44 +158,44 @@ Partial Public Class CCSharp30Parser
     Private Function ExecProduction17(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' Five symbols, with the attribute target at Peek(3) and the attribute list at Peek(2).
         ' Peek(4), Peek(1) and Peek(0) only widen the source range.
-        Dim result As Object = SetSourceInfo(5, stack, Microsoft.Languages.CSharpModule.GlobalAttributeSection.__Production0.__Action(DirectCast(stack.Peek(3), Microsoft.Languages.CSharp30Module.Modules.EAttributeTargets), DirectCast(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Attributes.AttributeBase))))
+        Dim result As Object = SetSourceInfo(5, stack, Microsoft.Languages.CSharpModule.GlobalAttributeSection.__Production0.__Action(DirectCast(stack.Peek(3), Microsoft.Modeling.Languages.EAttributeTargets), DirectCast(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.AttributeBase))))
         Return result
     End Function
 
     Private Function ExecProduction18(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' Two symbols, with the target at Peek(1). The symbol at Peek(0) is not passed.
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.GlobalAttributeTargetSpecifier.__Production0.__Action(DirectCast(stack.Peek(1), Microsoft.Languages.CSharp30Module.Modules.EAttributeTargets)))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.GlobalAttributeTargetSpecifier.__Production0.__Action(DirectCast(stack.Peek(1), Microsoft.Modeling.Languages.EAttributeTargets)))
         Return result
     End Function
 
     Private Function ExecProduction19(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.AttributeList.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Attributes.EAttribute)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.AttributeList.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.EAttribute)))
         Return result
     End Function
 
     Private Function ExecProduction20(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' The attribute list grows by one EAttribute per reduction, with the list at Peek(2) and
         ' the new attribute at Peek(0).
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.AttributeList.__Production1.__Action(DirectCast(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Attributes.AttributeBase)), DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Attributes.EAttribute)))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.AttributeList.__Production1.__Action(DirectCast(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.AttributeBase)), DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.EAttribute)))
         Return result
     End Function
 
     Private Function ExecProduction21(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' Two symbols: the attribute name at Peek(1) and its argument list at Peek(0). The
         ' argument list must already be reduced to List(Of AttributeArgument).
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.Attribute.__Production0.__Action(DirectCast(stack.Peek(1), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression), DirectCast(stack.Peek(0), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Attributes.AttributeArgument))))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.Attribute.__Production0.__Action(DirectCast(stack.Peek(1), Microsoft.Modeling.Languages.IScopeExpression), DirectCast(stack.Peek(0), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.AttributeArgument))))
         Return result
     End Function
 
     Private Function ExecProduction22(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharp30Module.ScopeType.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharp30Module.ScopeType.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IScopeExpression)))
         Return result
     End Function
 
     Private Function ExecProduction23(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' Three symbols with the argument list in the middle at Peek(1). Production 25 has the
         ' same shape but calls a different action.
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.AttributeArguments.__Production0.__Action(DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Attributes.AttributeArgument))))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.AttributeArguments.__Production0.__Action(DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.AttributeArgument))))
         Return result
     End Function
 
@@ -203,42 +203,42 @@ Partial Public Class CCSharp30Parser
         ' Five symbols. Both argument lists, at Peek(3) and Peek(1), are List(Of
         ' AttributeArgument), so a swapped index would still cast without error. Only the action
         ' would see the lists in the wrong order.
-        Dim result As Object = SetSourceInfo(5, stack, Microsoft.Languages.CSharpModule.AttributeArguments.__Production1.__Action(DirectCast(stack.Peek(3), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Attributes.AttributeArgument)), DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Attributes.AttributeArgument))))
+        Dim result As Object = SetSourceInfo(5, stack, Microsoft.Languages.CSharpModule.AttributeArguments.__Production1.__Action(DirectCast(stack.Peek(3), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.AttributeArgument)), DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.AttributeArgument))))
         Return result
     End Function
 
     Private Function ExecProduction25(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.AttributeArguments.__Production2.__Action(DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Attributes.AttributeArgument))))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.AttributeArguments.__Production2.__Action(DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.AttributeArgument))))
         Return result
     End Function
 
     Private Function ExecProduction26(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.PositionalArgumentList.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Attributes.AttributeArgument)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.PositionalArgumentList.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.AttributeArgument)))
         Return result
     End Function
 
     Private Function ExecProduction27(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' Peek(2) is the positional list built so far and Peek(0) the new argument. The separator
         ' at Peek(1) is not passed.
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.PositionalArgumentList.__Production1.__Action(DirectCast(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Attributes.AttributeArgument)), DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Attributes.AttributeArgument)))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.PositionalArgumentList.__Production1.__Action(DirectCast(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.AttributeArgument)), DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.AttributeArgument)))
         Return result
     End Function
 
     Private Function ExecProduction28(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.NamedArgumentList.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Attributes.AttributeArgument)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.NamedArgumentList.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.AttributeArgument)))
         Return result
     End Function
 
     Private Function ExecProduction29(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' This has the same layout as production 27, but for named arguments.
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.NamedArgumentList.__Production1.__Action(DirectCast(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Attributes.AttributeArgument)), DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Attributes.AttributeArgument)))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.NamedArgumentList.__Production1.__Action(DirectCast(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.AttributeArgument)), DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.AttributeArgument)))
         Return result
     End Function
 
     Private Function ExecProduction30(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' The name at Peek(2) is passed as a ParseTokenReference, not as a string, and the value
         ' expression is at Peek(0). The symbol between them at Peek(1) is not passed.
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.NamedArgument.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Languages.Compiler.Parser.ParseTokenReference), DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.NamedArgument.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Modeling.Languages.ParseTokenReference), DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
@@ -248,17 +248,17 @@ Partial Public Class CCSharp30Parser
     End Function
 
     Private Function ExecProduction32(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharp30Module.Expression.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharp30Module.Expression.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
     Private Function ExecProduction33(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.Expression.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.Expression.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
     Private Function ExecProduction34(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.Expression.__Production1.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.Assignment)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.Expression.__Production1.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.Expressions.Assignment)))
         Return result
     End Function
 
@@ -282,12 +282,12 @@ Partial Public Class CCSharp30Parser
         ' operand, the operator and the right operand. The value at Peek(1) must be a
         ' PrimitiveOperator, because that is the type the cast expects from the operator symbol
         ' reduced by productions 49 to 59.
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.Assignment.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Languages.CSharpModule.Expressions.IExpression), DirectCast(stack.Peek(1), Microsoft.Languages.CSharpModule.Operators.PrimitiveOperator), DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.Assignment.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Modeling.Languages.IExpression), DirectCast(stack.Peek(1), Microsoft.Modeling.Languages.PrimitiveOperator), DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
     Private Function ExecProduction39(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
@@ -295,32 +295,32 @@ Partial Public Class CCSharp30Parser
         ' The operator token at Peek(1) is not passed, only the operand at Peek(0). Productions 40
         ' to 45 are told apart solely by which UnaryExpression action they call (__Production1 to
         ' __Production6). Renumbering them changes which action receives the operand.
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production1.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production1.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
     Private Function ExecProduction41(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production2.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production2.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
     Private Function ExecProduction42(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production3.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production3.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
     Private Function ExecProduction43(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production4.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production4.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
     Private Function ExecProduction44(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production5.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production5.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
     Private Function ExecProduction45(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production6.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UnaryExpression.__Production6.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
@@ -411,24 +411,24 @@ Partial Public Class CCSharp30Parser
     Private Function ExecProduction62(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' The operator token at Peek(1) is not passed. Production 63 has the same layout, and the
         ' two differ only by the action class they call.
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.PreIncrementExpression.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.PreIncrementExpression.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
     Private Function ExecProduction63(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.PreDecrementExpression.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.PreDecrementExpression.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
     Private Function ExecProduction64(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' Four symbols: the target type at Peek(2) and the operand at Peek(0). Peek(3) and Peek(1)
         ' are covered only by the source range.
-        Dim result As Object = SetSourceInfo(4, stack, Microsoft.Languages.CSharpModule.CastExpression.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression), DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IExpression)))
+        Dim result As Object = SetSourceInfo(4, stack, Microsoft.Languages.CSharpModule.CastExpression.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Modeling.Languages.IScopeExpression), DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IExpression)))
         Return result
     End Function
 
     Private Function ExecProduction65(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharp30Module.Type.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharp30Module.Type.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IScopeExpression)))
         Return result
     End Function
 
@@ -475,18 +475,18 @@ Partial Public Class CCSharp30Parser
     Private Function ExecProduction74(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' Peek(1) is the element type and Peek(0) is a list of string lists. Production 75 has
         ' exactly the same argument shape, so the two differ only in which ArrayType action runs.
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.ArrayType.__Production0.__Action(DirectCast(stack.Peek(1), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression), DirectCast(stack.Peek(0), System.Collections.Generic.List(Of System.Collections.Generic.List(Of System.String)))))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.ArrayType.__Production0.__Action(DirectCast(stack.Peek(1), Microsoft.Modeling.Languages.IScopeExpression), DirectCast(stack.Peek(0), System.Collections.Generic.List(Of System.Collections.Generic.List(Of System.String)))))
         Return result
     End Function
 
     Private Function ExecProduction75(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.ArrayType.__Production1.__Action(DirectCast(stack.Peek(1), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression), DirectCast(stack.Peek(0), System.Collections.Generic.List(Of System.Collections.Generic.List(Of System.String)))))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.ArrayType.__Production1.__Action(DirectCast(stack.Peek(1), Microsoft.Modeling.Languages.IScopeExpression), DirectCast(stack.Peek(0), System.Collections.Generic.List(Of System.Collections.Generic.List(Of System.String)))))
         Return result
     End Function
 
     Private Function ExecProduction76(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' Two symbols with the pointed-to type at Peek(1).
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UPointerType.__Production0.__Action(DirectCast(stack.Peek(1), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression)))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.UPointerType.__Production0.__Action(DirectCast(stack.Peek(1), Microsoft.Modeling.Languages.IScopeExpression)))
         Return result
     End Function
 
@@ -500,31 +500,31 @@ Partial Public Class CCSharp30Parser
     Private Function ExecProduction78(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' Two symbols with the underlying type at Peek(1). The symbol at Peek(0) is covered only
         ' by the source range.
-        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.NullableType.__Production0.__Action(DirectCast(stack.Peek(1), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression)))
+        Dim result As Object = SetSourceInfo(2, stack, Microsoft.Languages.CSharpModule.NullableType.__Production0.__Action(DirectCast(stack.Peek(1), Microsoft.Modeling.Languages.IScopeExpression)))
         Return result
     End Function
 
     Private Function ExecProduction79(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' Three symbols: the type at Peek(2) and the AccessModifier at Peek(0). Productions 92 and
         ' 93 pass the same two values to different actions.
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.AccessModifiedType.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression), DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Types.AccessModifier)))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.AccessModifiedType.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Modeling.Languages.IScopeExpression), DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.Types.AccessModifier)))
         Return result
     End Function
 
     Private Function ExecProduction80(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.ReferenceType.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.ReferenceType.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IScopeExpression)))
         Return result
     End Function
 
     Private Function ExecProduction81(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.ReferenceType.__Production1.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.ReferenceType.__Production1.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IScopeExpression)))
         Return result
     End Function
 
     Private Function ExecProduction82(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' Unlike productions 80 and 81, this one expects an ArrayTypeExpression at Peek(0), not an
         ' IScopeExpression.
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.ReferenceType.__Production2.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Types.ArrayTypeExpression)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.ReferenceType.__Production2.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.Types.ArrayTypeExpression)))
         Return result
     End Function
 
@@ -579,12 +579,12 @@ Partial Public Class CCSharp30Parser
     End Function
 
     Private Function ExecProduction92(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.AccessModifiedNonArrayType.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression), DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Types.AccessModifier)))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.AccessModifiedNonArrayType.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Modeling.Languages.IScopeExpression), DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.Types.AccessModifier)))
         Return result
     End Function
 
     Private Function ExecProduction93(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.AccessModifiedNonArrayType.__Production1.__Action(DirectCast(stack.Peek(2), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression), DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Types.AccessModifier)))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.AccessModifiedNonArrayType.__Production1.__Action(DirectCast(stack.Peek(2), Microsoft.Modeling.Languages.IScopeExpression), DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.Types.AccessModifier)))
         Return result
     End Function
 
@@ -693,24 +693,24 @@ Partial Public Class CCSharp30Parser
         ' Four symbols: the name at Peek(3) and the type-argument list at Peek(1). Peek(2) and
         ' Peek(0) are not passed. Production 115 has the same layout, except that Peek(3) must be
         ' a MemberAccess instead of a SimpleName.
-        Dim result As Object = SetSourceInfo(4, stack, Microsoft.Languages.CSharpModule.GenericMethodExpression.__Production0.__Action(DirectCast(stack.Peek(3), Microsoft.Languages.CSharpModule.Expressions.SimpleName), DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Expressions.IScopeExpression))))
+        Dim result As Object = SetSourceInfo(4, stack, Microsoft.Languages.CSharpModule.GenericMethodExpression.__Production0.__Action(DirectCast(stack.Peek(3), Microsoft.Modeling.Languages.Expressions.SimpleName), DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.IScopeExpression))))
         Return result
     End Function
 
     Private Function ExecProduction115(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(4, stack, Microsoft.Languages.CSharpModule.GenericMethodExpression.__Production1.__Action(DirectCast(stack.Peek(3), Microsoft.Languages.CSharpModule.Expressions.MemberAccess), DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Expressions.IScopeExpression))))
+        Dim result As Object = SetSourceInfo(4, stack, Microsoft.Languages.CSharpModule.GenericMethodExpression.__Production1.__Action(DirectCast(stack.Peek(3), Microsoft.Modeling.Languages.Expressions.MemberAccess), DirectCast(stack.Peek(1), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.IScopeExpression))))
         Return result
     End Function
 
     Private Function ExecProduction116(ByVal productionId As Integer, ByVal stack As IStackState) As Object
         ' The identifier is passed as a ParseTokenReference from Peek(0), and the node spans that
         ' single token.
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.SimpleName.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.Compiler.Parser.ParseTokenReference)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.SimpleName.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.ParseTokenReference)))
         Return result
     End Function
 
     Private Function ExecProduction117(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.TypeArguments.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression)))
+        Dim result As Object = SetSourceInfo(1, stack, Microsoft.Languages.CSharpModule.TypeArguments.__Production0.__Action(DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IScopeExpression)))
         Return result
     End Function
 
@@ -718,7 +718,7 @@ Partial Public Class CCSharp30Parser
         ' This follows the list-extension layout also used by productions 20, 27 and 29. Peek(2)
         ' is the list built so far and Peek(0) is the new item; the separator at Peek(1) is not
         ' passed. The single-item forms (117, 19, 26, 28) take only Peek(0) and start the list.
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.TypeArguments.__Production1.__Action(DirectCast(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Languages.CSharpModule.Expressions.IScopeExpression)), DirectCast(stack.Peek(0), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression)))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.TypeArguments.__Production1.__Action(DirectCast(stack.Peek(2), System.Collections.Generic.List(Of Microsoft.Modeling.Languages.IScopeExpression)), DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.IScopeExpression)))
         Return result
     End Function
 
@@ -726,17 +726,17 @@ Partial Public Class CCSharp30Parser
         ' Three symbols, with the middle one at Peek(1) not passed. Production 119 casts the left
         ' side to IExpression, while 120 and 121 cast it to IScopeExpression. Keep each id with
         ' its cast when reordering.
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.MemberAccess.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Languages.CSharpModule.Expressions.IExpression), DirectCast(stack.Peek(0), Microsoft.Languages.Compiler.Parser.ParseTokenReference)))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.MemberAccess.__Production0.__Action(DirectCast(stack.Peek(2), Microsoft.Modeling.Languages.IExpression), DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.ParseTokenReference)))
         Return result
     End Function
 
     Private Function ExecProduction120(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.MemberAccess.__Production1.__Action(DirectCast(stack.Peek(2), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression), DirectCast(stack.Peek(0), Microsoft.Languages.Compiler.Parser.ParseTokenReference)))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.MemberAccess.__Production1.__Action(DirectCast(stack.Peek(2), Microsoft.Modeling.Languages.IScopeExpression), DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.ParseTokenReference)))
         Return result
     End Function
 
     Private Function ExecProduction121(ByVal productionId As Integer, ByVal stack As IStackState) As Object
-        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.MemberAccess.__Production2.__Action(DirectCast(stack.Peek(2), Microsoft.Languages.CSharpModule.Expressions.IScopeExpression), DirectCast(stack.Peek(0), Microsoft.Languages.Compiler.Parser.ParseTokenReference)))
+        Dim result As Object = SetSourceInfo(3, stack, Microsoft.Languages.CSharpModule.MemberAccess.__Production2.__Action(DirectCast(stack.Peek(2), Microsoft.Modeling.Languages.IScopeExpression), DirectCast(stack.Peek(0), Microsoft.Modeling.Languages.ParseTokenReference)))
         Return result
     End Function
 

@@ -16,14 +16,14 @@ Namespace Modeling.Languages
     ''' TypeInitializationException on first use of the class, and the type stays unusable for the
     ''' rest of the application domain.
     ''' </summary>
-    Private Shared ReadOnly __parserFactory As Func(Of IEnumerable(Of Token), Int32, Rule, Int32(), Int32(), ParserBase) = LoadParser(GetType(CCSharp30Parser), Nothing)
+    Private Shared ReadOnly __parserFactory As ParserFactory = LoadParser(GetType(CCSharp30Parser), Nothing)
     
     ''' <summary>
     ''' A single lexer instance is held in a Shared field, so every CCSharp30Parser in the
     ''' application domain uses the same object. It is loaded after the parser factory only because
     ''' it is declared second; swapping the two declarations swaps the load order.
     ''' </summary>
-    Private Shared ReadOnly __lexer As CCSharp30Lexer = LoadLexer(GetType(CCSharp30Parser))
+    Private Shared ReadOnly __lexer As ILexer = LoadLexer(GetType(CCSharp30Parser))
     
     ''' <summary>
     ''' This explicit shared constructor fills the table once, on first access to the type, after
