@@ -1,6 +1,12 @@
+Imports System.Collections.Generic
 Imports System.IO
 Imports Microsoft.Languages.CSharp
 Imports Microsoft.Modeling.Languages
+Imports Microsoft.Modeling.Languages.Expressions
+Imports Microsoft.Modeling.Languages.Namespaces
+Imports Microsoft.Modeling.Languages.Statements
+Imports Microsoft.Modeling.Languages.TypeMembers
+Imports Microsoft.Modeling.Languages.Types
 Imports Microsoft.Modeling.Preprocessor
 Imports Xunit
 
@@ -27,5 +33,88 @@ Public Class ParserTests
         Assert.Equal(" Foo Bar", r.Text)
         Assert.Equal(3, r.StartColumn)
         Assert.Equal(0, reporter.ErrorCount)
+    End Sub
+
+    Private Shared Function ParseCSharp(ByVal source As String, ByVal reporter As ErrorReporter) As CompilationUnit
+        Dim parser As LexerParser = New CCSharp20Parser()
+        Return parser.Parse(Of CompilationUnit)("t.cs", New StringReader(source), reporter)
+    End Function
+
+    Private Shared Function Body(ByVal unit As CompilationUnit, ByVal typeIndex As Integer) As List(Of IStatement)
+        Dim c As ClassDeclaration = DirectCast(unit.Declarations(typeIndex), ClassDeclaration)
+        Return DirectCast(c.Members(0), MethodDeclaration).Body.Statements
+    End Function
+
+    Private Shared Function Value(ByVal statement As IStatement) As IExpression
+        Return DirectCast(DirectCast(statement, ExpressionStatement).Expression, Assignment).Value
+    End Function
+
+    ''' <summary>
+    ''' The C# parser (its numbering checked when it is made) builds the tree the C# rules give:
+    ''' a shift from "&gt; &gt;", * binding tighter than +, generic calls, a cast, "(a) - b" as a
+    ''' subtraction, the else of the inner if; positions are 1-based.
+    ''' </summary>
+    <Fact>
+    Public Sub CSharpParsesIntoTheExpectedTree()
+        Dim reporter As New ErrorReporter(New StringWriter())
+        Dim unit As CompilationUnit = ParseCSharp(
+            "class A {" & vbLf & " void M() {" & vbLf & "  x = a >> b;" & vbLf & "  y = a + b * c;" & vbLf &
+            "  F<int>(a < b, c > d);" & vbLf & "  z = (T)w;" & vbLf & "  z = (a) - b;" & vbLf & "  F(a < b, c > (d));" & vbLf & "  if (a) if (b) x = 1; else x = 2;" & vbLf & " }" & vbLf & "}", reporter)
+        Assert.Equal(0, reporter.ErrorCount)
+        Dim statements As List(Of IStatement) = Body(unit, 0)
+        Assert.Equal(PrimitiveOperator.RightShift, DirectCast(Value(statements(0)), BinaryExpression).Operator)
+        Assert.Equal(3, DirectCast(statements(0), Ast).StartLine)
+        Assert.Equal(3, DirectCast(statements(0), Ast).StartColumn)
+        Dim sum As BinaryExpression = DirectCast(Value(statements(1)), BinaryExpression)
+        Assert.Equal(PrimitiveOperator.Plus, sum.Operator)
+        Assert.Equal(PrimitiveOperator.Multiply, DirectCast(sum.Right, BinaryExpression).Operator)
+        Dim [call] As InvocationExpression = DirectCast(DirectCast(statements(2), ExpressionStatement).Expression, InvocationExpression)
+        Assert.IsType(Of GenericMethodExpression)([call].Target)
+        Assert.Equal(PrimitiveOperator.LessThan, DirectCast([call].Arguments(0), BinaryExpression).Operator)
+        Assert.IsType(Of CastExpression)(Value(statements(3)))
+        Assert.Equal(PrimitiveOperator.Minus, DirectCast(Value(statements(4)), BinaryExpression).Operator)
+        [call] = DirectCast(DirectCast(statements(5), ExpressionStatement).Expression, InvocationExpression)
+        Assert.IsType(Of GenericMethodExpression)(DirectCast([call].Arguments(0), InvocationExpression).Target)
+        Dim outer As IfStatement = DirectCast(statements(6), IfStatement)
+        Assert.Null(outer.ElseStatement)
+        Assert.NotNull(DirectCast(outer.ThenStatement, IfStatement).ElseStatement)
+    End Sub
+
+    ''' <summary>A bad statement is reported with its position; the statements and class after it are kept.</summary>
+    <Fact>
+    Public Sub SyntaxErrorIsReportedAndParsingGoesOn()
+        Dim output As New StringWriter()
+        Dim reporter As New ErrorReporter(output)
+        Dim unit As CompilationUnit = ParseCSharp(
+            "class A {" & vbLf & " void M() {" & vbLf & "  a = 1;" & vbLf & "  a = = 2;" & vbLf & "  a = 3;" & vbLf & " }" & vbLf & "}" & vbLf & "class B { }", reporter)
+        Assert.Equal(1, reporter.ErrorCount)
+        Assert.StartsWith("t.cs(4,7): error: ", output.ToString())
+        Dim statements As List(Of IStatement) = Body(unit, 0)
+        Assert.Equal(3, statements.Count)
+        Assert.True(DirectCast(statements(1), Ast).IsError)
+        Assert.Equal("B", CStr(DirectCast(unit.Declarations(1), ClassDeclaration).Name))
+    End Sub
+
+    ''' <summary>
+    ''' Alone, the lexer reads keywords where a longer name does not match and no "&gt;&gt;" token;
+    ''' driven by the parser, a keyword is a name where only a name fits, and "&gt;&gt;=" is read
+    ''' as "&gt; &gt;=" nowhere.
+    ''' </summary>
+    <Fact>
+    Public Sub LexerTakesKeywordsAndAngles()
+        Dim parser As LexerParser = New CCSharp20Parser()
+        Dim file As String = Path.GetTempFileName()
+        System.IO.File.WriteAllText(file, "List<List<int>> intx;")
+        Dim output As New StringWriter()
+        TokenReader.PrintTokens(output, DirectCast(parser.Lexer, Lexer), file, New ErrorReporter(New StringWriter()), False)
+        System.IO.File.Delete(file)
+        Dim lines As String() = output.ToString().Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
+        Assert.Equal(New String() {"(1,1) Identifier List", "(1,5) OAngle <", "(1,6) Identifier List", "(1,10) OAngle <", "(1,11) IntKeyword int", "(1,14) CAngle >", "(1,15) CAngle >", "(1,17) Identifier intx", "(1,21) Semicolon ;"}, lines)
+        Dim reporter As New ErrorReporter(New StringWriter())
+        Dim unit As CompilationUnit = ParseCSharp("class A { void M() { x >>= 2; int get = 1; Type type; } }", reporter)
+        Assert.Equal(0, reporter.ErrorCount)
+        Dim statements As List(Of IStatement) = Body(unit, 0)
+        Assert.Equal(PrimitiveOperator.RightShift, DirectCast(DirectCast(statements(0), ExpressionStatement).Expression, Assignment).Operator)
+        Assert.Equal(3, statements.Count)
     End Sub
 End Class

@@ -237,44 +237,55 @@ Public Class Lexer
     ''' <summary>
     ''' Reads the next token at the cursor and moves past it. acceptable (by tag) limits the tokens
     ''' taken, Nothing allows all; interleave tokens are skipped when allowed, or returned when
-    ''' keepInterleave is set. At the end of the text the end-of-file token (tag TokenCount) comes back.
-    ''' A character no token matches is reported and skipped.
+    ''' keepInterleave is set. Among the acceptable matches, longest first and keywords before other
+    ''' tokens of the same length, the first that viable (when given) approves is taken, or else the
+    ''' first. At the end of the text the end-of-file token (tag TokenCount) comes back. A character
+    ''' no token matches is reported and skipped.
     ''' </summary>
-    Friend Function NextToken(ByVal cursor As SourceCursor, ByVal acceptable As Boolean(), ByVal allowInterleave As Boolean, ByVal keepInterleave As Boolean, ByVal reporter As ErrorReporter) As ParseTokenReference
+    Friend Function NextToken(ByVal cursor As SourceCursor, ByVal acceptable As Boolean(), ByVal allowInterleave As Boolean, ByVal keepInterleave As Boolean, ByVal viable As Predicate(Of Integer), ByVal reporter As ErrorReporter) As ParseTokenReference
+        Dim ends As New List(Of Integer), states As New List(Of DfaState)
         Do
             If cursor.Offset >= cursor.Text.Length Then
                 Return New ParseTokenReference(_grammar.TokenCount, "", cursor.FileName, cursor.Line, cursor.Column, cursor.Line, cursor.Column)
             End If
+            ends.Clear()
+            states.Clear()
             Dim d As DfaState = _start
             Dim i As Integer = cursor.Offset
-            Dim bestLength As Integer = 0, bestTag As Integer = -1
-            Dim anyLength As Integer = 0, anyTag As Integer = -1
             While i < cursor.Text.Length
                 d = Move(d, cursor.Text(i))
                 If d Is _dead Then Exit While
                 i += 1
                 If d.Tags.Length = 0 Then Continue While
-                anyLength = i - cursor.Offset
-                anyTag = d.Tags(0)
-                For Each tag As Integer In d.Tags
-                    If If(tag < _grammar.InterleaveCount, allowInterleave OrElse acceptable Is Nothing, acceptable Is Nothing OrElse acceptable(tag)) Then
-                        bestLength = i - cursor.Offset
-                        bestTag = tag
-                        Exit For
-                    End If
-                Next
+                ends.Add(i - cursor.Offset)
+                states.Add(d)
             End While
-            If bestTag < 0 Then
-                bestTag = anyTag
-                bestLength = anyLength
-            End If
-            If bestTag < 0 Then
+            If ends.Count = 0 Then
                 If reporter IsNot Nothing Then
                     reporter.ReportError(cursor.FileName, cursor.Line, cursor.Column, "unexpected character '" & cursor.Text(cursor.Offset) & "'")
                 End If
                 cursor.Advance(1)
                 Continue Do
             End If
+            ' The acceptable matches in order; with none, the longest match of any token (the
+            ' parser reports it).
+            Dim candidates As New List(Of Integer())
+            For k As Integer = ends.Count - 1 To 0 Step -1
+                For Each tag As Integer In states(k).Tags
+                    If If(tag < _grammar.InterleaveCount, allowInterleave OrElse acceptable Is Nothing, acceptable Is Nothing OrElse acceptable(tag)) Then candidates.Add(New Integer() {ends(k), tag})
+                Next
+            Next
+            If candidates.Count = 0 Then candidates.Add(New Integer() {ends(ends.Count - 1), states(states.Count - 1).Tags(0)})
+            Dim best As Integer() = candidates(0)
+            If viable IsNot Nothing AndAlso candidates.Count > 1 Then
+                For Each c As Integer() In candidates
+                    If c(1) < _grammar.InterleaveCount OrElse viable(c(1)) Then
+                        best = c
+                        Exit For
+                    End If
+                Next
+            End If
+            Dim bestLength As Integer = best(0), bestTag As Integer = best(1)
             Dim line As Integer = cursor.Line, column As Integer = cursor.Column
             Dim text As String = cursor.Text.Substring(cursor.Offset, bestLength)
             cursor.Advance(bestLength)
@@ -311,7 +322,7 @@ Public Class TokenReader
         End Try
         Dim cursor As New SourceCursor(fileName, text)
         Do
-            Dim token As ParseTokenReference = lexer.NextToken(cursor, Nothing, True, showInterleave, reporter)
+            Dim token As ParseTokenReference = lexer.NextToken(cursor, Nothing, True, showInterleave, Nothing, reporter)
             If token.Tag >= lexer.Grammar.TokenCount Then Exit Do
             Dim shown As String = token.GetTextString().Replace(vbCr, "\r").Replace(vbLf, "\n").Replace(vbTab, "\t")
             writer.WriteLine("(" & token.StartLine & "," & token.StartColumn & ") " & lexer.TokenName(token.Tag) & " " & shown)

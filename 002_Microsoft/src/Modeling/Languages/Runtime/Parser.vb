@@ -141,6 +141,7 @@ Friend NotInheritable Class ParseRun
     Private _shiftsSinceError As Integer = 3
     Private _lastRecovery As Integer = -1
     Private _root As StackNode
+    Private _viable As Predicate(Of Integer)
 
     Public Sub New(ByVal tables As ParseTables, ByVal lexer As Lexer, ByVal owner As ParserBase, ByVal fileName As String, ByVal text As String, ByVal reporter As ErrorReporter, ByVal verbose As Boolean)
         _tables = tables
@@ -153,6 +154,7 @@ Friend NotInheritable Class ParseRun
         _cursor = New SourceCursor(fileName, text)
         _eof = _grammar.TokenCount
         _acceptable = New Boolean(_grammar.TokenCount - 1) {}
+        _viable = AddressOf CanShift
     End Sub
 
     Public Function Parse() As Object
@@ -192,9 +194,58 @@ Friend NotInheritable Class ParseRun
             Next
             If _tables.AllowsInterleave(n.State) Then interleave = True
         Next
-        _lookahead = _lexer.NextToken(_cursor, _acceptable, interleave, False, _reporter)
+        _lookahead = _lexer.NextToken(_cursor, _acceptable, interleave, False, _viable, _reporter)
         Tokens.Add(_lookahead)
     End Sub
+
+    ''' <summary>
+    ''' Whether a stack of the current level could shift the token tag after the reductions tag
+    ''' allows: a trial on copies of the states, for the lexer to choose among matches.
+    ''' </summary>
+    Private Function CanShift(ByVal tag As Integer) As Boolean
+        For Each v As StackNode In _nodes
+            If Viable(New List(Of Integer)(), v, tag, 0) Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>Whether the stack made of states on top of below can shift tag.</summary>
+    Private Function Viable(ByVal states As List(Of Integer), ByVal below As StackNode, ByVal tag As Integer, ByVal depth As Integer) As Boolean
+        Dim top As Integer = If(states.Count = 0, below.State, states(states.Count - 1))
+        If _tables.Shift(top)(tag) >= 0 Then Return True
+        Dim reductions As Reduction() = _tables.Reduce(top)(tag)
+        If reductions Is Nothing OrElse depth > 100 Then Return False
+        For Each r As Reduction In reductions
+            Dim lhs As Integer = r.Production.Lhs.Id - _grammar.FirstNonterminal
+            If r.Length <= states.Count Then
+                Dim rest As List(Of Integer) = states.GetRange(0, states.Count - r.Length)
+                Dim target As Integer = _tables.Goto(If(rest.Count = 0, below.State, rest(rest.Count - 1)))(lhs)
+                If target < 0 Then Continue For
+                rest.Add(target)
+                If Viable(rest, below, tag, depth + 1) Then Return True
+            Else
+                Dim nodes As New List(Of StackNode)
+                nodes.Add(below)
+                For k As Integer = 1 To r.Length - states.Count
+                    Dim nextNodes As New List(Of StackNode)
+                    For Each n As StackNode In nodes
+                        For Each l As StackLink In n.Links
+                            If Not nextNodes.Contains(l.Target) Then nextNodes.Add(l.Target)
+                        Next
+                    Next
+                    nodes = nextNodes
+                Next
+                For Each u As StackNode In nodes
+                    Dim target As Integer = _tables.Goto(u.State)(lhs)
+                    If target < 0 Then Continue For
+                    Dim one As New List(Of Integer)
+                    one.Add(target)
+                    If Viable(one, u, tag, depth + 1) Then Return True
+                Next
+            End If
+        Next
+        Return False
+    End Function
 
     Private Sub QueueReductions(ByVal node As StackNode, ByVal link As StackLink, ByVal empty As Boolean, ByVal nonEmpty As Boolean)
         Dim reductions As Reduction() = _tables.Reduce(node.State)(_lookahead.Tag)
