@@ -96,9 +96,9 @@ Public Class ParserTests
     End Sub
 
     ''' <summary>
-    ''' Alone, the lexer reads keywords where a longer name does not match and no "&gt;&gt;" token;
-    ''' driven by the parser, a keyword is a name where only a name fits, and "&gt;&gt;=" is read
-    ''' as "&gt; &gt;=" nowhere.
+    ''' Alone, the lexer takes the longest match (intx is a name) and has no "&gt;&gt;" token;
+    ''' driven by the parser, a keyword is a name where only a name fits (int get, Type type) and
+    ''' "x &gt;&gt;= 2" is read as "&gt; &gt; =", not "&gt; &gt;=".
     ''' </summary>
     <Fact>
     Public Sub LexerTakesKeywordsAndAngles()
