@@ -603,6 +603,7 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>A simple name looked up as a type or namespace through the scopes: nested types, namespaces, aliases and usings.</summary>
     Private Function LookupTypeOrNamespace(ByVal name As String, ByVal arity As Integer, ByVal scope As Scope, ByVal at As IAst) As Object
+        If scope Is Nothing Then Return LookupIn(_namespaces(""), name, arity)
         While scope IsNot Nothing
             If scope.Type IsNot Nothing Then
                 Dim n As Type = LookupNestedType(scope.Type, name, arity)

@@ -255,7 +255,14 @@ Partial Public Class LanguageCompiler
                 ReportError(If(m.Declaration, CType(t.Declarations(0), IAst)), "'" & m.Signature() & "': return type must be '" & MemberSymbol.TypeName(found.ReturnType) & "' to match overridden member '" & found.Signature() & "'")
             End If
         Next
-        For Each i As Type In t.GetInterfaces()
+        Dim interfaces As New List(Of Type)
+        For Each i As Type In t.Interfaces
+            If Not interfaces.Contains(i) Then interfaces.Add(i)
+            For Each j As Type In i.GetInterfaces()
+                If Not interfaces.Contains(j) Then interfaces.Add(j)
+            Next
+        Next
+        For Each i As Type In interfaces
             If t.Kind = TypeKind.Interface Then Exit For
             For Each im As MethodSymbol In MethodsOf(i)
                 Dim impl As MethodSymbol = Nothing

@@ -657,7 +657,7 @@ Public Class MethodSymbol
     End Function
 
     Public Overrides Function ToString() As String
-        Return If(_isConstructor, "", If(IsStatic, "static ", "") & TypeName(_returnType) & " ") & Signature()
+        Return If(IsStatic, "static ", "") & If(_isConstructor, "", TypeName(_returnType) & " ") & Signature()
     End Function
 End Class
 

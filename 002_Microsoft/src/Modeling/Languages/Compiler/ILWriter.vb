@@ -1,0 +1,125 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Reflection.Emit
+
+Namespace Modeling.Languages
+
+''' <summary>
+''' Where the code generator writes IL: an ILGenerator and, when given, a text listing of the same
+''' instructions. Every instruction of a body goes through here, so the IL decisions are made once.
+''' </summary>
+Public Class ILWriter
+    Private _il As ILGenerator
+    Private _text As TextWriter
+
+    Public Sub New(ByVal il As ILGenerator, ByVal text As TextWriter)
+        _il = il
+        _text = text
+    End Sub
+
+    Private Sub Write(ByVal op As OpCode, ByVal operand As String)
+        If _text IsNot Nothing Then _text.WriteLine("    " & op.Name & If(operand Is Nothing, "", " " & operand))
+    End Sub
+
+    Public Function DefineLabel() As Label
+        Return _il.DefineLabel()
+    End Function
+
+    Public Sub MarkLabel(ByVal l As Label)
+        _il.MarkLabel(l)
+        If _text IsNot Nothing Then _text.WriteLine("  L" & l.GetHashCode() & ":")
+    End Sub
+
+    Public Function DeclareLocal(ByVal t As Type) As LocalBuilder
+        Dim l As LocalBuilder = _il.DeclareLocal(t)
+        If _text IsNot Nothing Then _text.WriteLine("    .local " & l.LocalIndex & " " & t.ToString())
+        Return l
+    End Function
+
+    Public Sub Emit(ByVal op As OpCode)
+        _il.Emit(op)
+        Write(op, Nothing)
+    End Sub
+
+    Public Sub Emit(ByVal op As OpCode, ByVal operand As Integer)
+        _il.Emit(op, operand)
+        Write(op, operand.ToString())
+    End Sub
+
+    Public Sub Emit(ByVal op As OpCode, ByVal operand As Long)
+        _il.Emit(op, operand)
+        Write(op, operand.ToString())
+    End Sub
+
+    Public Sub Emit(ByVal op As OpCode, ByVal operand As Single)
+        _il.Emit(op, operand)
+        Write(op, operand.ToString("R", Globalization.CultureInfo.InvariantCulture))
+    End Sub
+
+    Public Sub Emit(ByVal op As OpCode, ByVal operand As Double)
+        _il.Emit(op, operand)
+        Write(op, operand.ToString("R", Globalization.CultureInfo.InvariantCulture))
+    End Sub
+
+    Public Sub Emit(ByVal op As OpCode, ByVal operand As String)
+        _il.Emit(op, operand)
+        Write(op, """" & operand & """")
+    End Sub
+
+    Public Sub Emit(ByVal op As OpCode, ByVal operand As Type)
+        _il.Emit(op, operand)
+        Write(op, operand.ToString())
+    End Sub
+
+    Public Sub Emit(ByVal op As OpCode, ByVal operand As MethodBase)
+        If TypeOf operand Is ConstructorInfo Then
+            _il.Emit(op, DirectCast(operand, ConstructorInfo))
+        Else
+            _il.Emit(op, DirectCast(operand, MethodInfo))
+        End If
+        Write(op, operand.DeclaringType.ToString() & "::" & operand.ToString())
+    End Sub
+
+    Public Sub Emit(ByVal op As OpCode, ByVal operand As FieldInfo)
+        _il.Emit(op, operand)
+        Write(op, operand.DeclaringType.ToString() & "::" & operand.Name)
+    End Sub
+
+    Public Sub Emit(ByVal op As OpCode, ByVal operand As Label)
+        _il.Emit(op, operand)
+        Write(op, "L" & operand.GetHashCode())
+    End Sub
+
+    Public Sub Emit(ByVal op As OpCode, ByVal operand As LocalBuilder)
+        _il.Emit(op, operand)
+        Write(op, operand.LocalIndex.ToString())
+    End Sub
+
+    ''' <summary>An argument instruction (ldarg, ldarga, starg) for argument <paramref name="index"/>.</summary>
+    Public Sub EmitArgument(ByVal op As OpCode, ByVal index As Integer)
+        _il.Emit(op, CShort(index))
+        Write(op, index.ToString())
+    End Sub
+
+    Public Sub BeginExceptionBlock()
+        _il.BeginExceptionBlock()
+        If _text IsNot Nothing Then _text.WriteLine("    .try {")
+    End Sub
+
+    Public Sub BeginCatchBlock(ByVal t As Type)
+        _il.BeginCatchBlock(t)
+        If _text IsNot Nothing Then _text.WriteLine("    } catch " & t.ToString() & " {")
+    End Sub
+
+    Public Sub BeginFinallyBlock()
+        _il.BeginFinallyBlock()
+        If _text IsNot Nothing Then _text.WriteLine("    } finally {")
+    End Sub
+
+    Public Sub EndExceptionBlock()
+        _il.EndExceptionBlock()
+        If _text IsNot Nothing Then _text.WriteLine("    }")
+    End Sub
+End Class
+
+End Namespace
