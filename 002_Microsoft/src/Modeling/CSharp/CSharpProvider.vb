@@ -305,8 +305,16 @@ Public Class CSharpProvider
         End If
         Dim isEquality As Boolean = op = PrimitiveOperator.Equals OrElse op = PrimitiveOperator.NotEquals
         Dim isRelational As Boolean = isEquality OrElse (op >= PrimitiveOperator.LessThan AndAlso op <= PrimitiveOperator.GreaterThanOrEquals)
-        ' numeric
-        Dim n As Type = PromoteNumeric(l, r)
+        ' numeric: the first of the predefined operand types both operands convert to
+        Dim n As Type = Nothing
+        If NumericCode(l) <> TypeCode.Empty AndAlso NumericCode(r) <> TypeCode.Empty Then
+            For Each t As Type In New Type() {GetType(Integer), GetType(UInteger), GetType(Long), GetType(ULong), GetType(Single), GetType(Double), GetType(Decimal)}
+                If Implicit(l, left, t) AndAlso Implicit(r, right, t) Then
+                    n = t
+                    Exit For
+                End If
+            Next
+        End If
         If n IsNot Nothing AndAlso op <> PrimitiveOperator.LogicNot Then
             If (op = PrimitiveOperator.BitAnd OrElse op = PrimitiveOperator.BitOr OrElse op = PrimitiveOperator.BitXor) AndAlso Not IsIntegral(n) Then Return Nothing
             leftType = n : rightType = n
