@@ -1,0 +1,64 @@
+Imports Xunit
+
+''' <summary>Type checking through qc: overload resolution and conversions, the errors, -symbols and -print.</summary>
+Public Class TypeCheckTests
+
+    <Fact>
+    Public Sub OverloadResolutionPicksTheBetterConversion()
+        Dim output As String = CompileAndRun(
+            "class P { static void F(int x) { System.Console.Write(""int ""); } static void F(long x) { System.Console.Write(""long ""); }" & vbLf &
+            "  static void F(object x) { System.Console.Write(""object ""); } static void G(uint x) { System.Console.Write(""uint ""); } static void G(int x) { System.Console.Write(""int ""); }" & vbLf &
+            "  static void H(params object[] xs) { System.Console.Write(""params"" + xs.Length + "" ""); } static void H(string s, int i) { System.Console.Write(""fixed ""); }" & vbLf &
+            "  static void R(ref int x) { x++; } static void R(int x) { }" & vbLf &
+            "  static void Main() { short s = 1; long l = 2; byte b = 3; F(s); F(l); F(null); F(""str""); F(2.5); G(b); H(); H(""a"", 1); H(""a"", 1L); H(null, 1, 2);" & vbLf &
+            "    int n = 1; R(ref n); R(n); System.Console.Write(n); System.Console.Write(System.Math.Max(b, s)); } }")
+        Assert.Equal("int long object object object int params0 fixed params2 params3 23exit 0", output)
+    End Sub
+
+    <Fact>
+    Public Sub EachErrorIsReportedAtItsPosition()
+        Dim file As String = Source(
+            "using System;" & vbLf &
+            "interface I { void M(); }" & vbLf &
+            "abstract class A { public abstract int F(); }" & vbLf &
+            "class C : A, I {" & vbLf &
+            "  int x; int x;" & vbLf &
+            "  int G() { if (x > 0) return 1; }" & vbLf &
+            "  void J(int a, long b) { } void J(long a, int b) { }" & vbLf &
+            "  void K() { Undefined u = null; int y = zz; string s = 5; J(1); J(1, 2); int? n = null; }" & vbLf &
+            "}")
+        Dim r = Run(file)
+        Assert.Equal(-1, r.Item1)
+        For Each expected As String In {"(5,14): error: The type 'C' already contains a definition for 'x'",
+                                        "(6,7): error: 'C.G()': not all code paths return a value",
+                                        "(8,14): error: The type or namespace name 'Undefined' could not be found",
+                                        "(8,42): error: The name 'zz' does not exist in the current context",
+                                        "(8,57): error: Cannot implicitly convert type 'int' to 'string'",
+                                        "(8,60): error: No overload for method 'J' matches the arguments (int)",
+                                        "(8,66): error: The call is ambiguous between the overloads of 'J' for the arguments (int, int)",
+                                        "(8,75): error: nullable types are not supported yet",
+                                        "(4,7): error: 'C' does not implement interface member 'I.M()'",
+                                        "(4,7): error: 'C' does not implement inherited abstract member 'A.F()'"}
+            Assert.Contains(file & expected, r.Item3)
+        Next
+        Assert.False(IO.File.Exists(IO.Path.ChangeExtension(file, ".exe")))
+    End Sub
+
+    <Fact>
+    Public Sub SymbolsListTheDeclarationsAndPrintShowsTypes()
+        Dim file As String = Source(
+            "namespace N { public delegate int D(int x); public enum E : byte { A, B = 4, C } interface I { string P { get; } }" & vbLf &
+            "  struct S { public int V; } public class K : I { const int Z = 2; public event D Ev; public K(int a) { } K() : this(1) { }" & vbLf &
+            "    public int F(int a) { return a; } public long F(long a, params int[] r) { return a + Z; } public string P { get { return """"; } } public int this[string s] { get { return 0; } set { } } } }")
+        Dim symbols As String = Run("-symbols", file).Item2
+        For Each expected As String In {"delegate N.D", "int N.D.Invoke(int)", "enum N.E : byte", "const N.E N.E.C = 5", "interface N.I", "string N.I.P { get; }",
+                                        "struct N.S", "int N.S.V", "class N.K : N.I", "const int N.K.Z = 2", "event N.D N.K.Ev", "N.K(int)",
+                                        "int N.K.F(int)", "long N.K.F(long, params int[])", "int N.K.this[string] { get; set; }"}
+            Assert.Contains(expected, symbols)
+        Next
+        Dim tree As String = Run("-print", file).Item2
+        Assert.Contains("ResultType: System.Int64", tree)
+        Assert.Contains("ConvertedType: System.Int64", tree)
+        Assert.Contains("Symbol: const int N.K.Z", tree)
+    End Sub
+End Class
