@@ -636,6 +636,21 @@ Partial Public Class LanguageCompiler
         Return CSharpProvider.ConvertConstant(DirectCast(e, Expression).ConstantValue, t, False, ok)
     End Function
 
+    ''' <summary>The arguments of an attribute in order: positional ones (no name), then "Name = value" ones.</summary>
+    Friend Shared Function AttributeArguments(ByVal ea As EAttribute) As List(Of KeyValuePair(Of String, IExpression))
+        Dim result As New List(Of KeyValuePair(Of String, IExpression))
+        If ea.Arguments Is Nothing Then Return result
+        For Each arg As AttributeArgument In ea.Arguments
+            Dim a As Assignment = TryCast(arg.Value, Assignment)
+            If arg.Name Is Nothing AndAlso a IsNot Nothing AndAlso a.Operator = PrimitiveOperator.None AndAlso TypeOf a.Target Is SimpleName Then
+                result.Add(New KeyValuePair(Of String, IExpression)(DirectCast(a.Target, SimpleName).Name, a.Value))
+            Else
+                result.Add(New KeyValuePair(Of String, IExpression)(arg.Name, arg.Value))
+            End If
+        Next
+        Return result
+    End Function
+
     ''' <summary>Binds the attributes of a declaration: the attribute class, its constructor and constant arguments.</summary>
     Private Sub CheckAttributes(ByVal sections As List(Of AttributeSection), ByVal scope As Scope)
         If sections Is Nothing Then Return
@@ -655,28 +670,26 @@ Partial Public Class LanguageCompiler
                 End If
                 Enter(_type, Nothing, scope, True)
                 Dim positional As New List(Of IExpression)
-                Dim named As New List(Of AttributeArgument)
-                If ea.Arguments IsNot Nothing Then
-                    For Each arg As AttributeArgument In ea.Arguments
-                        If arg.Name Is Nothing Then positional.Add(arg.Value) Else named.Add(arg)
-                    Next
-                End If
+                Dim named As New List(Of KeyValuePair(Of String, IExpression))
+                For Each arg As KeyValuePair(Of String, IExpression) In AttributeArguments(ea)
+                    If arg.Key Is Nothing Then positional.Add(arg.Value) Else named.Add(arg)
+                Next
                 Dim ctor As MethodSymbol = ResolveCall(LookupConstructors(t), Nothing, positional, ea, MemberSymbol.TypeName(t), Nothing)
                 If ctor Is Nothing Then Continue For
                 Dim members As New List(Of MemberSymbol)
-                For Each arg As AttributeArgument In named
+                For Each arg As KeyValuePair(Of String, IExpression) In named
                     Dim m As MemberSymbol = Nothing
-                    For Each c As MemberSymbol In LookupMembers(t, arg.Name)
+                    For Each c As MemberSymbol In LookupMembers(t, arg.Key)
                         If (TypeOf c Is FieldSymbol OrElse (TypeOf c Is PropertySymbol AndAlso DirectCast(c, PropertySymbol).Setter IsNot Nothing)) AndAlso Not c.IsStatic Then m = c
                     Next
                     If m Is Nothing Then
-                        ReportError(arg, "Invalid named attribute argument '" & arg.Name & "'")
+                        ReportError(arg.Value, "Invalid named attribute argument '" & arg.Key & "'")
                         Continue For
                     End If
                     members.Add(m)
                     If Check(arg.Value) Then Coerce(arg.Value, If(TypeOf m Is FieldSymbol, DirectCast(m, FieldSymbol).FieldType, DirectCast(m, PropertySymbol).PropertyType))
                 Next
-                For Each arg As IExpression In If(ea.Arguments Is Nothing, New List(Of IExpression), positional)
+                For Each arg As IExpression In positional
                     If Not DirectCast(arg, Expression).IsConstant AndAlso Not TypeOf arg Is TypeofExpression Then ReportError(arg, "An attribute argument must be a constant expression, typeof expression or array creation expression")
                 Next
                 _info(ea) = New Object() {ctor, members}

@@ -12,7 +12,6 @@ Partial Public Class LanguageCompiler
     Private _emitMethod As MethodSymbol
     Private _returnLabel As Label
     Private _returnLocal As LocalBuilder
-    Private _usesReturnLabel As Boolean
     Private _created As New List(Of SourceType)
 
     Private Sub EmitAll()
@@ -21,6 +20,11 @@ Partial Public Class LanguageCompiler
         Next
         For Each t As SourceType In _context.Types
             DefineMembers(t)
+        Next
+        For Each t As SourceType In _context.Types
+            For Each b As CustomAttributeBuilder In AttributeBuilders(t.Declarations(0).Attributes)
+                t.Builder.SetCustomAttribute(b)
+            Next
         Next
         For Each t As SourceType In _context.Types
             EmitBodies(t)
@@ -108,9 +112,6 @@ Partial Public Class LanguageCompiler
         For Each i As Type In t.Interfaces
             If TypeOf i Is SourceType Then DefineType(DirectCast(i, SourceType))
             t.Builder.AddInterfaceImplementation(ClrType(i))
-        Next
-        For Each b As CustomAttributeBuilder In AttributeBuilders(t.Declarations(0).Attributes)
-            t.Builder.SetCustomAttribute(b)
         Next
     End Sub
 
@@ -239,14 +240,13 @@ Partial Public Class LanguageCompiler
                 Dim props As New List(Of PropertyInfo), propValues As New List(Of Object)
                 Dim fields As New List(Of FieldInfo), fieldValues As New List(Of Object)
                 Dim k As Integer = 0
-                If ea.Arguments IsNot Nothing Then
-                    For Each arg As AttributeArgument In ea.Arguments
+                For Each arg As KeyValuePair(Of String, IExpression) In AttributeArguments(ea)
                         Dim x As Expression = DirectCast(arg.Value, Expression)
                         Dim v As Object = If(TypeOf x Is TypeofExpression, ClrType(DirectCast(x.Symbol, Type)), x.ConstantValue)
                         Dim target As Type = If(x.ConvertedType, x.ResultType)
                         If x.IsConstant Then v = CSharpProvider.ConvertConstant(v, target, False, True)
                         If x.IsConstant AndAlso target IsNot Nothing AndAlso target.IsEnum AndAlso Not TypeOf target Is SourceType Then v = [Enum].ToObject(target, v)
-                        If arg.Name Is Nothing Then
+                        If arg.Key Is Nothing Then
                             positional.Add(v)
                         Else
                             Dim m As MemberSymbol = members(k)
@@ -259,8 +259,7 @@ Partial Public Class LanguageCompiler
                                 propValues.Add(v)
                             End If
                         End If
-                    Next
-                End If
+                Next
                 result.Add(New CustomAttributeBuilder(DirectCast(ClrMethod(ctor), ConstructorInfo), positional.ToArray(), props.ToArray(), propValues.ToArray(), fields.ToArray(), fieldValues.ToArray()))
             Next
         Next
@@ -305,7 +304,6 @@ Partial Public Class LanguageCompiler
         _type = t
         _returnLabel = _il.DefineLabel()
         _returnLocal = If(m.ReturnType Is GetType(Void), Nothing, _il.DeclareLocal(ClrType(m.ReturnType)))
-        _usesReturnLabel = False
         _emitTryDepth = 0
         If m.IsConstructor Then
             Dim target As Object = Nothing
@@ -332,13 +330,10 @@ Partial Public Class LanguageCompiler
         ElseIf TypeOf m.Declaration Is VariableDeclarator OrElse TypeOf m.Declaration Is InterfaceEventDeclaration OrElse (m.Name.StartsWith("add_") OrElse m.Name.StartsWith("remove_")) AndAlso m.Declaration Is Nothing Then
             EmitEventAccessor(t, m)
         End If
-        If _usesReturnLabel Then
-            _il.MarkLabel(_returnLabel)
-            If _returnLocal IsNot Nothing Then _il.Emit(OpCodes.Ldloc, _returnLocal)
-            _il.Emit(OpCodes.Ret)
-        ElseIf m.ReturnType Is GetType(Void) Then
-            _il.Emit(OpCodes.Ret)
-        End If
+        ' The end: where returns from try blocks leave to, and a target for jumps past the last statement.
+        _il.MarkLabel(_returnLabel)
+        If _returnLocal IsNot Nothing Then _il.Emit(OpCodes.Ldloc, _returnLocal)
+        _il.Emit(OpCodes.Ret)
     End Sub
 
     ''' <summary>The add or remove method of a field-like event: combine or remove the handler on the field.</summary>

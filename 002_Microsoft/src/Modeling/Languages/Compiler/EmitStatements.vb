@@ -93,7 +93,6 @@ Partial Public Class LanguageCompiler
             If r.Expression IsNot Nothing Then EmitExpr(r.Expression)
             If _emitTryDepth > 0 Then
                 If r.Expression IsNot Nothing Then _il.Emit(OpCodes.Stloc, _returnLocal)
-                _usesReturnLabel = True
                 _il.Emit(OpCodes.Leave, _returnLabel)
             Else
                 _il.Emit(OpCodes.Ret)
