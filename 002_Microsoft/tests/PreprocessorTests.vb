@@ -47,6 +47,13 @@ Public Class PreprocessorTests
         Assert.Equal(New Integer() {taken}, active.ToArray())
     End Sub
 
+    ''' <summary>|| binds looser than &amp;&amp;, and &amp;&amp; looser than ==.</summary>
+    <Fact>
+    Public Sub OperatorsBindAsInCSharp()
+        Assert.Equal(New String() {"", "a", "", "", "", ""}, _
+            Run("#if true || false && false" & vbLf & "a" & vbLf & "#endif" & vbLf & "#if false && false == false" & vbLf & "b" & vbLf & "#endif"))
+    End Sub
+
     <Fact>
     Public Sub NestedIfInsideSkippedBlockStaysSkipped()
         Assert.Equal(New String() {"", "", "", "", "", "", "after"}, _

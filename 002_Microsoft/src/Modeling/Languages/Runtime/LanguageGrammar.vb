@@ -30,7 +30,7 @@ Friend NotInheritable Class GrammarSymbol
     Public TokenTypes As New List(Of Type)
     Public Modifiers As TokenModifiers
     Public NoInterleave As Boolean
-    ''' <summary>A rule whose shift/reduce conflicts all reduce (SyntaxModifiers.LeftAssociative).</summary>
+    ''' <summary>A rule whose productions associate left, a later one binding tighter (SyntaxModifiers.LeftAssociative).</summary>
     Public LeftAssociative As Boolean
     Public Registered As Boolean
     Public Element As GrammarSymbol

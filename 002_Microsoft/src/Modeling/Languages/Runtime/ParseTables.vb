@@ -315,7 +315,7 @@ Friend NotInheritable Class ParseTables
     ''' <summary>
     ''' Settles a shift/reduce conflict when both the reduced production and the shifted operator
     ''' term carry a precedence: the higher level wins; on a tie left associativity reduces and
-    ''' right associativity shifts.
+    ''' right associativity shifts. In a LeftAssociative rule a later production binds tighter.
     ''' </summary>
     Private Sub ResolvePrecedence(ByVal state As Integer)
         For t As Integer = 0 To _terminals - 1
@@ -334,28 +334,39 @@ Friend NotInheritable Class ParseTables
                 End If
             Next
             Dim keepShift As Boolean = True
-            If level < 0 Then
-                ' A left-associative rule reduces before it shifts.
-                For Each r As Reduction In reductions
-                    If r.Production.Lhs.LeftAssociative Then keepShift = False
-                Next
-                If Not keepShift Then Shift(state)(t) = -1
-                Continue For
-            End If
             Dim kept As New List(Of Reduction)
-            For Each r As Reduction In reductions
-                Dim p As GrammarProduction = r.Production
-                If Not p.HasPrecedence Then
-                    kept.Add(r)
-                ElseIf p.Precedence > level OrElse (p.Precedence = level AndAlso assoc = TermModifier.LeftAssociative) Then
-                    kept.Add(r)
-                    keepShift = False
-                ElseIf p.Precedence < level OrElse (p.Precedence = level AndAlso assoc = TermModifier.RightAssociative) Then
-                    ' the shift wins
-                Else
-                    kept.Add(r)
-                End If
-            Next
+            If level < 0 Then
+                ' A left-associative rule orders its productions by rising precedence: it reduces
+                ' unless the shifted operator's production comes later in the rule.
+                Dim shifted As Integer = -1
+                For Each item As Integer In _kernels(state)
+                    Dim p As GrammarProduction = _productions(_itemProduction(item))
+                    Dim dot As Integer = item - _itemBase(p.Id)
+                    If dot < p.Rhs.Length AndAlso p.Rhs(dot).Id = t AndAlso p.Lhs.LeftAssociative Then shifted = Math.Max(shifted, p.Lhs.Productions.IndexOf(p))
+                Next
+                For Each r As Reduction In reductions
+                    If Not r.Production.Lhs.LeftAssociative Then
+                        kept.Add(r)
+                    ElseIf r.Production.Lhs.Productions.IndexOf(r.Production) >= shifted Then
+                        kept.Add(r)
+                        keepShift = False
+                    End If
+                Next
+            Else
+                For Each r As Reduction In reductions
+                    Dim p As GrammarProduction = r.Production
+                    If Not p.HasPrecedence Then
+                        kept.Add(r)
+                    ElseIf p.Precedence > level OrElse (p.Precedence = level AndAlso assoc = TermModifier.LeftAssociative) Then
+                        kept.Add(r)
+                        keepShift = False
+                    ElseIf p.Precedence < level OrElse (p.Precedence = level AndAlso assoc = TermModifier.RightAssociative) Then
+                        ' the shift wins
+                    Else
+                        kept.Add(r)
+                    End If
+                Next
+            End If
             If Not keepShift Then Shift(state)(t) = -1
             Reduce(state)(t) = If(kept.Count = 0, Nothing, kept.ToArray())
         Next
