@@ -1,6 +1,7 @@
 Imports System.IO
 Imports Microsoft.Languages.CSharp
 Imports Microsoft.Modeling.Languages
+Imports Microsoft.Modeling.Languages.Namespaces
 Imports Microsoft.Modeling.Preprocessor
 Imports Xunit
 
@@ -64,6 +65,21 @@ Public Class PreprocessorTests
     Public Sub UndefTakesASymbolBack()
         Assert.Equal(New String() {"", "", "", "", "", "", "gone", ""}, _
             Run("#define A" & vbLf & "#undef A" & vbLf & "#if A" & vbLf & "kept" & vbLf & "#else" & vbLf & "#endif" & vbLf & "gone" & vbLf))
+    End Sub
+
+    ''' <summary>
+    ''' Through the C# parser: the bad code under a false #if is not reported, the syntax error
+    ''' after it is, at its line and column in the file.
+    ''' </summary>
+    <Fact>
+    Public Sub SyntaxErrorAfterASkippedBlockKeepsItsLine()
+        Dim messages As New StringWriter()
+        Dim reporter As New ErrorReporter(messages)
+        Dim source As String = "class A {" & vbLf & "#if NOTDEFINED" & vbLf & "  int = = ;" & vbLf & "#endif" & vbLf & "  int x = ;" & vbLf & "}"
+        Dim parser As LexerParser = New CCSharp20Parser()
+        parser.Parse(Of CompilationUnit)("t.cs", New Preprocessor("t.cs", New CSharpPreprocessorParser, New StringReader(source), Nothing, reporter), reporter)
+        Assert.Equal(1, reporter.ErrorCount)
+        Assert.StartsWith("t.cs(5,11): error: ", messages.ToString())
     End Sub
 
     <Fact>
