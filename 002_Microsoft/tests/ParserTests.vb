@@ -80,6 +80,95 @@ Public Class ParserTests
         Assert.NotNull(DirectCast(outer.ThenStatement, IfStatement).ElseStatement)
     End Sub
 
+    Private Shared Function Kinds(ByVal items As IEnumerable) As String
+        Dim names As New List(Of String)
+        For Each item As Object In items
+            names.Add(item.GetType().Name)
+        Next
+        Return String.Join(" ", names.ToArray())
+    End Function
+
+    ''' <summary>
+    ''' A C# 2.0 file with every kind of declaration, statement and literal parses into the tree
+    ''' its constructs give (through Parse(fileName), as the generated parser offers it).
+    ''' </summary>
+    <Fact>
+    Public Sub CSharp20FileParsesIntoTheRightTree()
+        Dim file As String = Path.GetTempFileName()
+        System.IO.File.WriteAllText(file, "using System; using IO = System.IO;
+[assembly: Title(""t"")]
+namespace N.M {
+  public delegate int D<T>(T x);
+  enum E : byte { A, B = 2 }
+  interface I<T> { int P { get; } void F(ref int a); event D<int> Ev; int this[int i] { get; } }
+  struct S { public int X; }
+  [Serializable] public sealed class C<T> : B, I<T> where T : B {
+    const int K = 1;
+    static readonly string s = null;
+    public event EventHandler Ev;
+    public C(int a) : base(a) { }
+    public int P { get { return 0; } set { } }
+    public int this[int i] { get { return i; } }
+    public static C<T> operator +(C<T> a, C<T> b) { return a; }
+    protected internal virtual void M<U>(ref int r, out int o, params object[] p) where U : T {
+      int x = 1; const int z = 2; ; x = a; L: x++; { }
+      if (x < y) x = 1; else x = 2;
+      switch (x) { case 1: break; default: goto case 1; }
+      while (x > 0) continue;
+      do x--; while (x > 0);
+      for (int i = 0; i < 10; i++) { }
+      foreach (int e in list) { }
+      goto L; break; continue; goto default; throw e;
+      try { } catch (Exception ex) { } catch { } finally { }
+      checked { } unchecked { } lock (this) { } using (IDisposable d = null) { }
+      yield return x; yield break; fixed (int* q = &x) { } return;
+    }
+    void X() {
+      x = a.b(); x = a ? b : c; D<int> d = delegate(int v) { return v; };
+      x = 12; x = 0x1F; x = 3L; x = 4u; x = 1.5; x = 2.5f; x = 3.5m; x = 1e3; x = 'c'; x = '\n'; x = ""s\t""; x = @""v\""; x = true; x = false; x = null;
+    }
+  }
+}")
+        Dim unit As CompilationUnit = New CCSharp20Parser().Parse(file)
+        System.IO.File.Delete(file)
+        Assert.Equal("IO", CStr(unit.Usings(1).AliasName.Value))
+        Assert.Equal(EAttributeTargets.Assembly, DirectCast(unit.Declarations(0), AttributeSection).Target)
+        Dim types As List(Of IDeclaration) = DirectCast(unit.Declarations(1), NamespaceDeclaration).Body.Declarations
+        Assert.Equal("DelegateDeclaration EnumDeclaration InterfaceDeclaration StructDeclaration ClassDeclaration", Kinds(types))
+        Assert.Equal("T", CStr(DirectCast(types(0), DelegateDeclaration).TypeParameters(0).Name))
+        Assert.Equal(CObj(2), DirectCast(DirectCast(types(1), EnumDeclaration).Members(1).Value, Literal).Value)
+        Assert.Equal("InterfacePropertyDeclaration InterfaceMethodDeclaration InterfaceEventDeclaration InterfaceIndexerDeclaration", Kinds(DirectCast(types(2), InterfaceDeclaration).Members))
+        Dim c As ClassDeclaration = DirectCast(types(4), ClassDeclaration)
+        Assert.Equal("C", CStr(c.Name))
+        Assert.Equal(New MemberModifierCode() {MemberModifierCode.Public, MemberModifierCode.Sealed}, c.Modifiers.ToArray())
+        Assert.Equal(1, c.Attributes.Count)
+        Assert.Equal(2, c.BaseTypes.Count)
+        Assert.Equal("T", CStr(c.Constraints(0).Name))
+        Assert.Equal("ConstantDeclaration FieldDeclaration EventDeclaration ConstructorDeclaration PropertyDeclaration IndexerDeclaration MethodDeclaration MethodDeclaration MethodDeclaration", Kinds(c.Members))
+        Assert.Equal("base", DirectCast(c.Members(3), ConstructorDeclaration).Declarator.Initializer.Kind)
+        Assert.Equal(PrimitiveOperator.Plus, DirectCast(c.Members(6), MethodDeclaration).Header.Operator)
+        Dim m As MethodDeclaration = DirectCast(c.Members(7), MethodDeclaration)
+        Assert.Equal(New MemberModifierCode() {MemberModifierCode.Protected, MemberModifierCode.Internal, MemberModifierCode.Virtual}, m.Header.Modifiers.ToArray())
+        Assert.Equal("U", CStr(m.Header.TypeParameters(0).Name))
+        Assert.Equal(VariableProperty.Ref, m.Header.Parameters.Parameters(0).Modifier)
+        Assert.Equal(VariableProperty.Out, m.Header.Parameters.Parameters(1).Modifier)
+        Assert.Equal("p", CStr(m.Header.Parameters.ParameterArray.Name))
+        ' The grammar's do statement takes no ";": an empty statement follows it.
+        Assert.Equal("LocalVariableDeclaration LocalConstantDeclaration EmptyStatement ExpressionStatement LabeledStatement Block " &
+            "IfStatement SwitchStatement WhileStatement DoStatement EmptyStatement ForStatement ForeachStatement " &
+            "GotoStatement BreakStatement ContinueStatement GotoCaseStatement ThrowStatement TryStatement " &
+            "OverflowControlStatement OverflowControlStatement LockStatement UsingStatement YieldReturnStatement YieldBreakStatement FixedStatement ReturnStatement", Kinds(m.Body.Statements))
+        Dim x As List(Of IStatement) = DirectCast(c.Members(8), MethodDeclaration).Body.Statements
+        Assert.IsType(Of MemberAccess)(DirectCast(Value(x(0)), InvocationExpression).Target)
+        Assert.IsType(Of ConditionalExpression)(Value(x(1)))
+        Assert.IsType(Of ClosureExpression)(DirectCast(x(2), LocalVariableDeclaration).Declarators(0).Initializer)
+        Dim values As New List(Of Object)
+        For i As Integer = 3 To x.Count - 1
+            values.Add(DirectCast(Value(x(i)), Literal).Value)
+        Next
+        Assert.Equal(New Object() {12, 31, 3L, 4UI, 1.5, 2.5F, 3.5D, 1000.0, "c"c, ChrW(10), "s" & vbTab, "v\", True, False, Nothing}, values.ToArray())
+    End Sub
+
     ''' <summary>A bad statement is reported with its position; the statements and class after it are kept.</summary>
     <Fact>
     Public Sub SyntaxErrorIsReportedAndParsingGoesOn()
