@@ -88,14 +88,8 @@ Public Class ParserTests
         Return String.Join(" ", names.ToArray())
     End Function
 
-    ''' <summary>
-    ''' A C# 2.0 file with every kind of declaration, statement and literal parses into the tree
-    ''' its constructs give (through Parse(fileName), as the generated parser offers it).
-    ''' </summary>
-    <Fact>
-    Public Sub CSharp20FileParsesIntoTheRightTree()
-        Dim file As String = Path.GetTempFileName()
-        System.IO.File.WriteAllText(file, "using System; using IO = System.IO;
+    ''' <summary>A C# 2.0 file with every kind of declaration, statement and literal.</summary>
+    Friend Const CSharp20Source As String = "using System; using IO = System.IO;
 [assembly: Title(""t"")]
 namespace N.M {
   public delegate int D<T>(T x);
@@ -128,7 +122,16 @@ namespace N.M {
       x = 12; x = 0x1F; x = 3L; x = 4u; x = 1.5; x = 2.5f; x = 3.5m; x = 1e3; x = 'c'; x = '\n'; x = ""s\t""; x = @""v\""; x = true; x = false; x = null;
     }
   }
-}")
+}"
+
+    ''' <summary>
+    ''' The C# 2.0 file parses into the tree its constructs give (through Parse(fileName), as the
+    ''' generated parser offers it).
+    ''' </summary>
+    <Fact>
+    Public Sub CSharp20FileParsesIntoTheRightTree()
+        Dim file As String = Path.GetTempFileName()
+        System.IO.File.WriteAllText(file, CSharp20Source)
         Dim unit As CompilationUnit = New CCSharp20Parser().Parse(file)
         System.IO.File.Delete(file)
         Assert.Equal("IO", CStr(unit.Usings(1).AliasName.Value))

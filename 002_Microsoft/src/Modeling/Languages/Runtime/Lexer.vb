@@ -238,11 +238,14 @@ Public Class Lexer
     ''' Reads the next token at the cursor and moves past it. acceptable (by tag) limits the tokens
     ''' taken, Nothing allows all; interleave tokens are skipped when allowed, or returned when
     ''' keepInterleave is set. Among the acceptable matches, longest first and keywords before other
-    ''' tokens of the same length, the first that viable (when given) approves is taken, or else the
-    ''' first. At the end of the text the end-of-file token (tag TokenCount) comes back. A character
-    ''' no token matches is reported and skipped.
+    ''' tokens of the same length, the first that viable (when given: whether the parser can shift a
+    ''' sequence of tags) approves is taken, or else the first. A keyword that a name of the same text
+    ''' could replace is kept only when the token after it can follow it and not the name (so "from"
+    ''' starts a query in "from x in" but is a name in "from;"). At the end of the text the
+    ''' end-of-file token (tag TokenCount) comes back. A character no token matches is reported and
+    ''' skipped.
     ''' </summary>
-    Friend Function NextToken(ByVal cursor As SourceCursor, ByVal acceptable As Boolean(), ByVal allowInterleave As Boolean, ByVal keepInterleave As Boolean, ByVal viable As Predicate(Of Integer), ByVal reporter As ErrorReporter) As ParseTokenReference
+    Friend Function NextToken(ByVal cursor As SourceCursor, ByVal acceptable As Boolean(), ByVal allowInterleave As Boolean, ByVal keepInterleave As Boolean, ByVal viable As Func(Of Integer(), Boolean), ByVal reporter As ErrorReporter) As ParseTokenReference
         Dim ends As New List(Of Integer), states As New List(Of DfaState)
         Do
             If cursor.Offset >= cursor.Text.Length Then
@@ -279,11 +282,19 @@ Public Class Lexer
             Dim best As Integer() = candidates(0)
             If viable IsNot Nothing AndAlso candidates.Count > 1 Then
                 For Each c As Integer() In candidates
-                    If c(1) < _grammar.InterleaveCount OrElse viable(c(1)) Then
+                    If c(1) < _grammar.InterleaveCount OrElse viable(New Integer() {c(1)}) Then
                         best = c
                         Exit For
                     End If
                 Next
+                If _grammar.Symbols(best(1)).Modifiers <> TokenModifiers.None Then
+                    For Each c As Integer() In candidates
+                        If c(0) <> best(0) OrElse c(1) < _grammar.InterleaveCount OrElse _grammar.Symbols(c(1)).Modifiers <> TokenModifiers.None OrElse Not viable(New Integer() {c(1)}) Then Continue For
+                        Dim following As List(Of Integer) = FollowingTags(cursor.Text, cursor.Offset + best(0))
+                        If Not following.Exists(Function(t As Integer) viable(New Integer() {best(1), t})) AndAlso following.Exists(Function(t As Integer) viable(New Integer() {c(1), t})) Then best = c
+                        Exit For
+                    Next
+                End If
             End If
             Dim bestLength As Integer = best(0), bestTag As Integer = best(1)
             Dim line As Integer = cursor.Line, column As Integer = cursor.Column
@@ -292,6 +303,31 @@ Public Class Lexer
             If bestTag < _grammar.InterleaveCount AndAlso Not keepInterleave Then Continue Do
             Return New ParseTokenReference(bestTag, text, cursor.FileName, line, column, cursor.Line, cursor.Column)
         Loop
+    End Function
+
+    ''' <summary>
+    ''' The tags of the token that starts at offset after any interleave tokens: those of every
+    ''' match there (the end-of-file tag at the end of the text).
+    ''' </summary>
+    Private Function FollowingTags(ByVal text As String, ByVal offset As Integer) As List(Of Integer)
+        Dim tags As New List(Of Integer)
+        While offset < text.Length
+            Dim d As DfaState = _start, i As Integer = offset, longest As DfaState = Nothing, length As Integer
+            tags.Clear()
+            While i < text.Length
+                d = Move(d, text(i))
+                If d Is _dead Then Exit While
+                i += 1
+                If d.Tags.Length = 0 Then Continue While
+                longest = d
+                length = i - offset
+                tags.AddRange(d.Tags)
+            End While
+            If longest Is Nothing OrElse longest.Tags(0) >= _grammar.InterleaveCount Then Return tags
+            offset += length
+        End While
+        tags.Add(_grammar.TokenCount)
+        Return tags
     End Function
 
     ''' <summary>The name of a token tag, as its class's Token attribute gives it.</summary>

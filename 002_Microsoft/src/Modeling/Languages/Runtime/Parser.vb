@@ -141,7 +141,7 @@ Friend NotInheritable Class ParseRun
     Private _shiftsSinceError As Integer = 3
     Private _lastRecovery As Integer = -1
     Private _root As StackNode
-    Private _viable As Predicate(Of Integer)
+    Private _viable As Func(Of Integer(), Boolean)
 
     Public Sub New(ByVal tables As ParseTables, ByVal lexer As Lexer, ByVal owner As ParserBase, ByVal fileName As String, ByVal text As String, ByVal reporter As ErrorReporter, ByVal verbose As Boolean)
         _tables = tables
@@ -199,20 +199,28 @@ Friend NotInheritable Class ParseRun
     End Sub
 
     ''' <summary>
-    ''' Whether a stack of the current level could shift the token tag after the reductions tag
-    ''' allows: a trial on copies of the states, for the lexer to choose among matches.
+    ''' Whether a stack of the current level could shift the tokens tags one after the other, with
+    ''' the reductions each allows: a trial on copies of the states, for the lexer to choose among
+    ''' matches.
     ''' </summary>
-    Private Function CanShift(ByVal tag As Integer) As Boolean
+    Private Function CanShift(ByVal tags As Integer()) As Boolean
         For Each v As StackNode In _nodes
-            If Viable(New List(Of Integer)(), v, tag, 0) Then Return True
+            If Viable(New List(Of Integer)(), v, tags, 0, 0) Then Return True
         Next
         Return False
     End Function
 
-    ''' <summary>Whether the stack made of states on top of below can shift tag.</summary>
-    Private Function Viable(ByVal states As List(Of Integer), ByVal below As StackNode, ByVal tag As Integer, ByVal depth As Integer) As Boolean
+    ''' <summary>Whether the stack made of states on top of below can shift tags from index on.</summary>
+    Private Function Viable(ByVal states As List(Of Integer), ByVal below As StackNode, ByVal tags As Integer(), ByVal index As Integer, ByVal depth As Integer) As Boolean
         Dim top As Integer = If(states.Count = 0, below.State, states(states.Count - 1))
-        If _tables.Shift(top)(tag) >= 0 Then Return True
+        Dim tag As Integer = tags(index)
+        Dim shifted As Integer = _tables.Shift(top)(tag)
+        If shifted >= 0 Then
+            If index = tags.Length - 1 Then Return True
+            Dim more As New List(Of Integer)(states)
+            more.Add(shifted)
+            If Viable(more, below, tags, index + 1, 0) Then Return True
+        End If
         Dim reductions As Reduction() = _tables.Reduce(top)(tag)
         If reductions Is Nothing OrElse depth > 100 Then Return False
         For Each r As Reduction In reductions
@@ -222,7 +230,7 @@ Friend NotInheritable Class ParseRun
                 Dim target As Integer = _tables.Goto(If(rest.Count = 0, below.State, rest(rest.Count - 1)))(lhs)
                 If target < 0 Then Continue For
                 rest.Add(target)
-                If Viable(rest, below, tag, depth + 1) Then Return True
+                If Viable(rest, below, tags, index, depth + 1) Then Return True
             Else
                 Dim nodes As New List(Of StackNode)
                 nodes.Add(below)
@@ -240,7 +248,7 @@ Friend NotInheritable Class ParseRun
                     If target < 0 Then Continue For
                     Dim one As New List(Of Integer)
                     one.Add(target)
-                    If Viable(one, u, tag, depth + 1) Then Return True
+                    If Viable(one, u, tags, index, depth + 1) Then Return True
                 Next
             End If
         Next
