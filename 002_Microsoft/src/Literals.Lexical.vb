@@ -22,13 +22,11 @@ End Class
 End Class
 <LiteralAttribute("/*")> Friend Class __lit3
 End Class
-<LiteralAttribute("*/")> Friend Class __lit4
-End Class
 <LiteralAttribute(NoneOf:="*")> Friend Class __lit5
 End Class
 <LiteralAttribute("*"c, "*"c)> Friend Class __lit6
 End Class
-<LiteralAttribute(NoneOf:="/")> Friend Class __lit7
+<LiteralAttribute(NoneOf:="*/")> Friend Class __lit7
 End Class
 <LiteralAttribute("#"c, "#"c)> Friend Class __lit8
 End Class

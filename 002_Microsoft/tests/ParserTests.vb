@@ -188,7 +188,8 @@ namespace N.M {
     End Sub
 
     ''' <summary>
-    ''' Alone, the lexer takes the longest match (intx is a name) and has no "&gt;&gt;" token;
+    ''' Alone, the lexer takes the longest match (intx is a name), ends a comment at its first
+    ''' "*/" even after several "*" (/** a **/, /*****/), and has no "&gt;&gt;" token;
     ''' driven by the parser, a keyword is a name where only a name fits (int get, Type type) and
     ''' "x &gt;&gt;= 2" is read as "&gt; &gt; =", not "&gt; &gt;=".
     ''' </summary>
@@ -196,12 +197,13 @@ namespace N.M {
     Public Sub LexerTakesKeywordsAndAngles()
         Dim parser As LexerParser = New CCSharp20Parser()
         Dim file As String = Path.GetTempFileName()
-        System.IO.File.WriteAllText(file, "List<List<int>> intx;")
+        System.IO.File.WriteAllText(file, "List<List<int>> intx; /** banner **/ int w; /*****/ int v; /* c */")
         Dim output As New StringWriter()
         TokenReader.PrintTokens(output, DirectCast(parser.Lexer, Lexer), file, New ErrorReporter(New StringWriter()), False)
         System.IO.File.Delete(file)
         Dim lines As String() = output.ToString().Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
-        Assert.Equal(New String() {"(1,1) Identifier List", "(1,5) OAngle <", "(1,6) Identifier List", "(1,10) OAngle <", "(1,11) IntKeyword int", "(1,14) CAngle >", "(1,15) CAngle >", "(1,17) Identifier intx", "(1,21) Semicolon ;"}, lines)
+        Assert.Equal(New String() {"(1,1) Identifier List", "(1,5) OAngle <", "(1,6) Identifier List", "(1,10) OAngle <", "(1,11) IntKeyword int", "(1,14) CAngle >", "(1,15) CAngle >", "(1,17) Identifier intx", "(1,21) Semicolon ;",
+            "(1,38) IntKeyword int", "(1,42) Identifier w", "(1,43) Semicolon ;", "(1,53) IntKeyword int", "(1,57) Identifier v", "(1,58) Semicolon ;"}, lines)
         Dim reporter As New ErrorReporter(New StringWriter())
         Dim unit As CompilationUnit = ParseCSharp("class A { void M() { x >>= 2; int get = 1; Type type; } }", reporter)
         Assert.Equal(0, reporter.ErrorCount)

@@ -10,11 +10,11 @@ Friend Class [DelimitedCommentString]
         <Term(0)> Friend Shared __Term0 As __lit5
     End Class
     ''' <summary>
-    ''' Second alternative is a two-literal sequence, __lit6 then __lit7; both must match in that
-    ''' order.
+    ''' Second alternative: one or more __lit6 ("*"), then __lit7 (neither "*" nor "/"), so that no
+    ''' "*/" stands inside a comment.
     ''' </summary>
     Public Class __Production1
-        <Term(0)> Friend Shared __Term0 As __lit6
+        <Term(0)> Friend Shared __Term0 As ICollection(Of lit1, Unbounded, __lit6)
         <Term(1)> Friend Shared __Term1 As __lit7
     End Class
 End Class
