@@ -7,6 +7,8 @@ Namespace Modeling.Languages
 Partial Public Class LanguageCompiler
     Private _uncheckedConstants As Boolean
     Private _expandedCalls As New Dictionary(Of Object, Boolean)
+    ''' <summary>The iteration variables of foreach loops, which cannot be assigned.</summary>
+    Private _readOnlyLocals As New HashSet(Of LocalSymbol)
 
     Friend Shared Function ResultOf(ByVal e As IExpression) As Type
         Dim x As Expression = TryCast(e, Expression)
@@ -607,10 +609,7 @@ Partial Public Class LanguageCompiler
         Dim s As Object = x.Symbol
         Dim ok As Boolean
         If TypeOf s Is LocalSymbol Then
-            ok = Not DirectCast(s, LocalSymbol).IsConstant
-            For Each v As Object In _info.Values
-                If TypeOf v Is ForeachInfo AndAlso DirectCast(v, ForeachInfo).Variable Is s Then ok = False
-            Next
+            ok = Not DirectCast(s, LocalSymbol).IsConstant AndAlso Not _readOnlyLocals.Contains(DirectCast(s, LocalSymbol))
         ElseIf TypeOf s Is ParameterSymbol Then
             ok = True
         ElseIf TypeOf s Is FieldSymbol Then

@@ -465,6 +465,7 @@ Partial Public Class LanguageCompiler
         End If
         PushScope()
         info.Variable = DeclareLocal(f.VariableName, If(varType, info.ElementType), f)
+        _readOnlyLocals.Add(info.Variable)
         _info(f) = info
         PushFlow(f, True)
         CheckStatement(f.Body)

@@ -23,6 +23,12 @@ Partial Public Class LanguageCompiler
         Return result
     End Function
 
+    ''' <summary>The imported type whose members an imported or constructed type has; Nothing for an array of a declared type (its members are System.Array's).</summary>
+    Private Shared Function Definition(ByVal t As Type) As Type
+        If TypeOf t Is ConstructedType Then Return If(t.IsArray, Nothing, t.GetGenericTypeDefinition())
+        Return t
+    End Function
+
     Private Shared Function Accessible(ByVal m As MethodBase) As Boolean
         Return m IsNot Nothing AndAlso (m.IsPublic OrElse m.IsFamily OrElse m.IsFamilyOrAssembly)
     End Function
@@ -36,7 +42,8 @@ Partial Public Class LanguageCompiler
             Next
             Return result
         End If
-        Dim def As Type = If(TypeOf level Is ConstructedType, level.GetGenericTypeDefinition(), level)
+        Dim def As Type = Definition(level)
+        If def Is Nothing Then Return result
         For Each mi As MemberInfo In def.GetMember(name, DeclaredMembers)
             Dim m As MemberSymbol = Wrap(mi, level)
             If m IsNot Nothing Then result.Add(m)
@@ -88,7 +95,8 @@ Partial Public Class LanguageCompiler
                 If TypeOf m Is MethodSymbol AndAlso m.Name = ".ctor" Then result.Add(DirectCast(m, MethodSymbol))
             Next
         Else
-            Dim def As Type = If(TypeOf t Is ConstructedType, t.GetGenericTypeDefinition(), t)
+            Dim def As Type = Definition(t)
+            If def Is Nothing Then Return result
             For Each c As ConstructorInfo In def.GetConstructors(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
                 If Accessible(c) Then result.Add(WrapMethod(c, t, Nothing))
             Next
@@ -102,7 +110,8 @@ Partial Public Class LanguageCompiler
         For Each level As Type In TypeChain(t)
             Dim name As String = "Item"
             If Not TypeOf level Is SourceType Then
-                Dim def As Type = If(TypeOf level Is ConstructedType, level.GetGenericTypeDefinition(), level)
+                Dim def As Type = Definition(level)
+                If def Is Nothing Then Continue For
                 Dim a As DefaultMemberAttribute = DirectCast(Attribute.GetCustomAttribute(def, GetType(DefaultMemberAttribute), False), DefaultMemberAttribute)
                 If a Is Nothing Then Continue For
                 name = a.MemberName
@@ -226,7 +235,8 @@ Partial Public Class LanguageCompiler
     Private Function MethodsOf(ByVal t As Type) As List(Of MethodSymbol)
         If TypeOf t Is SourceType Then Return AllMethods(DirectCast(t, SourceType))
         Dim result As New List(Of MethodSymbol)
-        Dim def As Type = If(TypeOf t Is ConstructedType, t.GetGenericTypeDefinition(), t)
+        Dim def As Type = Definition(t)
+        If def Is Nothing Then Return result
         For Each m As MethodInfo In def.GetMethods(BindingFlags.DeclaredOnly Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
             If Accessible(m) Then result.Add(WrapMethod(m, t, Nothing))
         Next
