@@ -496,7 +496,7 @@ Namespace Languages.CSharp
       ' Only backslash is treated as a separator, which is why callers convert forward slashes
       ' first. For example, "out\foo.dll" gives moduleName "foo.dll", assemblyName "foo" and
       ' assemblyPath "out", while "bar" gives "bar.exe", "bar" and "".
-      Dim splitName() As String = pathName.Split(New Char() {"\"c})
+      Dim splitName() As String = pathName.Split(New Char() {"\"c, "/"c})
       Debug.Assert(splitName.Length >= 1)
       Dim simpleName As String = splitName(splitName.Length - 1)
       ' The extension check is case-sensitive, so "FOO.DLL" becomes module "FOO.DLL.exe".
@@ -508,7 +508,7 @@ Namespace Languages.CSharp
         Me.moduleName = simpleName + ".exe"
       End If
       Me.assemblyName = simpleName
-      Me.assemblyPath = Path.GetDirectoryName(pathName)
+      Me.assemblyPath = Path.GetDirectoryName(pathName.Replace("\"c, Path.DirectorySeparatorChar))
     End Sub
 
     Private Shared Sub Usage()
