@@ -84,6 +84,7 @@ Partial Public Class LanguageCompiler
         If _provider Is Nothing Then _provider = New Microsoft.Modeling.CSharp.CSharpProvider()
         _provider.Compiler = Me
         Dim errorsBefore As Integer = _reporter.ErrorCount
+        _context.RunExtensions(_forest)
         Pass("Declare", AddressOf DeclareAll)
         Pass("Type Check", AddressOf CheckAll)
         Return _reporter.ErrorCount = errorsBefore
@@ -179,6 +180,13 @@ Public Class CompilerContext
 
     Public Sub RegisterCompilerExtension(ByVal extension As Tools.QueryRewrite.QueryTranslator)
         _extensions.Add(extension)
+    End Sub
+
+    ''' <summary>Lets each extension rewrite the forest before names are bound.</summary>
+    Friend Sub RunExtensions(ByVal forest As CompilationForest)
+        For Each extension As Tools.QueryRewrite.QueryTranslator In _extensions
+            extension.Translate(forest)
+        Next
     End Sub
 
     ''' <summary>The declared types, enclosing types before their nested ones, in source order.</summary>
