@@ -39,7 +39,7 @@ End Class
 ''' predefined operators, constant folding, overload resolution with better conversions, params and
 ''' ref/out, and method type inference.
 ''' </summary>
-Public Class CSharpProvider
+Partial Public Class CSharpProvider
     Private Shared ReadOnly _keywords As New Dictionary(Of String, Type)
     Private Shared ReadOnly _implicitNumeric As New Dictionary(Of TypeCode, TypeCode())
     Private _compiler As LanguageCompiler
@@ -89,6 +89,8 @@ Public Class CSharpProvider
         Next
         If t.IsArray Then Return TypeName(t.GetElementType()) & "[" & New String(","c, t.GetArrayRank() - 1) & "]"
         If t.IsByRef Then Return TypeName(t.GetElementType())
+        If t.IsPointer Then Return TypeName(t.GetElementType()) & "*"
+        If IsNullable(t) Then Return TypeName(NullableUnderlying(t)) & "?"
         If t.IsGenericParameter Then Return t.Name
         Dim name As String = t.Name
         If name.IndexOf("`"c) >= 0 Then name = name.Substring(0, name.IndexOf("`"c))
@@ -121,6 +123,7 @@ Public Class CSharpProvider
     End Function
 
     Public Shared Function IsReferenceType(ByVal t As Type) As Boolean
+        If TypeOf t Is GenericParameter Then Return DirectCast(t, GenericParameter).IsReferenceType
         Return t IsNot Nothing AndAlso Not t.IsValueType AndAlso t IsNot GetType(Void) AndAlso Not t.IsPointer
     End Function
 
@@ -185,7 +188,7 @@ Public Class CSharpProvider
 
     ''' <summary>The implicit conversion between types (no constant or null rules).</summary>
     Public Shared Function ImplicitType(ByVal from As Type, ByVal target As Type) As Boolean
-        Return from Is target OrElse ImplicitNumeric(from, target) OrElse ImplicitReference(from, target) OrElse Boxing(from, target)
+        Return from Is target OrElse ImplicitNumeric(from, target) OrElse ImplicitReference(from, target) OrElse Boxing(from, target) OrElse ImplicitDeclared(from, target)
     End Function
 
     ''' <summary>
@@ -198,7 +201,7 @@ Public Class CSharpProvider
         If source IsNot Nothing AndAlso TypeOf source.Symbol Is MethodGroup AndAlso source.ResultType Is Nothing Then
             Return IsDelegate(target) AndAlso _compiler.ResolveMethodGroup(DirectCast(source.Symbol, MethodGroup), target) IsNot Nothing
         End If
-        If from Is Nothing Then Return source IsNot Nothing AndAlso source.IsConstant AndAlso IsReferenceType(target)
+        If from Is Nothing Then Return source IsNot Nothing AndAlso source.IsConstant AndAlso (IsReferenceType(target) OrElse IsNullable(target) OrElse target.IsPointer)
         If ImplicitType(from, target) Then Return True
         If source IsNot Nothing AndAlso source.IsConstant AndAlso source.ConstantValue IsNot Nothing Then
             Dim v As Object = source.ConstantValue
@@ -211,7 +214,8 @@ Public Class CSharpProvider
                 Return ok
             End If
         End If
-        Return False
+        If IsNullable(target) AndAlso Not IsNullable(from) Then Return Implicit(from, source, NullableUnderlying(target))
+        Return _compiler.FindUserConversion(from, target, False) IsNot Nothing
     End Function
 
     ''' <summary>Is there an explicit conversion (a cast) from <paramref name="from"/> to <paramref name="target"/>?</summary>
@@ -221,6 +225,7 @@ Public Class CSharpProvider
         Dim nf As Boolean = NumericCode(from) <> TypeCode.Empty OrElse from.IsEnum
         Dim nt As Boolean = NumericCode(target) <> TypeCode.Empty OrElse target.IsEnum
         If nf AndAlso nt Then Return True
+        If ExplicitDeclared(from, target) Then Return True
         If IsReferenceType(from) AndAlso IsReferenceType(target) Then
             If DerivesFrom(target, from) OrElse ImplicitReference(target, from) Then Return True
             If from.IsInterface AndAlso (target.IsInterface OrElse Not target.IsSealed OrElse HasInterface(target, from)) Then Return True
@@ -231,7 +236,8 @@ Public Class CSharpProvider
             Return False
         End If
         ' unboxing
-        Return target.IsValueType AndAlso Boxing(target, from)
+        If target.IsValueType AndAlso Boxing(target, from) Then Return True
+        Return _compiler.FindUserConversion(from, target, True) IsNot Nothing
     End Function
 #End Region
 
@@ -303,6 +309,8 @@ Public Class CSharpProvider
             rightType = If(r Is GetType(String) OrElse r Is Nothing, GetType(String), r)
             Return GetType(String)
         End If
+        Dim declared As Type = DeclaredBinaryOperator(op, left, right, leftType, rightType)
+        If declared IsNot Nothing Then Return declared
         Dim isEquality As Boolean = op = PrimitiveOperator.Equals OrElse op = PrimitiveOperator.NotEquals
         Dim isRelational As Boolean = isEquality OrElse (op >= PrimitiveOperator.LessThan AndAlso op <= PrimitiveOperator.GreaterThanOrEquals)
         ' numeric: the first of the predefined operand types both operands convert to
@@ -634,7 +642,7 @@ Public Class CSharpProvider
             If m.IsGenericDefinition Then
                 Dim targs As Type() = typeArguments
                 If targs Is Nothing Then targs = InferTypeArguments(m, args)
-                If targs Is Nothing OrElse targs.Length <> DirectCast(m.Info, System.Reflection.MethodBase).GetGenericArguments().Length Then Continue For
+                If targs Is Nothing OrElse targs.Length <> m.GenericParameters.Length Then Continue For
                 m = _compiler.InstantiateMethod(m, targs)
             ElseIf typeArguments IsNot Nothing Then
                 Continue For
@@ -665,7 +673,7 @@ Public Class CSharpProvider
 
     ''' <summary>C# 2.0 type inference: each argument gives the type parameters in its parameter's type a type; they must agree and cover all.</summary>
     Public Function InferTypeArguments(ByVal m As MethodSymbol, ByVal args As IList(Of ArgumentInfo)) As Type()
-        Dim gps As Type() = DirectCast(m.Info, System.Reflection.MethodBase).GetGenericArguments()
+        Dim gps As Type() = m.GenericParameters
         Dim result(gps.Length - 1) As Type
         Dim n As Integer = m.ParameterTypes.Length
         For i As Integer = 0 To args.Count - 1

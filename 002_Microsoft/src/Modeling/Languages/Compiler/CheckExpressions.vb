@@ -184,6 +184,7 @@ Partial Public Class LanguageCompiler
         ElseIf TypeOf x Is CoalesceExpression Then
             Dim c As CoalesceExpression = DirectCast(x, CoalesceExpression)
             If Not Check(c.Left) Or Not Check(c.Right) Then Return False
+            If CSharpProvider.IsNullable(ResultOf(c.Left)) Then Return BindNullableCoalesce(c)
             Dim l As Type = ResultOf(c.Left)
             If Not CSharpProvider.IsReferenceType(l) Then
                 If l IsNot Nothing Then ReportError(c, "Operator '??' cannot be applied to operands of type '" & N(l) & "'")
@@ -227,8 +228,10 @@ Partial Public Class LanguageCompiler
             If t Is GetType(Boolean) Then c = TypeCode.Boolean
             Dim sizes As Integer() = {0, 0, 0, 1, 2, 1, 1, 2, 2, 4, 4, 8, 8, 4, 8, 16}
             If c = TypeCode.Empty OrElse c > TypeCode.Decimal Then
-                NotSupported(x, "sizeof of types other than the predefined ones (unsafe code)")
-                Return False
+                If Not IsUnmanaged(t) Then ReportError(x, "Cannot take the address of, get the size of, or declare a pointer to a managed type ('" & N(t) & "')")
+                x.Symbol = t
+                x.ResultType = GetType(Integer)
+                Return IsUnmanaged(t)
             End If
             x.ResultType = GetType(Integer)
             x.IsConstant = True
@@ -258,7 +261,7 @@ Partial Public Class LanguageCompiler
         ElseIf TypeOf x Is AnonymousObjectCreationExpression Then
             NotSupported(x, "anonymous types")
         ElseIf TypeOf x Is DereferenceExpression OrElse TypeOf x Is AddressOfExpression Then
-            NotSupported(x, "pointer operations (unsafe code)")
+            Return BindPointerExpression(x)
         Else
             NotSupported(x, "these expressions (" & x.GetType().Name & ")")
         End If
@@ -322,7 +325,7 @@ Partial Public Class LanguageCompiler
                     ReportError(e, "Operator '.' cannot be applied to this operand")
                     Return False
                 End If
-                container = c.ResultType
+                container = If(c.ResultType.IsPointer, c.ResultType.GetElementType(), c.ResultType)
                 instance = c
             End If
         Else
@@ -435,6 +438,7 @@ Partial Public Class LanguageCompiler
             End If
             Return Nothing
         End If
+        CheckMethodTypeArguments(m, at)
         For i As Integer = 0 To args.Count - 1
             If infos(i).Mode = VariableProperty.None Then Coerce(args(i), CSharpProvider.ParameterType(m, i, expanded))
         Next
@@ -467,6 +471,7 @@ Partial Public Class LanguageCompiler
         If Not Check(e.Target) Then Return False
         Dim t As Type = ResultOf(e.Target)
         If t Is Nothing Then Return False
+        If t.IsPointer Then Return BindPointerElement(e, t)
         If t.IsArray Then
             If e.Indexes.Count <> t.GetArrayRank() Then
                 ReportError(e, "Wrong number of indices inside []; expected '" & t.GetArrayRank() & "'")
@@ -527,6 +532,7 @@ Partial Public Class LanguageCompiler
             e.Symbol = _info(a)
             Return True
         End If
+        If t.IsGenericParameter AndAlso Not t.IsValueType Then Return BindNewTypeParameter(e, t, args)
         If t.IsAbstract OrElse t.IsInterface Then
             ReportError(e, "Cannot create an instance of the abstract class or interface '" & N(t) & "'")
             Return False
@@ -623,7 +629,7 @@ Partial Public Class LanguageCompiler
                 Dim c As Expression = DirectCast(DirectCast(e, MemberAccess).Container, Expression)
                 If c.ResultType IsNot Nothing AndAlso c.ResultType.IsValueType AndAlso Not (TypeOf c Is ThisAccess OrElse IsVariable(c, True)) Then ok = False
             End If
-        ElseIf TypeOf e Is ElementAccess AndAlso s Is Nothing Then
+        ElseIf (TypeOf e Is ElementAccess AndAlso s Is Nothing) OrElse TypeOf e Is DereferenceExpression Then
             ok = True
         ElseIf TypeOf e Is ThisAccess Then
             ok = _type.IsValueType
@@ -643,7 +649,7 @@ Partial Public Class LanguageCompiler
         If op = PrimitiveOperator.Increment OrElse op = PrimitiveOperator.Decrement Then
             If Not Bind(e.Operand) OrElse Not IsVariable(e.Operand, False) OrElse Not IsValue(DirectCast(e.Operand, Expression)) Then Return False
             Dim t As Type = ResultOf(e.Operand)
-            If CSharpProvider.NumericCode(t) = TypeCode.Empty AndAlso Not t.IsEnum Then
+            If CSharpProvider.NumericCode(t) = TypeCode.Empty AndAlso Not t.IsEnum AndAlso Not t.IsPointer Then
                 ReportError(e, "Operator '" & If(op = PrimitiveOperator.Increment, "++", "--") & "' cannot be applied to operand of type '" & N(t) & "'")
                 Return False
             End If
@@ -652,6 +658,7 @@ Partial Public Class LanguageCompiler
             Return True
         End If
         If Not Check(e.Operand) Then Return False
+        If BindUserUnary(e) Then Return True
         Dim x As Expression = DirectCast(e.Operand, Expression)
         Dim target As Type
         If op = PrimitiveOperator.LogicNot Then
@@ -687,6 +694,7 @@ Partial Public Class LanguageCompiler
 
     Private Function BindBinary(ByVal e As BinaryExpression) As Boolean
         If Not Check(e.Left) Or Not Check(e.Right) Then Return False
+        If BindUserBinary(e) Then Return True
         Dim l As Expression = DirectCast(e.Left, Expression)
         Dim r As Expression = DirectCast(e.Right, Expression)
         Dim lt As Type = Nothing, rt As Type = Nothing
@@ -739,6 +747,8 @@ Partial Public Class LanguageCompiler
         e.ResultType = t
         If e.Operator = PrimitiveOperator.None Then Return Coerce(e.Value, t)
         If Not IsValue(target) Then Return False
+        Dim userOk As Boolean
+        If BindUserCompound(e, userOk) Then Return userOk
         Dim lt As Type = Nothing, rt As Type = Nothing
         Dim result As Type = _provider.BinaryOperator(e.Operator, target, DirectCast(e.Value, Expression), lt, rt)
         Dim v As Expression = DirectCast(e.Value, Expression)

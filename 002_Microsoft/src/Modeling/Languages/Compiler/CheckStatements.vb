@@ -98,9 +98,12 @@ Partial Public Class LanguageCompiler
                     Enter(t, Nothing, scope, e.IsStatic)
                     CheckInitializer(e.Field.Initializer, e.EventType)
                 End If
+                If e.Field Is Nothing AndAlso e.Adder.Body IsNot Nothing Then CheckMethod(t, e.Adder, scope)
+                If e.Field Is Nothing AndAlso e.Remover.Body IsNot Nothing Then CheckMethod(t, e.Remover, scope)
             End If
         Next
         CheckImplementations(t)
+        CheckMembers20(t)
     End Sub
 
     Private Sub CheckFieldAttributes(ByVal t As SourceType, ByVal m As MemberSymbol, ByVal scope As Scope)
@@ -143,6 +146,7 @@ Partial Public Class LanguageCompiler
         If m.IsConstructor AndAlso Not m.IsStatic AndAlso t.Kind = TypeKind.Class Then CheckConstructorInitializer(t, m)
         If m.Body Is Nothing Then Return
         Dim reachable As Boolean = CheckStatement(m.Body)
+        ResolveGotos()
         If reachable AndAlso m.ReturnType IsNot GetType(Void) Then
             ReportError(If(m.Declaration IsNot Nothing AndAlso TypeOf m.Declaration Is MethodDeclaration, CType(DirectCast(m.Declaration, MethodDeclaration).Header.Name, IAst), CType(If(m.Declaration, m.Body), IAst)), "'" & m.Signature() & "': not all code paths return a value")
         End If
@@ -219,7 +223,7 @@ Partial Public Class LanguageCompiler
         If statements Is Nothing Then Return True
         For Each s As IStatement In statements
             Dim r As Boolean = CheckStatement(s)
-            reachable = reachable AndAlso r
+            reachable = If(TypeOf s Is LabeledStatement, r, reachable AndAlso r)
         Next
         Return reachable
     End Function
@@ -245,10 +249,7 @@ Partial Public Class LanguageCompiler
     ''' <summary>Checks a statement; True when its end point is reachable.</summary>
     Private Function CheckStatement(ByVal s As IStatement) As Boolean
         If s Is Nothing Then Return True
-        If TypeOf s Is SharedBlock Then
-            NotSupported(s, "shared blocks")
-            Return True
-        ElseIf TypeOf s Is Block Then
+        If TypeOf s Is Block Then
             PushScope()
             Dim r As Boolean = CheckStatements(DirectCast(s, Block).Statements)
             PopScope()
@@ -361,13 +362,13 @@ Partial Public Class LanguageCompiler
         ElseIf TypeOf s Is UsingStatement Then
             Return CheckUsing(DirectCast(s, UsingStatement))
         ElseIf TypeOf s Is LabeledStatement OrElse TypeOf s Is GotoStatement Then
-            NotSupported(s, "goto statements and labels")
+            Return CheckStatement20(s)
         ElseIf TypeOf s Is YieldReturnStatement OrElse TypeOf s Is YieldBreakStatement Then
             NotSupported(s, "iterators (yield)")
         ElseIf TypeOf s Is FixedStatement Then
-            NotSupported(s, "unsafe code (fixed)")
+            Return CheckStatement20(s)
         ElseIf TypeOf s Is StaticInterleaveStatement OrElse TypeOf s Is DynamicInterleaveStatement Then
-            NotSupported(s, "interleave statements")
+            Return CheckStatement20(s)
         ElseIf Not DirectCast(s, IAst).IsError Then
             NotSupported(s, "these statements")
         End If

@@ -43,6 +43,7 @@ Partial Public Class LanguageCompiler
         For Each t As SourceType In _context.Types.ToArray()
             DeclareMembers(t)
         Next
+        RunPendingConstraintChecks()
     End Sub
 
     Private Function AddNamespace(ByVal name As String) As NamespaceSymbol
@@ -100,11 +101,11 @@ Partial Public Class LanguageCompiler
         Else
             name = DirectCast(decl, DelegateDeclaration).Name : kind = TypeKind.Delegate : typeParameters = DirectCast(decl, DelegateDeclaration).TypeParameters
         End If
-        If typeParameters IsNot Nothing Then
-            NotSupported(decl, "generic type declarations")
-            Return
-        End If
         Dim text As String = name.GetTextString()
+        If typeParameters IsNot Nothing Then
+            If Not GenericTypeAllowed(decl, kind, enclosing) Then Return
+            text = GenericName(text, typeParameters.Count)
+        End If
         Dim t As SourceType = Nothing
         Dim key As String = If(enclosing IsNot Nothing, enclosing.FullName & "+", If(ns = "", "", ns & ".")) & text
         If _sourceTypes.TryGetValue(key, t) Then
@@ -117,6 +118,7 @@ Partial Public Class LanguageCompiler
             _sourceTypes.Add(key, t)
             _context.Types.Add(t)
             If enclosing IsNot Nothing Then enclosing.NestedTypes.Add(t)
+            If typeParameters IsNot Nothing Then DeclareTypeParameters(t, typeParameters, enclosing)
         End If
         Dim typeScope As New Scope(scope, Nothing, Nothing, t)
         t.Declarations.Add(decl)
@@ -280,6 +282,7 @@ Partial Public Class LanguageCompiler
 
     Private Sub DeclareMembers(ByVal t As SourceType)
         Dim hasInstanceConstructor As Boolean = False
+        ResolveTypeConstraints(t)
         For k As Integer = 0 To t.Declarations.Count - 1
             Dim scope As Scope = t.Scopes(k)
             Dim decl As ModifiedDeclaration = t.Declarations(k)
@@ -317,7 +320,7 @@ Partial Public Class LanguageCompiler
                     DeclareMember(t, member, scope)
                 End If
                 For i As Integer = before To t.Members.Count - 1
-                    _memberScopes(t.Members(i)) = scope
+                    If Not _memberScopes.ContainsKey(t.Members(i)) Then _memberScopes(t.Members(i)) = scope
                 Next
             Next
         Next
@@ -352,26 +355,25 @@ Partial Public Class LanguageCompiler
             Dim d As MethodDeclaration = DirectCast(member, MethodDeclaration)
             Dim h As MethodHeader = d.Header
             If h.Operator <> PrimitiveOperator.None Then
-                NotSupported(d, "user-defined operators")
+                DeclareOperator(t, d, scope)
                 Return
             End If
-            If h.TypeParameters IsNot Nothing Then
-                NotSupported(d, "generic methods")
-                Return
-            End If
-            If h.Name.Prefix IsNot Nothing Then
-                NotSupported(d, "explicit interface member implementations")
-                Return
-            End If
-            Dim m As MethodSymbol = NewMethod(h.Name.Name, t, d, h.Modifiers, ResolveType(h.ReturnType, scope), h.Parameters, scope, False, Nothing, Nothing)
+            Dim typeParameters As GenericParameter() = Nothing
+            Dim methodScope As Scope = DeclareMethodTypeParameters(h.TypeParameters, scope, typeParameters)
+            Dim m As MethodSymbol = NewMethod(h.Name.Name, t, d, h.Modifiers, ResolveType(h.ReturnType, methodScope), h.Parameters, methodScope, False, Nothing, Nothing)
             If m Is Nothing Then Return
+            FinishGenericMethod(m, typeParameters, h.Constraints, methodScope)
+            If h.Name.Prefix IsNot Nothing Then
+                DeclareExplicitMethod(t, m, d, h.Name.Prefix, scope)
+                Return
+            End If
             m.Body = d.Body
             CheckModifiers(t, m, d, d.Body IsNot Nothing)
             AddMember(t, m, h.Name)
         ElseIf TypeOf member Is ConstructorDeclaration Then
             Dim c As ConstructorDeclaration = DirectCast(member, ConstructorDeclaration)
             Dim isStatic As Boolean = HasModifier(c.Modifiers, MemberModifierCode.Static)
-            If c.Declarator.Name.GetTextString() <> t.Name Then
+            If c.Declarator.Name.GetTextString() <> PlainName(t) Then
                 ReportError(c, "Method must have a return type")
                 Return
             End If
@@ -386,21 +388,21 @@ Partial Public Class LanguageCompiler
         ElseIf TypeOf member Is PropertyDeclaration Then
             Dim p As PropertyDeclaration = DirectCast(member, PropertyDeclaration)
             If p.Name.Prefix IsNot Nothing Then
-                NotSupported(p, "explicit interface member implementations")
+                DeclareExplicitProperty(t, p, p.Name.Prefix, p.Name.Name, p.Type, Nothing, p.Accessors, scope)
                 Return
             End If
             DeclareProperty(t, p, p.Name.Name, p.Type, Nothing, p.Modifiers, p.Accessors, scope)
         ElseIf TypeOf member Is IndexerDeclaration Then
             Dim p As IndexerDeclaration = DirectCast(member, IndexerDeclaration)
             If p.Declarator.InterfaceType IsNot Nothing Then
-                NotSupported(p, "explicit interface member implementations")
+                DeclareExplicitProperty(t, p, p.Declarator.InterfaceType, "Item", p.Declarator.Type, p.Declarator.Parameters, p.Accessors, scope)
                 Return
             End If
             DeclareProperty(t, p, "Item", p.Declarator.Type, p.Declarator.Parameters, p.Modifiers, p.Accessors, scope)
         ElseIf TypeOf member Is EventDeclaration Then
             Dim e As EventDeclaration = DirectCast(member, EventDeclaration)
             If e.Accessors IsNot Nothing OrElse e.Declarators Is Nothing Then
-                NotSupported(e, "events with add and remove accessors")
+                If e.Accessors IsNot Nothing Then DeclareEventWithAccessors(t, e, scope)
                 Return
             End If
             Dim et As Type = ResolveType(e.Type, scope)
@@ -516,7 +518,7 @@ Partial Public Class LanguageCompiler
             End If
             Return DirectCast(r, Type)
         ElseIf TypeOf e Is UnmanagedPointerTypeExpression Then
-            NotSupported(e, "pointer types")
+            Return ResolvePointerType(DirectCast(e, UnmanagedPointerTypeExpression), scope)
         Else
             NotSupported(e, "these types")
         End If
@@ -559,10 +561,7 @@ Partial Public Class LanguageCompiler
                 args(i) = ResolveType(e.TypeArguments(i), scope)
                 If args(i) Is Nothing Then Return Nothing
             Next
-            If DirectCast(r, Type) Is GetType(Nullable(Of )) Then
-                NotSupported(e, "nullable types")
-                Return Nothing
-            End If
+            CheckTypeArguments(DirectCast(r, Type), args, e)
             Return MakeGenericType(DirectCast(r, Type), args)
         End If
         Return r
@@ -574,7 +573,7 @@ Partial Public Class LanguageCompiler
             Dim ns As String = DirectCast(container, NamespaceSymbol).Name
             Dim full As String = If(ns = "", "", ns & ".") & name
             Dim st As SourceType = Nothing
-            If arity = 0 AndAlso _sourceTypes.TryGetValue(full, st) Then Return st
+            If _sourceTypes.TryGetValue(GenericName(full, arity), st) Then Return st
             Dim t As Type = Nothing
             If _importedTypes.TryGetValue(full & If(arity > 0, "`" & arity, ""), t) Then Return t
             Dim n As NamespaceSymbol = Nothing
@@ -587,11 +586,9 @@ Partial Public Class LanguageCompiler
     Private Function LookupNestedType(ByVal t As Type, ByVal name As String, ByVal arity As Integer) As Type
         While t IsNot Nothing
             If TypeOf t Is SourceType Then
-                If arity = 0 Then
-                    For Each n As SourceType In DirectCast(t, SourceType).NestedTypes
-                        If n.Name = name Then Return n
-                    Next
-                End If
+                For Each n As SourceType In DirectCast(t, SourceType).NestedTypes
+                    If n.Name = GenericName(name, arity) Then Return n
+                Next
             ElseIf Not TypeOf t Is ConstructedType Then
                 Dim n As Type = t.GetNestedType(name & If(arity > 0, "`" & arity, ""), BindingFlags.Public Or BindingFlags.NonPublic)
                 If n IsNot Nothing AndAlso (n.IsNestedPublic OrElse n.IsNestedFamily OrElse n.IsNestedFamORAssem) Then Return n
@@ -605,10 +602,12 @@ Partial Public Class LanguageCompiler
     Private Function LookupTypeOrNamespace(ByVal name As String, ByVal arity As Integer, ByVal scope As Scope, ByVal at As IAst) As Object
         If scope Is Nothing Then Return LookupIn(_namespaces(""), name, arity)
         While scope IsNot Nothing
+            Dim tp As Type = LookupTypeParameter(scope, name, arity)
+            If tp IsNot Nothing Then Return tp
             If scope.Type IsNot Nothing Then
                 Dim n As Type = LookupNestedType(scope.Type, name, arity)
                 If n IsNot Nothing Then Return n
-                If arity = 0 AndAlso scope.Type.Name = name Then Return scope.Type
+                If scope.Type.Name = GenericName(name, arity) Then Return scope.Type
             ElseIf scope.Namespace IsNot Nothing Then
                 Dim ns As String = scope.Namespace
                 Dim stop_ As String = If(scope.Parent Is Nothing, Nothing, NamespaceOf(scope.Parent))
@@ -663,7 +662,7 @@ Partial Public Class LanguageCompiler
 
 #Region "Constructed types"
     Private Shared Function IsUserType(ByVal t As Type) As Boolean
-        Return TypeOf t Is SourceType OrElse TypeOf t Is ConstructedType
+        Return TypeOf t Is SourceType OrElse TypeOf t Is ConstructedType OrElse TypeOf t Is GenericParameter OrElse TypeOf t Is PointerType
     End Function
 
     ''' <summary>The array type of the element type and rank (rank 1: a vector).</summary>
@@ -679,7 +678,8 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>The generic type definition constructed with the arguments.</summary>
     Public Function MakeGenericType(ByVal definition As Type, ByVal args As Type()) As Type
-        Dim user As Boolean = False
+        If IsOwnInstance(definition, args) Then Return definition
+        Dim user As Boolean = IsUserType(definition)
         For Each a As Type In args
             If IsUserType(a) Then user = True
         Next
@@ -698,6 +698,8 @@ Partial Public Class LanguageCompiler
     ''' </summary>
     Public Function Substitute(ByVal t As Type, ByVal typeArgs As Type(), ByVal methodArgs As Type()) As Type
         If t Is Nothing Then Return Nothing
+        Dim declared As Type = Nothing
+        If SubstituteDeclared(t, typeArgs, methodArgs, declared) Then Return declared
         If t.IsGenericParameter Then
             Dim args As Type() = If(t.DeclaringMethod IsNot Nothing, methodArgs, typeArgs)
             Return If(args Is Nothing, t, args(t.GenericParameterPosition))

@@ -54,6 +54,8 @@ Partial Public Class LanguageCompiler
 #Region "Types and members"
     ''' <summary>The runtime type for a type of the checker: declared types become their builders.</summary>
     Friend Function ClrType(ByVal t As Type) As Type
+        Dim declared As Type = ClrDeclaredType(t)
+        If declared IsNot Nothing Then Return declared
         If TypeOf t Is SourceType Then Return DirectCast(t, SourceType).Builder
         If TypeOf t Is ConstructedType Then
             If t.IsArray Then
@@ -80,6 +82,8 @@ Partial Public Class LanguageCompiler
     End Function
 
     Friend Function ClrMethod(ByVal m As MethodSymbol) As MethodBase
+        Dim generic As Object = ClrGenericMember(m, m.Builder)
+        If generic IsNot Nothing Then Return DirectCast(generic, MethodBase)
         If m.Builder IsNot Nothing Then Return m.Builder
         If m.GenericDefinition IsNot Nothing Then Return DirectCast(ClrMethod(m.GenericDefinition), MethodInfo).MakeGenericMethod(ClrTypes(m.TypeArguments, Nothing))
         If TypeOf m.DeclaringType Is ConstructedType Then
@@ -91,6 +95,8 @@ Partial Public Class LanguageCompiler
     End Function
 
     Friend Function ClrField(ByVal f As FieldSymbol) As FieldInfo
+        Dim generic As Object = ClrGenericMember(f, f.Builder)
+        If generic IsNot Nothing Then Return DirectCast(generic, FieldInfo)
         If f.Builder IsNot Nothing Then Return f.Builder
         If TypeOf f.DeclaringType Is ConstructedType Then Return TypeBuilder.GetField(ClrType(f.DeclaringType), DirectCast(f.Info, FieldInfo))
         Return DirectCast(f.Info, FieldInfo)
@@ -101,7 +107,9 @@ Partial Public Class LanguageCompiler
         Dim enclosing As SourceType = TryCast(t.DeclaringType, SourceType)
         If enclosing IsNot Nothing Then DefineType(enclosing)
         If TypeOf t.BaseType Is SourceType Then DefineType(DirectCast(t.BaseType, SourceType))
-        Dim parent As Type = If(t.Kind = TypeKind.Interface, Nothing, ClrType(t.BaseType))
+        DefineTypesUsedBy(t)
+        If t.Builder IsNot Nothing Then Return
+        Dim parent As Type = If(t.Kind = TypeKind.Interface OrElse t.GenericParameters IsNot Nothing, Nothing, ClrType(t.BaseType))
         Dim attrs As TypeAttributes = t.Attributes
         If t.Kind = TypeKind.Struct Then attrs = attrs Or TypeAttributes.SequentialLayout
         If enclosing IsNot Nothing Then
@@ -109,6 +117,7 @@ Partial Public Class LanguageCompiler
         Else
             t.Builder = _module.DefineType(t.FullName, attrs, parent)
         End If
+        DefineTypeParameters(t)
         For Each i As Type In t.Interfaces
             If TypeOf i Is SourceType Then DefineType(DirectCast(i, SourceType))
             t.Builder.AddInterfaceImplementation(ClrType(i))
@@ -120,6 +129,7 @@ Partial Public Class LanguageCompiler
         _created.Add(t)
         If TypeOf t.DeclaringType Is SourceType Then CreateType(DirectCast(t.DeclaringType, SourceType))
         If TypeOf t.BaseType Is SourceType Then CreateType(DirectCast(t.BaseType, SourceType))
+        If IsConstructedDeclared(t.BaseType) Then CreateType(DirectCast(t.BaseType.GetGenericTypeDefinition(), SourceType))
         For Each i As Type In t.Interfaces
             If TypeOf i Is SourceType Then CreateType(DirectCast(i, SourceType))
         Next
@@ -127,6 +137,7 @@ Partial Public Class LanguageCompiler
             Dim f As FieldSymbol = TryCast(m, FieldSymbol)
             If f IsNot Nothing AndAlso TypeOf f.FieldType Is SourceType AndAlso f.FieldType.IsValueType AndAlso f.FieldType IsNot t AndAlso Not f.IsStatic Then CreateType(DirectCast(f.FieldType, SourceType))
         Next
+        DefineOverrides(t)
         t.Builder.CreateType()
     End Sub
 
@@ -139,6 +150,7 @@ Partial Public Class LanguageCompiler
 
     Private Sub DefineMembers(ByVal t As SourceType)
         Dim tb As TypeBuilder = t.Builder
+        SetConstraints(t.GenericParameters)
         If t.Kind = TypeKind.Enum Then tb.DefineField("value__", ClrType(t.EnumUnderlyingType), FieldAttributes.Public Or FieldAttributes.SpecialName Or FieldAttributes.RTSpecialName)
         Dim hasIndexer As Boolean = False
         For Each m As MemberSymbol In t.Members
@@ -195,7 +207,8 @@ Partial Public Class LanguageCompiler
         If m.Name.StartsWith("get_") OrElse m.Name.StartsWith("set_") OrElse m.Name.StartsWith("add_") OrElse m.Name.StartsWith("remove_") Then
             If m.Declaration Is Nothing OrElse Not TypeOf m.Declaration Is MethodDeclaration Then attrs = attrs Or MethodAttributes.SpecialName
         End If
-        Dim paramTypes As Type() = ClrTypes(m.ParameterTypes, m.ParameterModes)
+        If IsOperatorMethod(m) Then attrs = attrs Or MethodAttributes.SpecialName
+        Dim paramTypes As Type() = If(m.TypeParameters Is Nothing, ClrTypes(m.ParameterTypes, m.ParameterModes), Nothing)
         If m.IsConstructor Then
             If m.IsStatic Then
                 m.Builder = t.Builder.DefineTypeInitializer()
@@ -209,7 +222,7 @@ Partial Public Class LanguageCompiler
             End If
             Return Nothing
         End If
-        Dim mb As MethodBuilder = t.Builder.DefineMethod(m.Name, attrs, ClrType(m.ReturnType), paramTypes)
+        Dim mb As MethodBuilder = If(m.TypeParameters IsNot Nothing, DefineGenericMethod(t, m, attrs), t.Builder.DefineMethod(m.Name, attrs, ClrType(m.ReturnType), paramTypes))
         If t.Kind = TypeKind.Delegate Then mb.SetImplementationFlags(MethodImplAttributes.Runtime Or MethodImplAttributes.Managed)
         For i As Integer = 0 To m.ParameterNames.Length - 1
             Dim pb As ParameterBuilder = mb.DefineParameter(i + 1, If(m.ParameterModes(i) = VariableProperty.Out, ParameterAttributes.Out, ParameterAttributes.None), m.ParameterNames(i))
@@ -365,6 +378,7 @@ Partial Public Class LanguageCompiler
     ''' <summary>Emits the conversion of the value on the stack from one type to another (implicit or explicit).</summary>
     Private Sub EmitConvert(ByVal from As Type, ByVal [to] As Type, ByVal checked As Boolean)
         If from Is Nothing OrElse [to] Is Nothing OrElse from Is [to] OrElse [to] Is GetType(Void) Then Return
+        If EmitDeclaredConversion(from, [to], checked) Then Return
         If from.IsValueType Then
             If Not [to].IsValueType Then
                 _il.Emit(OpCodes.Box, ClrType(from))

@@ -32,6 +32,7 @@ Partial Public Class LanguageCompiler
     Private Sub EmitExpr(ByVal e As IExpression)
         Dim x As Expression = DirectCast(e, Expression)
         If x.IsConstant Then
+            If EmitConstant20(x) Then Return
             If x.ConstantValue IsNot Nothing AndAlso x.ConvertedType IsNot Nothing AndAlso Not x.ConvertedType.IsValueType Then
                 EmitConstant(x.ConstantValue, x.ResultType)
                 EmitConvert(x.ResultType, x.ConvertedType, False)
@@ -60,6 +61,7 @@ Partial Public Class LanguageCompiler
     End Sub
 
     Private Sub EmitValue(ByVal x As Expression, ByVal needValue As Boolean)
+        If EmitValue20(x, needValue) Then Return
         If TypeOf x Is SimpleName OrElse TypeOf x Is MemberAccess OrElse TypeOf x Is ElementAccess Then
             Dim lv As LValue = PrepareLValue(x, False)
             EmitLoad(lv)
@@ -142,7 +144,7 @@ Partial Public Class LanguageCompiler
     End Sub
 
     Private Sub EmitDefault(ByVal t As Type)
-        If Not t.IsValueType Then
+        If Not t.IsValueType AndAlso Not t.IsGenericParameter Then
             _il.Emit(OpCodes.Ldnull)
             Return
         End If
@@ -228,7 +230,13 @@ Partial Public Class LanguageCompiler
                 useCall = True
             Else
                 receiverType = FinalType(DirectCast(instance, Expression))
-                If receiverType.IsValueType AndAlso m.DeclaringType Is receiverType Then
+                If receiverType.IsGenericParameter Then
+                    EmitAddress(DirectCast(instance, Expression))
+                    EmitArguments(m, args, callNode)
+                    _il.Emit(OpCodes.Constrained, ClrType(receiverType))
+                    _il.Emit(OpCodes.Callvirt, ClrMethod(m))
+                    Return
+                ElseIf receiverType.IsValueType AndAlso m.DeclaringType Is receiverType Then
                     EmitAddress(DirectCast(instance, Expression))
                 Else
                     EmitExpr(instance)
@@ -244,7 +252,9 @@ Partial Public Class LanguageCompiler
     ''' <summary>Pushes the address of a variable (a temporary holds a value that is no variable).</summary>
     Private Sub EmitAddress(ByVal x As Expression)
         Dim s As Object = x.Symbol
-        If TypeOf s Is LocalSymbol AndAlso Not DirectCast(s, LocalSymbol).IsConstant Then
+        If IsPointerPlace(x) Then
+            EmitPointerAddress(x)
+        ElseIf TypeOf s Is LocalSymbol AndAlso Not DirectCast(s, LocalSymbol).IsConstant Then
             _il.Emit(OpCodes.Ldloca, LocalSlot(DirectCast(s, LocalSymbol)))
         ElseIf TypeOf s Is ParameterSymbol Then
             Dim p As ParameterSymbol = DirectCast(s, ParameterSymbol)
@@ -293,7 +303,10 @@ Partial Public Class LanguageCompiler
         lv.Target = x
         lv.Symbol = x.Symbol
         Dim s As Object = x.Symbol
-        If TypeOf s Is ParameterSymbol AndAlso DirectCast(s, ParameterSymbol).Mode <> VariableProperty.None Then
+        If IsPointerPlace(x) Then
+            EmitPointerAddress(x)
+            lv.Prefix.Add(ClrType(MakePointerType(x.ResultType)))
+        ElseIf TypeOf s Is ParameterSymbol AndAlso DirectCast(s, ParameterSymbol).Mode <> VariableProperty.None Then
             _il.EmitArgument(OpCodes.Ldarg, DirectCast(s, ParameterSymbol).Index)
             lv.Prefix.Add(ClrType(DirectCast(s, ParameterSymbol).Type).MakeByRefType())
         ElseIf TypeOf s Is FieldSymbol AndAlso Not DirectCast(s, FieldSymbol).IsStatic Then
@@ -355,7 +368,9 @@ Partial Public Class LanguageCompiler
     Private Sub EmitLoad(ByVal lv As LValue)
         Dim s As Object = lv.Symbol
         Dim x As Expression = lv.Target
-        If TypeOf s Is LocalSymbol Then
+        If IsPointerPlace(x) Then
+            _il.Emit(OpCodes.Ldobj, ClrType(x.ResultType))
+        ElseIf TypeOf s Is LocalSymbol Then
             _il.Emit(OpCodes.Ldloc, LocalSlot(DirectCast(s, LocalSymbol)))
         ElseIf TypeOf s Is ParameterSymbol Then
             Dim p As ParameterSymbol = DirectCast(s, ParameterSymbol)
@@ -381,7 +396,9 @@ Partial Public Class LanguageCompiler
     Private Sub EmitStore(ByVal lv As LValue)
         Dim s As Object = lv.Symbol
         Dim x As Expression = lv.Target
-        If TypeOf s Is LocalSymbol Then
+        If IsPointerPlace(x) Then
+            _il.Emit(OpCodes.Stobj, ClrType(x.ResultType))
+        ElseIf TypeOf s Is LocalSymbol Then
             _il.Emit(OpCodes.Stloc, LocalSlot(DirectCast(s, LocalSymbol)))
         ElseIf TypeOf s Is ParameterSymbol Then
             Dim p As ParameterSymbol = DirectCast(s, ParameterSymbol)
@@ -493,6 +510,8 @@ Partial Public Class LanguageCompiler
         Dim lv As LValue = PrepareLValue(target, a.Operator <> PrimitiveOperator.None)
         If a.Operator = PrimitiveOperator.None Then
             EmitExpr(a.Value)
+        ElseIf TypeOf _info(a) Is MethodSymbol Then
+            EmitUserCompound(a, lv, t)
         Else
             Dim types As Type() = DirectCast(_info(a), Type())
             PushPrefix(lv)
@@ -533,7 +552,10 @@ Partial Public Class LanguageCompiler
                     _il.Emit(OpCodes.Stloc, tmp)
                 End If
                 Dim u8 As Type = CSharpProvider.Underlying(t)
-                If u8 Is GetType(Decimal) Then
+                If t.IsPointer Then
+                    _il.Emit(OpCodes.Ldc_I4_1)
+                    EmitPointerOperator(If(u.Operator = PrimitiveOperator.Increment, PrimitiveOperator.Plus, PrimitiveOperator.Minus), t, GetType(Integer))
+                ElseIf u8 Is GetType(Decimal) Then
                     _il.Emit(OpCodes.Call, GetType(Decimal).GetMethod(If(u.Operator = PrimitiveOperator.Increment, "op_Increment", "op_Decrement")))
                 Else
                     Dim opType As Type = If(CSharpProvider.NumericCode(u8) < TypeCode.Int32, GetType(Integer), u8)
@@ -594,6 +616,7 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>The IL of a predefined binary operator on the two operands on the stack, of types <paramref name="lt"/> and <paramref name="rt"/>.</summary>
     Private Sub EmitOperator(ByVal op As PrimitiveOperator, ByVal lt As Type, ByVal rt As Type, ByVal result As Type, ByVal checked As Boolean)
+        If EmitOperator20(op, lt, rt, result, checked) Then Return
         If result Is GetType(String) AndAlso op = PrimitiveOperator.Plus Then
             Dim both As Boolean = (lt Is Nothing OrElse lt Is GetType(String)) AndAlso (rt Is Nothing OrElse rt Is GetType(String))
             Dim ps As Type() = If(both, New Type() {GetType(String), GetType(String)}, New Type() {GetType(Object), GetType(Object)})

@@ -124,6 +124,8 @@ Partial Public Class LanguageCompiler
             EndTry()
         ElseIf TypeOf s Is UsingStatement Then
             EmitUsing(DirectCast(s, UsingStatement))
+        Else
+            EmitStatement20(s)
         End If
     End Sub
 

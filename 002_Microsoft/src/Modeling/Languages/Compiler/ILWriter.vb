@@ -36,6 +36,13 @@ Public Class ILWriter
         Return l
     End Function
 
+    ''' <summary>A local that pins what it refers to (fixed statements).</summary>
+    Public Function DeclareLocal(ByVal t As Type, ByVal pinned As Boolean) As LocalBuilder
+        Dim l As LocalBuilder = _il.DeclareLocal(t, pinned)
+        If _text IsNot Nothing Then _text.WriteLine("    .local " & l.LocalIndex & " " & t.ToString() & If(pinned, " pinned", ""))
+        Return l
+    End Function
+
     Public Sub Emit(ByVal op As OpCode)
         _il.Emit(op)
         Write(op, Nothing)

@@ -9,6 +9,7 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>The type, then its base types; an interface: itself, its base interfaces, then object.</summary>
     Private Shared Function TypeChain(ByVal t As Type) As List(Of Type)
+        If t.IsGenericParameter Then Return TypeParameterChain(t)
         Dim result As New List(Of Type)
         If t.IsInterface Then
             result.Add(t)
@@ -42,6 +43,7 @@ Partial Public Class LanguageCompiler
             Next
             Return result
         End If
+        If IsConstructedDeclared(level) Then Return SubstitutedMembers(level, name)
         Dim def As Type = Definition(level)
         If def Is Nothing Then Return result
         For Each mi As MemberInfo In def.GetMember(name, DeclaredMembers)
@@ -94,6 +96,10 @@ Partial Public Class LanguageCompiler
             For Each m As MemberSymbol In DirectCast(t, SourceType).Members
                 If TypeOf m Is MethodSymbol AndAlso m.Name = ".ctor" Then result.Add(DirectCast(m, MethodSymbol))
             Next
+        ElseIf IsConstructedDeclared(t) Then
+            For Each m As MemberSymbol In SubstitutedMembers(t, ".ctor")
+                result.Add(DirectCast(m, MethodSymbol))
+            Next
         Else
             Dim def As Type = Definition(t)
             If def Is Nothing Then Return result
@@ -109,7 +115,7 @@ Partial Public Class LanguageCompiler
         Dim result As New List(Of PropertySymbol)
         For Each level As Type In TypeChain(t)
             Dim name As String = "Item"
-            If Not TypeOf level Is SourceType Then
+            If Not TypeOf level Is SourceType AndAlso Not IsConstructedDeclared(level) Then
                 Dim def As Type = Definition(level)
                 If def Is Nothing Then Continue For
                 Dim a As DefaultMemberAttribute = DirectCast(Attribute.GetCustomAttribute(def, GetType(DefaultMemberAttribute), False), DefaultMemberAttribute)
@@ -207,6 +213,7 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>An imported generic method definition with its type arguments.</summary>
     Public Function InstantiateMethod(ByVal definition As MethodSymbol, ByVal typeArguments As Type()) As MethodSymbol
+        If definition.Info Is Nothing Then Return InstantiateDeclaredMethod(definition, typeArguments)
         Dim m As MethodSymbol = WrapMethod(DirectCast(definition.Info, MethodBase), definition.DeclaringType, typeArguments)
         m.GenericDefinition = definition
         m.TypeArguments = typeArguments
@@ -235,6 +242,12 @@ Partial Public Class LanguageCompiler
     Private Function MethodsOf(ByVal t As Type) As List(Of MethodSymbol)
         If TypeOf t Is SourceType Then Return AllMethods(DirectCast(t, SourceType))
         Dim result As New List(Of MethodSymbol)
+        If IsConstructedDeclared(t) Then
+            For Each m As MethodSymbol In AllMethods(DirectCast(t.GetGenericTypeDefinition(), SourceType))
+                result.Add(DirectCast(SubstituteMember(m, t), MethodSymbol))
+            Next
+            Return result
+        End If
         Dim def As Type = Definition(t)
         If def Is Nothing Then Return result
         For Each m As MethodInfo In def.GetMethods(BindingFlags.DeclaredOnly Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
@@ -275,7 +288,7 @@ Partial Public Class LanguageCompiler
         For Each i As Type In interfaces
             If t.Kind = TypeKind.Interface Then Exit For
             For Each im As MethodSymbol In MethodsOf(i)
-                Dim impl As MethodSymbol = Nothing
+                Dim impl As MethodSymbol = FindExplicitImplementation(t, i, im)
                 For Each level As Type In chain
                     For Each c As MethodSymbol In MethodsOf(level)
                         If impl Is Nothing AndAlso c.Name = im.Name AndAlso c.SameParameters(im) AndAlso Not c.IsStatic AndAlso c.ReturnType Is im.ReturnType AndAlso (c.Info IsNot Nothing OrElse c.HasModifier(MemberModifierCode.Public)) Then impl = c

@@ -17,7 +17,7 @@ End Enum
 ''' A type the sources declare. It is a System.Type, so the rules treat declared and imported types
 ''' alike (BaseType, GetInterfaces, IsValueType, IsEnum ...); Builder is set by code generation.
 ''' </summary>
-Public Class SourceType
+Partial Public Class SourceType
     Inherits TypeDelegator
 
     Private _name As String
@@ -198,7 +198,7 @@ End Class
 ''' definition with imported arguments is an ordinary System.Type). Made once per shape by
 ''' LanguageCompiler.MakeArrayType / MakeGenericType, so types compare with Is.
 ''' </summary>
-Public Class ConstructedType
+Partial Public Class ConstructedType
     Inherits TypeDelegator
 
     Private _element As Type
@@ -487,7 +487,7 @@ Public Class FieldSymbol
 End Class
 
 ''' <summary>A method, constructor, accessor or delegate method, declared or imported.</summary>
-Public Class MethodSymbol
+Partial Public Class MethodSymbol
     Inherits MemberSymbol
 
     Private _returnType As Type
@@ -572,7 +572,7 @@ Public Class MethodSymbol
     ''' <summary>An imported generic method definition whose type arguments are still to be inferred or given.</summary>
     Public ReadOnly Property IsGenericDefinition() As Boolean
         Get
-            Return _typeArguments Is Nothing AndAlso Info IsNot Nothing AndAlso DirectCast(Info, MethodBase).IsGenericMethodDefinition
+            Return _typeArguments Is Nothing AndAlso (_typeParameters IsNot Nothing OrElse Info IsNot Nothing AndAlso DirectCast(Info, MethodBase).IsGenericMethodDefinition)
         End Get
     End Property
 

@@ -1,0 +1,149 @@
+Imports System.Reflection
+Imports System.Reflection.Emit
+Imports Microsoft.Modeling.Languages.Expressions
+Imports Microsoft.Modeling.CSharp
+
+Namespace Modeling.Languages
+
+' Nullable value types: conversions, lifted operators and "??".
+Partial Public Class LanguageCompiler
+
+    Private Function MakeNullable(ByVal t As Type) As Type
+        Return MakeGenericType(GetType(Nullable(Of )), New Type() {t})
+    End Function
+
+    ''' <summary>"a ?? b" with a nullable a: of a's underlying type when b converts to it, else of a's type.</summary>
+    Private Function BindNullableCoalesce(ByVal c As CoalesceExpression) As Boolean
+        Dim l As Type = ResultOf(c.Left)
+        Dim u As Type = CSharpProvider.NullableUnderlying(l)
+        Dim r As Expression = DirectCast(c.Right, Expression)
+        If _provider.Implicit(r.ResultType, r, u) Then
+            Coerce(r, u)
+            c.ResultType = u
+        ElseIf Coerce(r, l) Then
+            c.ResultType = l
+        Else
+            Return False
+        End If
+        Return True
+    End Function
+
+#Region "Code generation"
+    ''' <summary>A method of a nullable type (HasValue, GetValueOrDefault, Value) as the IL calls it.</summary>
+    Private Function NullableMethod(ByVal t As Type, ByVal name As String) As MethodInfo
+        Dim generic As MethodInfo = GetType(Nullable(Of )).GetMethod(name, Type.EmptyTypes)
+        Dim clr As Type = ClrType(t)
+        If IsUserType(t) Then Return TypeBuilder.GetMethod(clr, generic)
+        Return clr.GetMethod(name, Type.EmptyTypes)
+    End Function
+
+    Private Function NullableConstructor(ByVal t As Type) As ConstructorInfo
+        Dim clr As Type = ClrType(t)
+        If IsUserType(t) Then Return TypeBuilder.GetConstructor(clr, GetType(Nullable(Of )).GetConstructors()(0))
+        Return clr.GetConstructor(New Type() {clr.GetGenericArguments()(0)})
+    End Function
+
+    ''' <summary>Calls a method of the nullable value in the local (HasValue, GetValueOrDefault, get_Value).</summary>
+    Private Sub EmitNullableCall(ByVal local As LocalBuilder, ByVal t As Type, ByVal name As String)
+        _il.Emit(OpCodes.Ldloca, local)
+        _il.Emit(OpCodes.Call, NullableMethod(t, name))
+    End Sub
+
+    ''' <summary>The conversions to and from nullable types; False when neither type is nullable or a box does it.</summary>
+    Private Function EmitNullableConversion(ByVal from As Type, ByVal [to] As Type, ByVal checked As Boolean) As Boolean
+        Dim fn As Boolean = CSharpProvider.IsNullable(from), tn As Boolean = CSharpProvider.IsNullable([to])
+        If tn AndAlso Not fn AndAlso from.IsValueType Then
+            EmitConvert(from, CSharpProvider.NullableUnderlying([to]), checked)
+            _il.Emit(OpCodes.Newobj, NullableConstructor([to]))
+            Return True
+        End If
+        If Not fn OrElse Not [to].IsValueType Then Return False
+        Dim tmp As LocalBuilder = _il.DeclareLocal(ClrType(from))
+        _il.Emit(OpCodes.Stloc, tmp)
+        Dim fu As Type = CSharpProvider.NullableUnderlying(from)
+        If Not tn Then
+            EmitNullableCall(tmp, from, "get_Value")
+            EmitConvert(fu, [to], checked)
+            Return True
+        End If
+        Dim none As Label = _il.DefineLabel(), done As Label = _il.DefineLabel()
+        EmitNullableCall(tmp, from, "get_HasValue")
+        _il.Emit(OpCodes.Brfalse, none)
+        EmitNullableCall(tmp, from, "GetValueOrDefault")
+        EmitConvert(fu, [to], checked)
+        _il.Emit(OpCodes.Br, done)
+        _il.MarkLabel(none)
+        EmitDefault([to])
+        _il.MarkLabel(done)
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' A lifted operator on the two nullable operands on the stack: null when either is null
+    ''' (relational: false; == and !=: equal when both are null), else the operator on their values.
+    ''' </summary>
+    Private Sub EmitLiftedOperator(ByVal op As PrimitiveOperator, ByVal lt As Type, ByVal rt As Type, ByVal result As Type, ByVal checked As Boolean)
+        Dim right As LocalBuilder = _il.DeclareLocal(ClrType(rt))
+        Dim left As LocalBuilder = _il.DeclareLocal(ClrType(lt))
+        _il.Emit(OpCodes.Stloc, right)
+        _il.Emit(OpCodes.Stloc, left)
+        Dim lu As Type = CSharpProvider.NullableUnderlying(lt), ru As Type = CSharpProvider.NullableUnderlying(rt)
+        Dim none As Label = _il.DefineLabel(), done As Label = _il.DefineLabel()
+        Dim isEquality As Boolean = op = PrimitiveOperator.Equals OrElse op = PrimitiveOperator.NotEquals
+        If isEquality Then
+            Dim bothNull As Label = _il.DefineLabel()
+            EmitNullableCall(left, lt, "get_HasValue")
+            EmitNullableCall(right, rt, "get_HasValue")
+            _il.Emit(OpCodes.Bne_Un, none)
+            EmitNullableCall(left, lt, "get_HasValue")
+            _il.Emit(OpCodes.Brfalse, bothNull)
+            EmitNullableCall(left, lt, "GetValueOrDefault")
+            EmitNullableCall(right, rt, "GetValueOrDefault")
+            EmitOperator(op, lu, ru, GetType(Boolean), checked)
+            _il.Emit(OpCodes.Br, done)
+            _il.MarkLabel(bothNull)
+            _il.Emit(If(op = PrimitiveOperator.Equals, OpCodes.Ldc_I4_1, OpCodes.Ldc_I4_0))
+            _il.Emit(OpCodes.Br, done)
+            _il.MarkLabel(none)
+            _il.Emit(If(op = PrimitiveOperator.Equals, OpCodes.Ldc_I4_0, OpCodes.Ldc_I4_1))
+            _il.MarkLabel(done)
+            Return
+        End If
+        EmitNullableCall(left, lt, "get_HasValue")
+        EmitNullableCall(right, rt, "get_HasValue")
+        _il.Emit(OpCodes.And)
+        _il.Emit(OpCodes.Brfalse, none)
+        EmitNullableCall(left, lt, "GetValueOrDefault")
+        EmitNullableCall(right, rt, "GetValueOrDefault")
+        If result Is GetType(Boolean) Then
+            EmitOperator(op, lu, ru, result, checked)
+        Else
+            Dim u As Type = CSharpProvider.NullableUnderlying(result)
+            EmitOperator(op, lu, ru, u, checked)
+            _il.Emit(OpCodes.Newobj, NullableConstructor(result))
+        End If
+        _il.Emit(OpCodes.Br, done)
+        _il.MarkLabel(none)
+        If result Is GetType(Boolean) Then _il.Emit(OpCodes.Ldc_I4_0) Else EmitDefault(result)
+        _il.MarkLabel(done)
+    End Sub
+
+    ''' <summary>"a ?? b" with a nullable a.</summary>
+    Private Sub EmitNullableCoalesce(ByVal c As CoalesceExpression)
+        Dim l As Type = ResultOf(c.Left)
+        Dim tmp As LocalBuilder = _il.DeclareLocal(ClrType(l))
+        Dim useRight As Label = _il.DefineLabel(), done As Label = _il.DefineLabel()
+        EmitExpr(c.Left)
+        _il.Emit(OpCodes.Stloc, tmp)
+        EmitNullableCall(tmp, l, "get_HasValue")
+        _il.Emit(OpCodes.Brfalse, useRight)
+        If c.ResultType Is l Then _il.Emit(OpCodes.Ldloc, tmp) Else EmitNullableCall(tmp, l, "GetValueOrDefault")
+        _il.Emit(OpCodes.Br, done)
+        _il.MarkLabel(useRight)
+        EmitExpr(c.Right)
+        _il.MarkLabel(done)
+    End Sub
+#End Region
+End Class
+
+End Namespace
