@@ -305,8 +305,8 @@ Partial Public Class CSharpProvider
         End Select
         ' string concatenation
         If op = PrimitiveOperator.Plus AndAlso (l Is GetType(String) OrElse r Is GetType(String)) AndAlso l IsNot GetType(Void) AndAlso r IsNot GetType(Void) Then
-            leftType = If(l Is GetType(String) OrElse l Is Nothing, GetType(String), l)
-            rightType = If(r Is GetType(String) OrElse r Is Nothing, GetType(String), r)
+            leftType = If(l Is GetType(String) OrElse l Is Nothing OrElse _compiler.FindUserConversion(l, GetType(String), False) IsNot Nothing, GetType(String), l)
+            rightType = If(r Is GetType(String) OrElse r Is Nothing OrElse _compiler.FindUserConversion(r, GetType(String), False) IsNot Nothing, GetType(String), r)
             Return GetType(String)
         End If
         Dim declared As Type = DeclaredBinaryOperator(op, left, right, leftType, rightType)

@@ -17,6 +17,11 @@ Partial Public Class CSharpProvider
         Return t.GetGenericArguments()(0)
     End Function
 
+    ''' <summary>The T of T?, or the type itself.</summary>
+    Public Shared Function LiftedUnderlying(ByVal t As Type) As Type
+        Return If(IsNullable(t), NullableUnderlying(t), t)
+    End Function
+
     Private Shared Function IsPointerOrIntegral(ByVal t As Type) As Boolean
         Return t IsNot Nothing AndAlso (t.IsPointer OrElse IsIntegral(Underlying(t)))
     End Function
@@ -63,7 +68,11 @@ Partial Public Class CSharpProvider
         Dim nf As Boolean = NumericCode(from) <> TypeCode.Empty OrElse from.IsEnum
         Dim nt As Boolean = NumericCode(target) <> TypeCode.Empty OrElse target.IsEnum
         If nf AndAlso nt Then Return True
-        If IsReferenceType(from) AndAlso IsReferenceType(target) Then Return True
+        If IsReferenceType(from) AndAlso IsReferenceType(target) Then
+            If DerivesFrom(target, from) OrElse ImplicitReference(target, from) Then Return True
+            If from.IsInterface AndAlso (target.IsInterface OrElse Not target.IsSealed OrElse HasInterface(target, from)) Then Return True
+            Return target.IsInterface AndAlso Not from.IsSealed
+        End If
         Return Boxing(target, from)
     End Function
 

@@ -649,7 +649,7 @@ Partial Public Class LanguageCompiler
         If op = PrimitiveOperator.Increment OrElse op = PrimitiveOperator.Decrement Then
             If Not Bind(e.Operand) OrElse Not IsVariable(e.Operand, False) OrElse Not IsValue(DirectCast(e.Operand, Expression)) Then Return False
             Dim t As Type = ResultOf(e.Operand)
-            If CSharpProvider.NumericCode(t) = TypeCode.Empty AndAlso Not t.IsEnum AndAlso Not t.IsPointer Then
+            If CSharpProvider.NumericCode(CSharpProvider.LiftedUnderlying(t)) = TypeCode.Empty AndAlso Not CSharpProvider.LiftedUnderlying(t).IsEnum AndAlso Not t.IsPointer AndAlso Not BindUserIncrement(e, t) Then
                 ReportError(e, "Operator '" & If(op = PrimitiveOperator.Increment, "++", "--") & "' cannot be applied to operand of type '" & N(t) & "'")
                 Return False
             End If
@@ -658,7 +658,7 @@ Partial Public Class LanguageCompiler
             Return True
         End If
         If Not Check(e.Operand) Then Return False
-        If BindUserUnary(e) Then Return True
+        If BindUserUnary(e) OrElse BindLiftedUnary(e) Then Return True
         Dim x As Expression = DirectCast(e.Operand, Expression)
         Dim target As Type
         If op = PrimitiveOperator.LogicNot Then
@@ -703,8 +703,8 @@ Partial Public Class LanguageCompiler
             ReportError(e, "Operator '" & OperatorText(e.Operator) & "' cannot be applied to operands of type '" & If(l.ResultType Is Nothing, "<null>", N(l.ResultType)) & "' and '" & If(r.ResultType Is Nothing, "<null>", N(r.ResultType)) & "'")
             Return False
         End If
-        If lt IsNot Nothing AndAlso (lt IsNot GetType(String) OrElse l.ResultType Is Nothing OrElse l.ResultType Is lt) Then Coerce(l, lt)
-        If rt IsNot Nothing AndAlso (rt IsNot GetType(String) OrElse r.ResultType Is Nothing OrElse r.ResultType Is rt) Then Coerce(r, rt)
+        If lt IsNot Nothing AndAlso (lt IsNot GetType(String) OrElse l.ResultType Is Nothing OrElse l.ResultType Is lt OrElse _provider.Implicit(l.ResultType, l, lt)) Then Coerce(l, lt)
+        If rt IsNot Nothing AndAlso (rt IsNot GetType(String) OrElse r.ResultType Is Nothing OrElse r.ResultType Is rt OrElse _provider.Implicit(r.ResultType, r, rt)) Then Coerce(r, rt)
         e.ResultType = result
         MarkChecked(e)
         If l.IsConstant AndAlso r.IsConstant AndAlso (result IsNot GetType(String) OrElse (l.ResultType Is Nothing OrElse l.ResultType Is GetType(String)) AndAlso (r.ResultType Is Nothing OrElse r.ResultType Is GetType(String))) AndAlso (lt Is rt OrElse e.Operator = PrimitiveOperator.LeftShift OrElse e.Operator = PrimitiveOperator.RightShift) Then

@@ -166,7 +166,7 @@ Partial Public Class LanguageCompiler
             If TypeOf t.Declarations(k) Is InterfaceDeclaration Then bases = DirectCast(t.Declarations(k), InterfaceDeclaration).BaseTypes
             If bases Is Nothing Then Continue For
             For i As Integer = 0 To bases.Count - 1
-                Dim b As Type = ResolveType(bases(i), t.Scopes(k).Parent)
+                Dim b As Type = ResolveType(bases(i), BaseScope(t, k))
                 If b Is Nothing Then Continue For
                 If b.IsInterface Then
                     If Not t.Interfaces.Contains(b) Then t.Interfaces.Add(b)

@@ -89,7 +89,7 @@ Partial Public Class LanguageCompiler
             Dim b As BinaryTypeExpression = DirectCast(x, BinaryTypeExpression)
             EmitExpr(b.Operand)
             Dim ot As Type = FinalType(DirectCast(b.Operand, Expression))
-            If ot IsNot Nothing AndAlso ot.IsValueType Then _il.Emit(OpCodes.Box, ClrType(ot))
+            If ot IsNot Nothing AndAlso (ot.IsValueType OrElse ot.IsGenericParameter) Then _il.Emit(OpCodes.Box, ClrType(ot))
             _il.Emit(OpCodes.Isinst, ClrType(DirectCast(b.Symbol, Type)))
             If b.Operator = PrimitiveOperator.Is Then
                 _il.Emit(OpCodes.Ldnull)
@@ -169,7 +169,7 @@ Partial Public Class LanguageCompiler
             Else
                 EmitExpr(g.Instance)
                 Dim it As Type = FinalType(DirectCast(g.Instance, Expression))
-                If it.IsValueType Then _il.Emit(OpCodes.Box, ClrType(it))
+                If it.IsValueType OrElse it.IsGenericParameter Then _il.Emit(OpCodes.Box, ClrType(it))
             End If
             If m.IsVirtual AndAlso Not TypeOf g.Instance Is BaseAccess Then
                 _il.Emit(OpCodes.Dup)
@@ -521,7 +521,7 @@ Partial Public Class LanguageCompiler
             EmitExpr(a.Value)
             If types(1) Is GetType(String) Then
                 Dim vt As Type = FinalType(DirectCast(a.Value, Expression))
-                If vt IsNot Nothing AndAlso vt.IsValueType Then _il.Emit(OpCodes.Box, ClrType(vt))
+                If vt IsNot Nothing AndAlso (vt.IsValueType OrElse vt.IsGenericParameter) Then _il.Emit(OpCodes.Box, ClrType(vt))
             End If
             EmitOperator(a.Operator, types(0), FinalType(DirectCast(a.Value, Expression)), types(1), IsChecked(a))
             EmitConvert(types(1), t, IsChecked(a))
@@ -552,9 +552,8 @@ Partial Public Class LanguageCompiler
                     _il.Emit(OpCodes.Stloc, tmp)
                 End If
                 Dim u8 As Type = CSharpProvider.Underlying(t)
-                If t.IsPointer Then
-                    _il.Emit(OpCodes.Ldc_I4_1)
-                    EmitPointerOperator(If(u.Operator = PrimitiveOperator.Increment, PrimitiveOperator.Plus, PrimitiveOperator.Minus), t, GetType(Integer))
+                If t.IsPointer OrElse CSharpProvider.IsNullable(t) OrElse _info.ContainsKey(u) Then
+                    EmitStep20(u, t, checked)
                 ElseIf u8 Is GetType(Decimal) Then
                     _il.Emit(OpCodes.Call, GetType(Decimal).GetMethod(If(u.Operator = PrimitiveOperator.Increment, "op_Increment", "op_Decrement")))
                 Else
@@ -609,7 +608,7 @@ Partial Public Class LanguageCompiler
         Dim concat As Boolean = b.ResultType Is GetType(String) AndAlso b.Operator = PrimitiveOperator.Plus
         For Each operand As Expression In New Expression() {l, r}
             EmitExpr(operand)
-            If concat AndAlso FinalType(operand) IsNot Nothing AndAlso FinalType(operand).IsValueType Then _il.Emit(OpCodes.Box, ClrType(FinalType(operand)))
+            If concat AndAlso FinalType(operand) IsNot Nothing AndAlso (FinalType(operand).IsValueType OrElse FinalType(operand).IsGenericParameter) Then _il.Emit(OpCodes.Box, ClrType(FinalType(operand)))
         Next
         EmitOperator(b.Operator, FinalType(l), FinalType(r), b.ResultType, IsChecked(b))
     End Sub

@@ -34,6 +34,10 @@ Partial Public Class LanguageCompiler
             End If
             EmitCall(DirectCast(x.Symbol, MethodSymbol), Nothing, operands, Nothing)
             If Not needValue AndAlso x.ResultType IsNot GetType(Void) Then _il.Emit(OpCodes.Pop)
+        ElseIf TypeOf x Is UnaryExpression AndAlso CSharpProvider.IsNullable(x.ResultType) AndAlso CSharpProvider.IsNullable(ResultOf(DirectCast(x, UnaryExpression).Operand)) AndAlso _
+                DirectCast(x, UnaryExpression).Operator <> PrimitiveOperator.Increment AndAlso DirectCast(x, UnaryExpression).Operator <> PrimitiveOperator.Decrement Then
+            EmitLiftedUnary(DirectCast(x, UnaryExpression))
+            If Not needValue Then _il.Emit(OpCodes.Pop)
         ElseIf TypeOf x Is CoalesceExpression AndAlso CSharpProvider.IsNullable(ResultOf(DirectCast(x, CoalesceExpression).Left)) Then
             EmitNullableCoalesce(DirectCast(x, CoalesceExpression))
         ElseIf TypeOf x Is AllocExpression AndAlso x.ResultType IsNot Nothing AndAlso x.ResultType.IsGenericParameter AndAlso Not x.ResultType.IsValueType Then
@@ -51,6 +55,24 @@ Partial Public Class LanguageCompiler
         End If
         Return True
     End Function
+
+    ''' <summary>++ or -- on a pointer (by the element size) or a nullable value (lifted) on the stack.</summary>
+    Private Sub EmitStep20(ByVal u As UnaryExpression, ByVal t As Type, ByVal checked As Boolean)
+        Dim op As PrimitiveOperator = If(u.Operator = PrimitiveOperator.Increment, PrimitiveOperator.Plus, PrimitiveOperator.Minus)
+        If _info.ContainsKey(u) Then
+            Dim m As MethodSymbol = DirectCast(_info(u), MethodSymbol)
+            EmitConvert(t, m.ParameterTypes(0), False)
+            _il.Emit(OpCodes.Call, ClrMethod(m))
+            EmitConvert(m.ReturnType, t, False)
+        ElseIf t.IsPointer Then
+            _il.Emit(OpCodes.Ldc_I4_1)
+            EmitPointerOperator(op, t, GetType(Integer))
+        Else
+            EmitConstant(1, CSharpProvider.NullableUnderlying(t))
+            EmitConvert(CSharpProvider.NullableUnderlying(t), t, False)
+            EmitOperator(op, t, t, t, checked)
+        End If
+    End Sub
 
     ''' <summary>A constant converted to a nullable, pointer or struct type: null as its default, else the value converted at run time.</summary>
     Private Function EmitConstant20(ByVal x As Expression) As Boolean
@@ -100,7 +122,7 @@ Partial Public Class LanguageCompiler
             EmitPointerOperator(op, lt, rt)
             Return True
         End If
-        If CSharpProvider.IsNullable(lt) OrElse CSharpProvider.IsNullable(rt) Then
+        If CSharpProvider.IsNullable(lt) AndAlso CSharpProvider.IsNullable(rt) Then
             EmitLiftedOperator(op, lt, rt, result, checked)
             Return True
         End If

@@ -349,6 +349,14 @@ Partial Public Class LanguageCompiler
         Return Nothing
     End Function
 
+    ''' <summary>Where the base types of a declaration are resolved: outside the type, its type parameters in view.</summary>
+    Private Function BaseScope(ByVal t As SourceType, ByVal k As Integer) As Scope
+        If t.GenericParameters Is Nothing Then Return t.Scopes(k).Parent
+        Dim s As New Scope(t.Scopes(k).Parent)
+        _methodTypeParameters(s) = t.GenericParameters
+        Return s
+    End Function
+
     ''' <summary>The constraints of the type parameters of a generic type (every declaration of a partial one).</summary>
     Private Sub ResolveTypeConstraints(ByVal t As SourceType)
         If t.GenericParameters Is Nothing Then Return

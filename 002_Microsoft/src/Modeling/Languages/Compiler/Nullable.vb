@@ -28,7 +28,55 @@ Partial Public Class LanguageCompiler
         Return True
     End Function
 
+    ''' <summary>-x, +x, ~x, !x on a nullable x: null when x is null.</summary>
+    Private Function BindLiftedUnary(ByVal e As UnaryExpression) As Boolean
+        Dim t As Type = ResultOf(e.Operand)
+        If Not CSharpProvider.IsNullable(t) Then Return False
+        Dim u As Type = CSharpProvider.NullableUnderlying(t)
+        Dim target As Type
+        If e.Operator = PrimitiveOperator.LogicNot Then
+            target = If(u Is GetType(Boolean), u, Nothing)
+        ElseIf e.Operator = PrimitiveOperator.BitNot AndAlso u.IsEnum Then
+            target = u
+        Else
+            target = CSharpProvider.PromoteUnary(e.Operator, u)
+        End If
+        If target Is Nothing Then Return False
+        e.ResultType = MakeNullable(target)
+        Coerce(e.Operand, e.ResultType)
+        MarkChecked(e)
+        Return True
+    End Function
+
 #Region "Code generation"
+    Private Sub EmitLiftedUnary(ByVal e As UnaryExpression)
+        Dim t As Type = e.ResultType
+        Dim u As Type = CSharpProvider.NullableUnderlying(t)
+        Dim tmp As LocalBuilder = _il.DeclareLocal(ClrType(t))
+        Dim none As Label = _il.DefineLabel(), done As Label = _il.DefineLabel()
+        EmitExpr(e.Operand)
+        _il.Emit(OpCodes.Stloc, tmp)
+        EmitNullableCall(tmp, t, "get_HasValue")
+        _il.Emit(OpCodes.Brfalse, none)
+        If e.Operator = PrimitiveOperator.Minus AndAlso IsChecked(e) AndAlso CSharpProvider.IsIntegral(u) Then EmitConstant(0, u)
+        EmitNullableCall(tmp, t, "GetValueOrDefault")
+        Select Case e.Operator
+            Case PrimitiveOperator.Minus
+                If u Is GetType(Decimal) Then
+                    _il.Emit(OpCodes.Call, GetType(Decimal).GetMethod("op_UnaryNegation"))
+                Else
+                    _il.Emit(If(IsChecked(e) AndAlso CSharpProvider.IsIntegral(u), OpCodes.Sub_Ovf, OpCodes.Neg))
+                End If
+            Case PrimitiveOperator.BitNot : _il.Emit(OpCodes.[Not])
+            Case PrimitiveOperator.LogicNot : _il.Emit(OpCodes.Ldc_I4_0) : _il.Emit(OpCodes.Ceq)
+        End Select
+        _il.Emit(OpCodes.Newobj, NullableConstructor(t))
+        _il.Emit(OpCodes.Br, done)
+        _il.MarkLabel(none)
+        EmitDefault(t)
+        _il.MarkLabel(done)
+    End Sub
+
     ''' <summary>A method of a nullable type (HasValue, GetValueOrDefault, Value) as the IL calls it.</summary>
     Private Function NullableMethod(ByVal t As Type, ByVal name As String) As MethodInfo
         Dim generic As MethodInfo = GetType(Nullable(Of )).GetMethod(name, Type.EmptyTypes)

@@ -26,8 +26,7 @@ Partial Public Class LanguageCompiler
             End If
             own(name) = l
             _labelFinallyDepth(l) = _finallyDepth
-            CheckStatement(l.Statement)
-            Return True
+            Return CheckStatement(l.Statement)
         ElseIf TypeOf s Is GotoStatement Then
             _gotos.Add(New Object() {s, _scope, _finallyDepth})
             Return False

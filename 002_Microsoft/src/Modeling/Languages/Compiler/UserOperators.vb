@@ -131,7 +131,7 @@ Partial Public Class LanguageCompiler
         For Each name As String In names
             For Each owner As Type In New Type() {from, target}
                 For Each m As MethodSymbol In OperatorMethods(owner, name)
-                    If m.ParameterTypes.Length <> 1 OrElse candidates.Contains(m) Then Continue For
+                    If m.ParameterTypes.Length <> 1 OrElse ContainsMethod(candidates, m) Then Continue For
                     Dim p As Type = m.ParameterTypes(0)
                     Dim r As Type = m.ReturnType
                     Dim ok As Boolean
@@ -152,13 +152,21 @@ Partial Public Class LanguageCompiler
         Return best
     End Function
 
+    ''' <summary>Is the method (declared, or imported and wrapped again) in the list?</summary>
+    Private Shared Function ContainsMethod(ByVal list As List(Of MethodSymbol), ByVal m As MethodSymbol) As Boolean
+        For Each c As MethodSymbol In list
+            If c Is m OrElse (c.Info IsNot Nothing AndAlso c.Info.Equals(m.Info)) Then Return True
+        Next
+        Return False
+    End Function
+
     ''' <summary>Overload resolution among the user-defined operators of the operand types; Nothing when none applies.</summary>
     Private Function ResolveUserOperator(ByVal name As String, ByVal operands As Expression()) As MethodSymbol
         If name Is Nothing Then Return Nothing
         Dim candidates As New List(Of MethodSymbol)
         For Each o As Expression In operands
             For Each m As MethodSymbol In OperatorMethods(o.ResultType, name)
-                If Not candidates.Contains(m) Then candidates.Add(m)
+                If Not ContainsMethod(candidates, m) Then candidates.Add(m)
             Next
         Next
         If candidates.Count = 0 Then Return Nothing
@@ -192,6 +200,14 @@ Partial Public Class LanguageCompiler
         Coerce(x, m.ParameterTypes(0))
         e.Symbol = m
         e.ResultType = m.ReturnType
+        Return True
+    End Function
+
+    ''' <summary>x++ or x-- with a user-defined ++ or -- of x's type.</summary>
+    Private Function BindUserIncrement(ByVal e As UnaryExpression, ByVal t As Type) As Boolean
+        Dim m As MethodSymbol = ResolveUserOperator(OperatorMethodName(e.Operator, 1), New Expression() {DirectCast(e.Operand, Expression)})
+        If m Is Nothing OrElse Not CSharpProvider.ImplicitType(m.ReturnType, t) Then Return False
+        _info(e) = m
         Return True
     End Function
 
