@@ -303,7 +303,7 @@ Partial Public Class LanguageCompiler
                 Dim d As DelegateDeclaration = DirectCast(decl, DelegateDeclaration)
                 Dim ctor As New MethodSymbol(".ctor", t, False, Nothing, Nothing, WithModifiers(Nothing, MemberModifierCode.Public), GetType(Void), New Type() {GetType(Object), GetType(IntPtr)}, New VariableProperty() {VariableProperty.None, VariableProperty.None}, New String() {"object", "method"}, False, True)
                 t.Members.Add(ctor)
-                AddMember(t, NewMethod("Invoke", t, Nothing, WithModifiers(Nothing, MemberModifierCode.Public, MemberModifierCode.Virtual), ResolveType(d.ReturnType, scope.Parent), d.Parameters, scope.Parent, False, Nothing, Nothing), d)
+                AddMember(t, NewMethod("Invoke", t, Nothing, WithModifiers(Nothing, MemberModifierCode.Public, MemberModifierCode.Virtual), ResolveType(d.ReturnType, BaseScope(t, k)), d.Parameters, BaseScope(t, k), False, Nothing, Nothing), d)
                 Continue For
             End If
             Dim members As IEnumerable = Nothing

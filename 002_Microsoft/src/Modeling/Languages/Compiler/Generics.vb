@@ -293,10 +293,6 @@ Partial Public Class LanguageCompiler
 #Region "Declaration"
     ''' <summary>The type parameters of a type declaration; False (reported) where they are not supported.</summary>
     Private Function GenericTypeAllowed(ByVal decl As ModifiedDeclaration, ByVal kind As TypeKind, ByVal enclosing As SourceType) As Boolean
-        If kind = TypeKind.Delegate Then
-            NotSupported(decl, "generic delegate declarations")
-            Return False
-        End If
         If enclosing IsNot Nothing AndAlso IsInGeneric(enclosing) Then
             NotSupported(decl, "nested types of generic types")
             Return False
@@ -314,9 +310,6 @@ Partial Public Class LanguageCompiler
 
     Private Sub DeclareTypeParameters(ByVal t As SourceType, ByVal typeParameters As List(Of TypeParameter), ByVal enclosing As SourceType)
         If t.GenericParameters IsNot Nothing Then Return
-        If enclosing IsNot Nothing AndAlso typeParameters IsNot Nothing Then
-            NotSupported(t.Declarations(0), "nested generic types")
-        End If
         Dim ps(typeParameters.Count - 1) As GenericParameter
         For i As Integer = 0 To ps.Length - 1
             ps(i) = New GenericParameter(typeParameters(i).Name.GetTextString(), i, t)

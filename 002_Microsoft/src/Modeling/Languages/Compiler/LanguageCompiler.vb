@@ -94,6 +94,7 @@ Partial Public Class LanguageCompiler
     Public Sub GenerateCode(ByVal m As ModuleBuilder)
         _module = m
         Pass("Generate Code", AddressOf EmitAll)
+        ResolveOverridesForSave()
     End Sub
 
     Private Sub Pass(ByVal name As String, ByVal work As Action)

@@ -101,25 +101,62 @@ Partial Public Class LanguageCompiler
         CheckOperatorPairs(t)
     End Sub
 
-    '''<summary>
-    ''' The explicit implementations as method overrides of the interface methods (just before the
-    ''' type is created, its interfaces created already: Mono takes a declared interface's method as
-    ''' the created type's, not as its builder).
-    ''' </summary>
+    ''' <summary>The explicit implementations as method overrides of the interface methods, just before the type is created.</summary>
     Private Sub DefineOverrides(ByVal t As SourceType)
         For Each m As MethodSymbol In AllMethods(t)
             Dim e As ExplicitImplementation = Nothing
             If Not _explicitImplementations.TryGetValue(m, e) OrElse e.Target Is Nothing Then Continue For
-            Dim declaration As MethodInfo = DirectCast(ClrMethod(e.Target), MethodInfo)
-            If TypeOf declaration Is MethodBuilder Then
-                Dim created As Type = DirectCast(declaration.DeclaringType, TypeBuilder).CreateType()
-                For Each mi As MethodInfo In created.GetMethods(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
-                    If mi.MetadataToken = DirectCast(ClrMethod(e.Target), MethodBuilder).GetToken().Token Then declaration = mi
-                Next
-            End If
-            t.Builder.DefineMethodOverride(DirectCast(m.Builder, MethodInfo), declaration)
+            t.Builder.DefineMethodOverride(DirectCast(m.Builder, MethodInfo), DirectCast(ClrMethod(e.Target), MethodInfo))
         Next
     End Sub
+
+    ''' <summary>
+    ''' Once every type is created: Mono writes a method override only when the interface method is a
+    ''' method of a created type (not a builder, nor a method of a constructed builder), so each
+    ''' override recorded by a method builder is replaced by the created interface's method.
+    ''' </summary>
+    Private Sub ResolveOverridesForSave()
+        Dim field As FieldInfo = GetType(MethodBuilder).GetField("override_methods", BindingFlags.NonPublic Or BindingFlags.Instance)
+        If field Is Nothing Then Return
+        For Each kv As KeyValuePair(Of MethodSymbol, ExplicitImplementation) In _explicitImplementations
+            If kv.Value.Target Is Nothing OrElse Not TypeOf kv.Key.Builder Is MethodBuilder Then Continue For
+            Dim declared As MethodInfo() = DirectCast(field.GetValue(kv.Key.Builder), MethodInfo())
+            If declared Is Nothing Then Continue For
+            If declared.Length = 1 Then declared(0) = CreatedMethod(kv.Value.Target)
+        Next
+    End Sub
+
+    ''' <summary>The interface method as a method of the created interface type.</summary>
+    Private Function CreatedMethod(ByVal target As MethodSymbol) As MethodInfo
+        Dim owner As Type = CreatedType(ClrType(target.DeclaringType))
+        Dim original As MemberSymbol = Nothing
+        If Not _originals.TryGetValue(target, original) Then original = target
+        Dim token As Integer
+        If original.Info IsNot Nothing Then
+            token = original.Info.MetadataToken
+        Else
+            token = DirectCast(DirectCast(original, MethodSymbol).Builder, MethodBuilder).GetToken().Token
+        End If
+        For Each c As MethodInfo In owner.GetMethods(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
+            If c.MetadataToken = token Then Return c
+        Next
+        Return DirectCast(ClrMethod(target), MethodInfo)
+    End Function
+
+    ''' <summary>The created type for a builder, or a type constructed from builders.</summary>
+    Private Shared Function CreatedType(ByVal t As Type) As Type
+        If TypeOf t Is TypeBuilder Then Return DirectCast(t, TypeBuilder).CreateType()
+        If TypeOf t Is GenericTypeParameterBuilder AndAlso t.DeclaringMethod Is Nothing Then Return CreatedType(t.DeclaringType).GetGenericArguments()(t.GenericParameterPosition)
+        If t.IsArray Then Return If(t.GetArrayRank() = 1, CreatedType(t.GetElementType()).MakeArrayType(), CreatedType(t.GetElementType()).MakeArrayType(t.GetArrayRank()))
+        If t.IsGenericType AndAlso Not t.IsGenericTypeDefinition Then
+            Dim args As Type() = t.GetGenericArguments()
+            For i As Integer = 0 To args.Length - 1
+                args(i) = CreatedType(args(i))
+            Next
+            Return CreatedType(t.GetGenericTypeDefinition()).MakeGenericType(args)
+        End If
+        Return t
+    End Function
 #End Region
 
 #Region "Events with accessors"
