@@ -8,7 +8,7 @@ Namespace Modeling.Languages
 ''' The back end: type checks the parsed forest against the loaded assemblies and generates an
 ''' assembly, an IL listing or C# source from it.
 ''' </summary>
-Public Class LanguageCompiler
+Partial Public Class LanguageCompiler
     Private _forest As CompilationForest
     Private _reporter As ErrorReporter
     Private _clrImporter As ClrImporter
@@ -81,10 +81,6 @@ Public Class LanguageCompiler
 
     Public Sub GenerateAsm(ByVal asmFile As String, ByVal assemblyName As String, ByVal moduleName As String)
         Throw New NotImplementedException("the IL listing is not implemented yet")
-    End Sub
-
-    Public Sub GenerateSource(ByVal dir As String)
-        Throw New NotImplementedException("source generation is not implemented yet")
     End Sub
 End Class
 
