@@ -438,11 +438,7 @@ Public Class CSharpSourceWriter
     Private Sub WriteBlockBody(ByVal statements As List(Of IStatement))
         Line("{")
         _indent += 1
-        If statements IsNot Nothing Then
-            For Each s As IStatement In statements
-                WriteStatement(s)
-            Next
-        End If
+        WriteStatements(statements)
         _indent -= 1
         Line("}")
     End Sub
@@ -458,34 +454,60 @@ Public Class CSharpSourceWriter
         End If
     End Sub
 
-    ''' <summary>True when an else written after <paramref name="s"/> would go to an if inside it.</summary>
-    Private Shared Function EndsInOpenIf(ByVal s As IStatement) As Boolean
+    ''' <summary>The statement <paramref name="s"/> ends in (the body of a loop, the last branch of an if ...); Nothing when it ends itself.</summary>
+    Private Shared Function Tail(ByVal s As IStatement) As IStatement
         If TypeOf s Is IfStatement Then
             Dim i As IfStatement = DirectCast(s, IfStatement)
-            Return i.ElseStatement Is Nothing OrElse EndsInOpenIf(i.ElseStatement)
+            Return If(i.ElseStatement, i.ThenStatement)
         ElseIf TypeOf s Is WhileStatement Then
-            Return EndsInOpenIf(DirectCast(s, WhileStatement).Body)
+            Return DirectCast(s, WhileStatement).Body
         ElseIf TypeOf s Is ForStatement Then
-            Return EndsInOpenIf(DirectCast(s, ForStatement).Body)
+            Return DirectCast(s, ForStatement).Body
         ElseIf TypeOf s Is ForeachStatement Then
-            Return EndsInOpenIf(DirectCast(s, ForeachStatement).Body)
+            Return DirectCast(s, ForeachStatement).Body
         ElseIf TypeOf s Is LockStatement Then
-            Return EndsInOpenIf(DirectCast(s, LockStatement).Body)
+            Return DirectCast(s, LockStatement).Body
         ElseIf TypeOf s Is UsingStatement Then
-            Return EndsInOpenIf(DirectCast(s, UsingStatement).Body)
+            Return DirectCast(s, UsingStatement).Body
         ElseIf TypeOf s Is FixedStatement Then
-            Return EndsInOpenIf(DirectCast(s, FixedStatement).Body)
+            Return DirectCast(s, FixedStatement).Body
         ElseIf TypeOf s Is LabeledStatement Then
-            Return EndsInOpenIf(DirectCast(s, LabeledStatement).Statement)
+            Return DirectCast(s, LabeledStatement).Statement
         ElseIf TypeOf s Is DynamicInterleaveStatement Then
-            Return EndsInOpenIf(DirectCast(s, DynamicInterleaveStatement).Body)
+            Return DirectCast(s, DynamicInterleaveStatement).Body
         End If
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' True when <paramref name="s"/> ends in an if without else (an else after it would go to
+    ''' that if), or with <paramref name="openIf"/> False, in a do statement.
+    ''' </summary>
+    Private Shared Function EndsIn(ByVal s As IStatement, ByVal openIf As Boolean) As Boolean
+        Do While s IsNot Nothing
+            If openIf AndAlso TypeOf s Is IfStatement AndAlso DirectCast(s, IfStatement).ElseStatement Is Nothing Then Return True
+            If Not openIf AndAlso TypeOf s Is DoStatement Then Return True
+            s = Tail(s)
+        Loop
         Return False
     End Function
 
+    ''' <summary>
+    ''' Statements one after another. The grammar's do statement ends at "while (c)", so its
+    ''' ";" is the empty statement after it: that one is left out, as the do prints its ";".
+    ''' </summary>
+    Private Sub WriteStatements(ByVal statements As List(Of IStatement))
+        If statements Is Nothing Then Return
+        Dim previous As IStatement = Nothing
+        For Each s As IStatement In statements
+            If Not (TypeOf s Is EmptyStatement AndAlso EndsIn(previous, False)) Then WriteStatement(s)
+            previous = s
+        Next
+    End Sub
+
     Private Sub WriteIf(ByVal s As IfStatement, ByVal prefix As String)
         Line(prefix & "if (" & Expr(s.Condition) & ")")
-        If s.ElseStatement IsNot Nothing AndAlso Not TypeOf s.ThenStatement Is Block AndAlso EndsInOpenIf(s.ThenStatement) Then
+        If s.ElseStatement IsNot Nothing AndAlso (EndsIn(s.ThenStatement, True) OrElse EndsIn(s.ThenStatement, False)) Then
             WriteBlockBody(New List(Of IStatement)(New IStatement() {s.ThenStatement}))
         Else
             WriteEmbedded(s.ThenStatement)
@@ -529,11 +551,7 @@ Public Class CSharpSourceWriter
                     Line(If(label Is Nothing, "default:", "case " & Expr(label) & ":"))
                 Next
                 _indent += 1
-                If section.Statements IsNot Nothing Then
-                    For Each inner As IStatement In section.Statements
-                        WriteStatement(inner)
-                    Next
-                End If
+                WriteStatements(section.Statements)
                 _indent -= 1
             Next
             _indent -= 1
@@ -743,8 +761,8 @@ Public Class CSharpSourceWriter
         ElseIf TypeOf e Is ElementAccess Then
             Dim a As ElementAccess = DirectCast(e, ElementAccess)
             Dim target As String = Operand(a.Target, Primary)
-            ' "new int[3][0]" would be a jagged array creation.
-            If TypeOf a.Target Is ArrayCreationExpression AndAlso DirectCast(a.Target, ArrayCreationExpression).Initializer Is Nothing Then target = "(" & target & ")"
+            ' "new int[3][0]" would be a jagged array creation (and the grammar indexes no array creation).
+            If TypeOf a.Target Is ArrayCreationExpression Then target = "(" & target & ")"
             Return target & "[" & ListText(a.Indexes) & "]"
         ElseIf TypeOf e Is Assignment Then
             Dim a As Assignment = DirectCast(e, Assignment)
@@ -956,32 +974,17 @@ Public Class CSharpSourceWriter
         Dim sb As New StringBuilder()
         sb.Append(quote)
         For Each c As Char In text
-            Select Case c
-                Case "\"c, quote
-                    sb.Append("\"c).Append(c)
-                Case ChrW(0)
-                    sb.Append("\0")
-                Case ChrW(7)
-                    sb.Append("\a")
-                Case ChrW(8)
-                    sb.Append("\b")
-                Case ChrW(9)
-                    sb.Append("\t")
-                Case ChrW(10)
-                    sb.Append("\n")
-                Case ChrW(11)
-                    sb.Append("\v")
-                Case ChrW(12)
-                    sb.Append("\f")
-                Case ChrW(13)
-                    sb.Append("\r")
-                Case Else
-                    If AscW(c) < 32 OrElse AscW(c) >= 127 Then
-                        sb.Append("\u").Append(AscW(c).ToString("X4"))
-                    Else
-                        sb.Append(c)
-                    End If
-            End Select
+            Dim code As Integer = AscW(c)
+            Dim simple As Integer = Array.IndexOf(New Integer() {0, 7, 8, 9, 10, 11, 12, 13}, code)
+            If c = "\"c OrElse c = quote Then
+                sb.Append("\"c).Append(c)
+            ElseIf simple >= 0 Then
+                sb.Append("\"c).Append("0abtnvfr"(simple))
+            ElseIf code < 32 OrElse code >= 127 Then
+                sb.Append("\u").Append(code.ToString("X4"))
+            Else
+                sb.Append(c)
+            End If
         Next
         Return sb.Append(quote).ToString()
     End Function
