@@ -1,6 +1,7 @@
 Imports System.IO
 Imports Microsoft.Languages.CSharp
 Imports Microsoft.Modeling.Languages
+Imports Microsoft.Modeling.Languages.Namespaces
 Imports Microsoft.Modeling.Preprocessor
 Imports Xunit
 
@@ -47,6 +48,13 @@ Public Class PreprocessorTests
         Assert.Equal(New Integer() {taken}, active.ToArray())
     End Sub
 
+    ''' <summary>|| binds looser than &amp;&amp;, and &amp;&amp; looser than ==.</summary>
+    <Fact>
+    Public Sub OperatorsBindAsInCSharp()
+        Assert.Equal(New String() {"", "a", "", "", "", ""}, _
+            Run("#if true || false && false" & vbLf & "a" & vbLf & "#endif" & vbLf & "#if false && false == false" & vbLf & "b" & vbLf & "#endif"))
+    End Sub
+
     <Fact>
     Public Sub NestedIfInsideSkippedBlockStaysSkipped()
         Assert.Equal(New String() {"", "", "", "", "", "", "after"}, _
@@ -57,6 +65,21 @@ Public Class PreprocessorTests
     Public Sub UndefTakesASymbolBack()
         Assert.Equal(New String() {"", "", "", "", "", "", "gone", ""}, _
             Run("#define A" & vbLf & "#undef A" & vbLf & "#if A" & vbLf & "kept" & vbLf & "#else" & vbLf & "#endif" & vbLf & "gone" & vbLf))
+    End Sub
+
+    ''' <summary>
+    ''' Through the C# parser: the bad code under a false #if is not reported, the syntax error
+    ''' after it is, at its line and column in the file.
+    ''' </summary>
+    <Fact>
+    Public Sub SyntaxErrorAfterASkippedBlockKeepsItsLine()
+        Dim messages As New StringWriter()
+        Dim reporter As New ErrorReporter(messages)
+        Dim source As String = "class A {" & vbLf & "#if NOTDEFINED" & vbLf & "  int = = ;" & vbLf & "#endif" & vbLf & "  int x = ;" & vbLf & "}"
+        Dim parser As LexerParser = New CCSharp20Parser()
+        parser.Parse(Of CompilationUnit)("t.cs", New Preprocessor("t.cs", New CSharpPreprocessorParser, New StringReader(source), Nothing, reporter), reporter)
+        Assert.Equal(1, reporter.ErrorCount)
+        Assert.StartsWith("t.cs(5,11): error: ", messages.ToString())
     End Sub
 
     <Fact>
