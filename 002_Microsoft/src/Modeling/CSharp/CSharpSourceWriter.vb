@@ -321,7 +321,7 @@ Public Class CSharpSourceWriter
         If signature IsNot Nothing Then
             If signature.Parameters IsNot Nothing Then
                 For Each p As FixedParameter In signature.Parameters
-                    items.Add(AttributesInline(p.Attributes) & ModifierText(p.Modifier) & TypeText(p.Type) & " " & p.Name.GetTextString())
+                    items.Add(AttributesInline(p.Attributes) & ModifierText(p.Modifier) & TypeText(p.Type) & " " & Name(p.Name.GetTextString()))
                 Next
             End If
             Dim pa As ParameterArray = signature.ParameterArray
@@ -736,7 +736,7 @@ Public Class CSharpSourceWriter
         If TypeOf e Is Literal Then
             Return LiteralText(DirectCast(e, Literal))
         ElseIf TypeOf e Is SimpleName Then
-            Return DirectCast(e, SimpleName).Name
+            Return Name(DirectCast(e, SimpleName).Name)
         ElseIf TypeOf e Is MemberAccess Then
             Dim m As MemberAccess = DirectCast(e, MemberAccess)
             Dim container As String
@@ -745,7 +745,7 @@ Public Class CSharpSourceWriter
             Else
                 container = TypeText(DirectCast(m.Container, IScopeExpression), True, False)
             End If
-            Return container & "." & m.MemberName
+            Return container & "." & Name(m.MemberName)
         ElseIf TypeOf e Is BinaryExpression Then
             Dim b As BinaryExpression = DirectCast(e, BinaryExpression)
             Dim p As Integer = _binaryPrecedence(b.Operator)
@@ -834,7 +834,7 @@ Public Class CSharpSourceWriter
                     Dim value As String = Expr(m.Value)
                     Dim named As Boolean = (TypeOf m.Value Is SimpleName AndAlso DirectCast(m.Value, SimpleName).Name = m.Name) _
                         OrElse (TypeOf m.Value Is MemberAccess AndAlso DirectCast(m.Value, MemberAccess).MemberName = m.Name)
-                    items.Add(If(named, value, m.Name & " = " & value))
+                    items.Add(If(named, value, Name(m.Name) & " = " & value))
                 Next
             End If
             Return "new " & BracedList(String.Join(", ", items.ToArray()))
@@ -843,6 +843,14 @@ Public Class CSharpSourceWriter
             Return FromText(q.From.Type, q.From.Identifier, q.From.Source) & QueryBodyText(q.Body)
         End If
         Throw New NotSupportedException("no C# for " & e.GetType().Name)
+    End Function
+
+    ''' <summary>
+    ''' A name as C# can write it: the names type checking makes for a query's transparent
+    ''' identifiers ("&lt;&gt;h__TransparentIdentifier0") get "_" for "&lt;" and "&gt;".
+    ''' </summary>
+    Private Shared Function Name(ByVal text As String) As String
+        Return text.Replace("<"c, "_"c).Replace(">"c, "_"c)
     End Function
 
     Private Shared Function BracedList(ByVal items As String) As String
@@ -881,7 +889,7 @@ Public Class CSharpSourceWriter
         If c.ImplicitlyTyped Then
             Dim names As New List(Of String)
             For Each p As FixedParameter In c.Signature.Parameters
-                names.Add(p.Name.GetTextString())
+                names.Add(Name(p.Name.GetTextString()))
             Next
             params = String.Join(", ", names.ToArray())
             If names.Count <> 1 Then params = "(" & params & ")"
