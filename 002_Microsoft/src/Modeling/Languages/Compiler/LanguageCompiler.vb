@@ -119,10 +119,6 @@ Partial Public Class LanguageCompiler
     Public Sub GenerateAsm(ByVal asmFile As String, ByVal assemblyName As String, ByVal moduleName As String)
         Throw New NotImplementedException("the IL listing is not implemented yet")
     End Sub
-
-    Public Sub GenerateSource(ByVal dir As String)
-        Throw New NotImplementedException("source generation is not implemented yet")
-    End Sub
 End Class
 
 ''' <summary>
