@@ -9,11 +9,16 @@ Imports Xunit
 
 ''' <summary>Runs qc (CCSharpCompiler.Execute) on C# sources and the programs it writes under mono.</summary>
 Friend Module Qc
-    ''' <summary>Runs qc and returns its exit code, standard output and standard error.</summary>
-    Public Function Run(ByVal ParamArray args As String()) As Tuple(Of Integer, String, String)
+    ''' <summary>The compiler reads NUMBER_OF_PROCESSORS, which only Windows sets.</summary>
+    Public Sub SetProcessorCount()
         If Environment.GetEnvironmentVariable("NUMBER_OF_PROCESSORS") Is Nothing Then
             Environment.SetEnvironmentVariable("NUMBER_OF_PROCESSORS", Environment.ProcessorCount.ToString())
         End If
+    End Sub
+
+    ''' <summary>Runs qc and returns its exit code, standard output and standard error.</summary>
+    Public Function Run(ByVal ParamArray args As String()) As Tuple(Of Integer, String, String)
+        SetProcessorCount()
         Dim out As New StringWriter(), err As New StringWriter()
         Dim oldOut As TextWriter = Console.Out, oldErr As TextWriter = Console.Error
         Console.SetOut(out)
@@ -46,6 +51,29 @@ Friend Module Qc
         Return Execute(exe, "")
     End Function
 
+    ''' <summary>
+    ''' CompileAndRun, and the same for the C# that qc regenerates from the source (Target = Source),
+    ''' which must print the same.
+    ''' </summary>
+    Public Function CompileAndRunBothWays(ByVal text As String, ByVal ParamArray options As String()) As String
+        Dim output As String = CompileAndRun(text, options)
+        Assert.Equal(output, CompileAndRun(Regenerated(text), options))
+        Return output
+    End Function
+
+    ''' <summary>The C# source qc writes for the text with Target = Source.</summary>
+    Public Function Regenerated(ByVal text As String) As String
+        Dim file As String = Source(text)
+        Dim dir As String = "qc-src-" & Guid.NewGuid().ToString("N")
+        SetProcessorCount()
+        Dim compiler As New CCSharpCompiler() With {.Target = CCSharpCompiler.TargetType.Source, .GeneratedSourceDir = dir}
+        Dim log As New StringWriter()
+        Assert.True(compiler.Execute({file}, New ErrorReporter(log)) = 0, log.ToString())
+        Dim result As String = IO.File.ReadAllText(Path.Combine(dir, file))
+        Directory.Delete(dir, True)
+        Return result
+    End Function
+
     Public Function Execute(ByVal exe As String, ByVal arguments As String) As String
         Dim info As New ProcessStartInfo("mono", exe & " " & arguments)
         info.UseShellExecute = False
@@ -63,7 +91,7 @@ Public Class CodeGenTests
 
     <Fact>
     Public Sub ClassesInterfacesStructsEnumsAndStatics()
-        Dim output As String = CompileAndRun(
+        Dim output As String = CompileAndRunBothWays(
             "using System; using System.Collections.Generic;" & vbLf &
             "namespace N.M {" & vbLf &
             "interface IShape { double Area(); string Name { get; } }" & vbLf &
@@ -97,13 +125,13 @@ Public Class CodeGenTests
             "  int x = int.MaxValue; try { x = x + 1; System.Console.WriteLine(x); } catch (System.OverflowException) { System.Console.WriteLine(""overflow""); }" & vbLf &
             "  try { checked { int y = int.MinValue; y--; } } catch (System.OverflowException) { System.Console.WriteLine(""checked block""); } } }"
         Dim expected As String = "195 18000000 -3 -1 -4 4000000001 1103511627776 6000000000000000000" & vbLf & "3.375 3.8 66C44cTrue2.5" & vbLf & "123? 3-y" & vbLf
-        Assert.Equal(expected & "-2147483648" & vbLf & "checked block" & vbLf & "exit 0", CompileAndRun(text))
-        Assert.Equal(expected & "overflow" & vbLf & "checked block" & vbLf & "exit 0", CompileAndRun(text, "-checked"))
+        Assert.Equal(expected & "-2147483648" & vbLf & "checked block" & vbLf & "exit 0", CompileAndRunBothWays(text))
+        Assert.Equal(expected & "overflow" & vbLf & "checked block" & vbLf & "exit 0", CompileAndRunBothWays(text, "-checked"))
     End Sub
 
     <Fact>
     Public Sub ArraysCollectionsExceptionsDelegatesAndEvents()
-        Dim output As String = CompileAndRun(
+        Dim output As String = CompileAndRunBothWays(
             "using System; using System.Collections.Generic;" & vbLf &
             "class Res : IDisposable { string n; public Res(string n) { this.n = n; } public void Dispose() { Console.Write(""close "" + n + "";""); } }" & vbLf &
             "class MyError : Exception { public MyError(string m) : base(m) { } }" & vbLf &

@@ -13,30 +13,12 @@ Public Class DriverTests
 
     Public Sub New()
         Directory.CreateDirectory(_dir)
-        If Environment.GetEnvironmentVariable("NUMBER_OF_PROCESSORS") Is Nothing Then
-            Environment.SetEnvironmentVariable("NUMBER_OF_PROCESSORS", Environment.ProcessorCount.ToString())
-        End If
     End Sub
 
     Private Function WriteFile(ByVal name As String, ByVal text As String) As String
         Dim fileName As String = Path.Combine(_dir, name)
         File.WriteAllText(fileName, text)
         Return fileName
-    End Function
-
-    ''' <summary>Runs qc and returns its exit code, standard output and standard error.</summary>
-    Private Shared Function Run(ByVal ParamArray args As String()) As Tuple(Of Integer, String, String)
-        Dim out As New StringWriter(), err As New StringWriter()
-        Dim oldOut As TextWriter = Console.Out, oldErr As TextWriter = Console.Error
-        Console.SetOut(out)
-        Console.SetError(err)
-        Try
-            Dim code As Integer = New CCSharpCompiler().Execute(args, New ErrorReporter(Nothing))
-            Return Tuple.Create(code, out.ToString(), err.ToString())
-        Finally
-            Console.SetOut(oldOut)
-            Console.SetError(oldErr)
-        End Try
     End Function
 
     <Fact>

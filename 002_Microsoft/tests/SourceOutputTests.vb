@@ -100,14 +100,7 @@ Public Class SourceOutputTests
             "class P { static void Main() { int a = 7, b = 3, c = 2; long x = 5; object o = a;" & vbLf &
             "  System.Console.WriteLine((a + b) * c + "" "" + (a - (b - c)) + "" "" + ((a - b) - c) + "" "" + -(a) + "" "" + -(a - b) + "" "" + -(-a));" & vbLf &
             "  System.Console.WriteLine((int)(x + b) + "" "" + (double)-a / c + "" "" + ((int)o).ToString() + (a < b ? a : b) + (a << (b - c)) + ((a & b) == 3)); } }")
-        Dim dir As String = "qc-src-" & Guid.NewGuid().ToString("N")
-        If Environment.GetEnvironmentVariable("NUMBER_OF_PROCESSORS") Is Nothing Then Environment.SetEnvironmentVariable("NUMBER_OF_PROCESSORS", "1")
-        Dim compiler As New CCSharpCompiler() With {.Target = CCSharpCompiler.TargetType.Source, .GeneratedSourceDir = dir}
-        Dim log As New StringWriter()
-        Assert.True(compiler.Execute({file}, New ErrorReporter(log)) = 0, log.ToString())
-        Dim regenerated As String = Path.Combine(dir, file)
-        Dim text As String = IO.File.ReadAllText(regenerated)
-        Directory.Delete(dir, True)
+        Dim text As String = Regenerated(IO.File.ReadAllText(file))
         For Each expected As String In {"(a + b) * c", "a - (b - c)", "a - b - c", "-a + ", "-(a - b)", "-(-a)", "(int)(x + b)", "(double)-a / c", "((int)o).ToString()", "(a < b ? a : b)", "a << b - c", "(a & b) == 3"}
             Assert.Contains(expected, text)
         Next
