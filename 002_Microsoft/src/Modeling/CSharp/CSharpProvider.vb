@@ -195,6 +195,8 @@ Public Class CSharpProvider
     ''' </summary>
     Public Function Implicit(ByVal from As Type, ByVal source As Expression, ByVal target As Type) As Boolean
         If target Is Nothing Then Return False
+        Dim closure As Boolean
+        If ImplicitClosure(source, target, closure) Then Return closure
         If source IsNot Nothing AndAlso TypeOf source.Symbol Is MethodGroup AndAlso source.ResultType Is Nothing Then
             Return IsDelegate(target) AndAlso _compiler.ResolveMethodGroup(DirectCast(source.Symbol, MethodGroup), target) IsNot Nothing
         End If
@@ -675,6 +677,7 @@ Public Class CSharpProvider
             If m.HasParamArray AndAlso i >= n - 1 AndAlso Not (args.Count = n AndAlso args(i).Type.IsArray) Then p = p.GetElementType()
             If Not Infer(args(i).Type, p, gps, result) Then Return Nothing
         Next
+        If Not InferFromClosures(m, args, gps, result) Then Return Nothing
         For Each t As Type In result
             If t Is Nothing Then Return Nothing
         Next

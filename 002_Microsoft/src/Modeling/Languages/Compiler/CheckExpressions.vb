@@ -55,6 +55,7 @@ Partial Public Class LanguageCompiler
     Private Function Coerce(ByVal e As IExpression, ByVal t As Type) As Boolean
         Dim x As Expression = DirectCast(e, Expression)
         If t Is Nothing Then Return False
+        If TypeOf x Is ClosureExpression AndAlso x.ResultType Is Nothing Then Return ConvertClosure(DirectCast(x, ClosureExpression), t)
         If TypeOf x.Symbol Is MethodGroup AndAlso x.ResultType Is Nothing Then
             Dim g As MethodGroup = DirectCast(x.Symbol, MethodGroup)
             If t.BaseType IsNot GetType(MulticastDelegate) Then
@@ -146,6 +147,7 @@ Partial Public Class LanguageCompiler
                 Return False
             End If
             x.ResultType = _type
+            NoteThisCapture(x)
             Return True
         ElseIf TypeOf x Is BaseAccess Then
             If _isStatic OrElse _type Is Nothing Then
@@ -153,6 +155,7 @@ Partial Public Class LanguageCompiler
                 Return False
             End If
             x.ResultType = _type.BaseType
+            NoteThisCapture(x)
             Return True
         ElseIf TypeOf x Is UnaryExpression Then
             Return BindUnary(DirectCast(x, UnaryExpression))
@@ -254,9 +257,9 @@ Partial Public Class LanguageCompiler
         ElseIf TypeOf x Is VariableReference Then
             ReportError(x, "ref and out are only valid on arguments")
         ElseIf TypeOf x Is ClosureExpression Then
-            NotSupported(x, If(DirectCast(x, ClosureExpression).IsLambda, "lambda expressions", "anonymous methods"))
+            Return BindClosure(DirectCast(x, ClosureExpression))
         ElseIf TypeOf x Is AnonymousObjectCreationExpression Then
-            NotSupported(x, "anonymous types")
+            Return BindAnonymousObject(DirectCast(x, AnonymousObjectCreationExpression))
         ElseIf TypeOf x Is DereferenceExpression OrElse TypeOf x Is AddressOfExpression Then
             NotSupported(x, "pointer operations (unsafe code)")
         Else
@@ -272,6 +275,7 @@ Partial Public Class LanguageCompiler
             If s.Locals IsNot Nothing Then
                 Dim v As Object = Nothing
                 If s.Locals.TryGetValue(e.Name, v) Then
+                    NoteCapture(v, s, e)
                     e.Symbol = v
                     If TypeOf v Is LocalSymbol Then
                         Dim l As LocalSymbol = DirectCast(v, LocalSymbol)
@@ -287,6 +291,7 @@ Partial Public Class LanguageCompiler
                 End If
             ElseIf s.Type IsNot Nothing Then
                 Dim members As List(Of MemberSymbol) = LookupMembers(s.Type, e.Name)
+                If members.Count > 0 Then NoteMembersCapture(members, e)
                 If members.Count > 0 Then Return BindMember(e, members, Nothing, True)
             End If
             s = s.Parent
@@ -330,6 +335,7 @@ Partial Public Class LanguageCompiler
             If container Is Nothing Then Return False
         End If
         Dim members As List(Of MemberSymbol) = LookupMembers(container, e.MemberName)
+        If BindExtensionGroup(e, members, instance) Then Return True
         If members.Count = 0 Then
             If instance Is Nothing Then
                 Dim nested As Type = LookupNestedType(container, e.MemberName, 0)
@@ -443,13 +449,17 @@ Partial Public Class LanguageCompiler
     End Function
 
     Private Function BindInvocation(ByVal e As InvocationExpression) As Boolean
-        If Not Bind(e.Target) Then Return False
+        Dim savedTarget As IExpression = _invocationTarget
+        _invocationTarget = InvocationTarget(e.Target)
+        Dim bound As Boolean = Bind(e.Target)
+        _invocationTarget = savedTarget
+        If Not bound Then Return False
         Dim t As Expression = DirectCast(e.Target, Expression)
         Dim m As MethodSymbol
         If t.ResultType Is Nothing AndAlso TypeOf t.Symbol Is MethodGroup Then
             Dim g As MethodGroup = DirectCast(t.Symbol, MethodGroup)
-            m = ResolveCall(g.Methods, g, e.Arguments, e, g.Methods(0).Name, g.TypeArguments)
-            If m Is Nothing OrElse Not CheckStaticUse(e, m, g) Then Return False
+            m = If(IsExtensionGroup(g), ResolveExtensionCall(g, e), ResolveCall(g.Methods, g, e.Arguments, e, g.Methods(0).Name, g.TypeArguments))
+            If m Is Nothing OrElse Not (IsExtensionGroup(g) OrElse CheckStaticUse(e, m, g)) Then Return False
         ElseIf IsValue(t) AndAlso t.ResultType IsNot Nothing AndAlso t.ResultType.BaseType Is GetType(MulticastDelegate) Then
             Dim invoke As MethodSymbol = FindInvoke(t.ResultType)
             m = ResolveCall(New List(Of MethodSymbol)(New MethodSymbol() {invoke}), Nothing, e.Arguments, e, "Invoke", Nothing)
@@ -504,10 +514,7 @@ Partial Public Class LanguageCompiler
     End Function
 
     Private Function BindAlloc(ByVal e As AllocExpression) As Boolean
-        If e.Initializer IsNot Nothing OrElse e.Arguments Is Nothing AndAlso TypeOf e.Type Is Languages.ScopeExpression AndAlso False Then
-            NotSupported(e, "object and collection initializers")
-            Return False
-        End If
+        If e.Initializer IsNot Nothing Then Return BindInitializedAlloc(e)
         Dim t As Type = ResolveType(e.Type, _scope)
         If t Is Nothing Then Return False
         e.ResultType = t
@@ -793,7 +800,7 @@ Partial Public Class LanguageCompiler
         Dim x As Expression = DirectCast(e.Operand, Expression)
         e.ResultType = t
         MarkChecked(e)
-        If TypeOf x.Symbol Is MethodGroup AndAlso x.ResultType Is Nothing Then Return Coerce(x, t)
+        If (TypeOf x.Symbol Is MethodGroup OrElse TypeOf x Is ClosureExpression) AndAlso x.ResultType Is Nothing Then Return Coerce(x, t)
         If Not _provider.Explicit(x.ResultType, x, t) Then
             ReportError(e, "Cannot convert type '" & If(x.ResultType Is Nothing, "<null>", N(x.ResultType)) & "' to '" & N(t) & "'")
             Return False

@@ -142,8 +142,9 @@ Partial Public Class LanguageCompiler
         m.Parameters = ps
         If m.IsConstructor AndAlso Not m.IsStatic AndAlso t.Kind = TypeKind.Class Then CheckConstructorInitializer(t, m)
         If m.Body Is Nothing Then Return
+        BeginIterator(m)
         Dim reachable As Boolean = CheckStatement(m.Body)
-        If reachable AndAlso m.ReturnType IsNot GetType(Void) Then
+        If reachable AndAlso m.ReturnType IsNot GetType(Void) AndAlso Not IsIterator(m) Then
             ReportError(If(m.Declaration IsNot Nothing AndAlso TypeOf m.Declaration Is MethodDeclaration, CType(DirectCast(m.Declaration, MethodDeclaration).Header.Name, IAst), CType(If(m.Declaration, m.Body), IAst)), "'" & m.Signature() & "': not all code paths return a value")
         End If
         For i As Integer = 0 To ps.Count - 1
@@ -363,7 +364,7 @@ Partial Public Class LanguageCompiler
         ElseIf TypeOf s Is LabeledStatement OrElse TypeOf s Is GotoStatement Then
             NotSupported(s, "goto statements and labels")
         ElseIf TypeOf s Is YieldReturnStatement OrElse TypeOf s Is YieldBreakStatement Then
-            NotSupported(s, "iterators (yield)")
+            Return CheckYield(s)
         ElseIf TypeOf s Is FixedStatement Then
             NotSupported(s, "unsafe code (fixed)")
         ElseIf TypeOf s Is StaticInterleaveStatement OrElse TypeOf s Is DynamicInterleaveStatement Then
@@ -375,6 +376,7 @@ Partial Public Class LanguageCompiler
     End Function
 
     Private Sub CheckLocalDeclaration(ByVal d As LocalVariableDeclaration)
+        If CheckVarDeclaration(d) Then Return
         Dim t As Type = ResolveType(d.Type, _scope)
         For Each v As LocalVariableDeclarator In d.Declarators
             If t IsNot Nothing AndAlso v.Initializer IsNot Nothing Then CheckInitializer(v.Initializer, t)
@@ -383,6 +385,7 @@ Partial Public Class LanguageCompiler
     End Sub
 
     Private Sub CheckReturn(ByVal r As ReturnStatement)
+        If CheckSpecialReturn(r) Then Return
         If _finallyDepth > 0 Then ReportError(r, "Control cannot leave the body of a finally clause")
         If _method Is Nothing Then
             ReportError(r, "A return statement is not allowed here")
@@ -424,7 +427,7 @@ Partial Public Class LanguageCompiler
         If Not Check(f.Collection) Then Return
         Dim ct As Type = ResultOf(f.Collection)
         Dim info As New ForeachInfo()
-        Dim varType As Type = ResolveType(f.VariableType, _scope)
+        Dim varType As Type = If(IsVar(f.VariableType), Nothing, ResolveType(f.VariableType, _scope))
         If ct Is Nothing Then
             ReportError(f.Collection, "foreach statement cannot operate on this expression")
             Return

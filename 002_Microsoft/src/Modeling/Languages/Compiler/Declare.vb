@@ -192,10 +192,9 @@ Partial Public Class LanguageCompiler
         If sig IsNot Nothing Then
             If sig.Parameters IsNot Nothing Then
                 For Each p As FixedParameter In sig.Parameters
-                    If p.Modifier = VariableProperty.This Then NotSupported(p, "extension methods")
                     Dim t As Type = ResolveType(p.Type, scope)
                     If t Is Nothing Then ok = False
-                    ts.Add(t) : ms.Add(p.Modifier) : ns.Add(p.Name.GetTextString())
+                    ts.Add(t) : ms.Add(If(p.Modifier = VariableProperty.This, VariableProperty.None, p.Modifier)) : ns.Add(p.Name.GetTextString())
                 Next
             End If
             If sig.ParameterArray IsNot Nothing Then
@@ -366,6 +365,7 @@ Partial Public Class LanguageCompiler
             Dim m As MethodSymbol = NewMethod(h.Name.Name, t, d, h.Modifiers, ResolveType(h.ReturnType, scope), h.Parameters, scope, False, Nothing, Nothing)
             If m Is Nothing Then Return
             m.Body = d.Body
+            DeclareExtension(t, m, h.Parameters, d)
             CheckModifiers(t, m, d, d.Body IsNot Nothing)
             AddMember(t, m, h.Name)
         ElseIf TypeOf member Is ConstructorDeclaration Then

@@ -15,6 +15,7 @@ Partial Public Class LanguageCompiler
     Private _created As New List(Of SourceType)
 
     Private Sub EmitAll()
+        AddGeneratedTypes()
         For Each t As SourceType In _context.Types
             DefineType(t)
         Next
@@ -22,6 +23,7 @@ Partial Public Class LanguageCompiler
             DefineMembers(t)
         Next
         For Each t As SourceType In _context.Types
+            If t.Declarations.Count = 0 Then Continue For
             For Each b As CustomAttributeBuilder In AttributeBuilders(t.Declarations(0).Attributes)
                 t.Builder.SetCustomAttribute(b)
             Next
@@ -37,6 +39,7 @@ Partial Public Class LanguageCompiler
         For Each t As SourceType In _context.Types
             CreateType(t)
         Next
+        CreateIteratorTypes()
         If _module.ScopeName.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then
             For Each t As SourceType In _context.Types
                 For Each m As MemberSymbol In t.Members
@@ -150,7 +153,7 @@ Partial Public Class LanguageCompiler
                 If p.ParameterTypes.Length > 0 Then hasIndexer = True
                 If p.Getter IsNot Nothing Then p.Builder.SetGetMethod(DefineMethod(t, p.Getter))
                 If p.Setter IsNot Nothing Then p.Builder.SetSetMethod(DefineMethod(t, p.Setter))
-                For Each b As CustomAttributeBuilder In AttributeBuilders(DirectCast(p.Declaration, ModifiedDeclaration).Attributes)
+                For Each b As CustomAttributeBuilder In AttributeBuilders(TryCast(p.Declaration, ModifiedDeclaration)?.Attributes)
                     p.Builder.SetCustomAttribute(b)
                 Next
             ElseIf TypeOf m Is EventSymbol Then
@@ -298,6 +301,7 @@ Partial Public Class LanguageCompiler
     End Function
 
     Private Sub EmitBody(ByVal t As SourceType, ByVal m As MethodSymbol)
+        If EmitSpecialBody(t, m) Then Return
         Dim gen As ILGenerator = If(TypeOf m.Builder Is ConstructorBuilder, DirectCast(m.Builder, ConstructorBuilder).GetILGenerator(), DirectCast(m.Builder, MethodBuilder).GetILGenerator())
         _il = New ILWriter(gen, Nothing)
         _emitMethod = m
@@ -305,6 +309,7 @@ Partial Public Class LanguageCompiler
         _returnLabel = _il.DefineLabel()
         _returnLocal = If(m.ReturnType Is GetType(Void), Nothing, _il.DeclareLocal(ClrType(m.ReturnType)))
         _emitTryDepth = 0
+        BeginBody(m)
         If m.IsConstructor Then
             Dim target As Object = Nothing
             _info.TryGetValue(m, target)

@@ -72,7 +72,10 @@ Partial Public Class LanguageCompiler
             Dim target As Expression = DirectCast(i.Target, Expression)
             If TypeOf target Is GenericMethodExpression Then target = DirectCast(DirectCast(target, GenericMethodExpression).Method, Expression)
             Dim g As MethodGroup = TryCast(target.Symbol, MethodGroup)
-            If g Is Nothing Then
+            Dim extensionArguments As List(Of IExpression) = Nothing
+            If _extensionCalls.TryGetValue(i, extensionArguments) Then
+                EmitCall(m, Nothing, extensionArguments, i)
+            ElseIf g Is Nothing Then
                 EmitCall(m, target, i.Arguments, i)
             Else
                 EmitCall(m, If(m.IsStatic, Nothing, g.Instance), i.Arguments, i)
@@ -124,6 +127,12 @@ Partial Public Class LanguageCompiler
             _il.Emit(OpCodes.Call, GetType(Type).GetMethod("GetTypeFromHandle"))
         ElseIf TypeOf x Is DefaultValueExpression Then
             EmitDefault(x.ResultType)
+        ElseIf TypeOf x Is ClosureExpression Then
+            EmitClosure(DirectCast(x, ClosureExpression))
+        ElseIf TypeOf x Is AnonymousObjectCreationExpression Then
+            EmitAnonymousObject(DirectCast(x, AnonymousObjectCreationExpression))
+        ElseIf TypeOf x Is AllocExpression AndAlso DirectCast(x, AllocExpression).Initializer IsNot Nothing Then
+            EmitInitializedAlloc(DirectCast(x, AllocExpression))
         ElseIf TypeOf x Is AllocExpression Then
             Dim a As AllocExpression = DirectCast(x, AllocExpression)
             If a.ResultType.BaseType Is GetType(MulticastDelegate) Then
@@ -243,6 +252,7 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>Pushes the address of a variable (a temporary holds a value that is no variable).</summary>
     Private Sub EmitAddress(ByVal x As Expression)
+        If CapturedAddress(x) Then Return
         Dim s As Object = x.Symbol
         If TypeOf s Is LocalSymbol AndAlso Not DirectCast(s, LocalSymbol).IsConstant Then
             _il.Emit(OpCodes.Ldloca, LocalSlot(DirectCast(s, LocalSymbol)))
@@ -293,7 +303,8 @@ Partial Public Class LanguageCompiler
         lv.Target = x
         lv.Symbol = x.Symbol
         Dim s As Object = x.Symbol
-        If TypeOf s Is ParameterSymbol AndAlso DirectCast(s, ParameterSymbol).Mode <> VariableProperty.None Then
+        If CapturedPrefix(lv) Then
+        ElseIf TypeOf s Is ParameterSymbol AndAlso DirectCast(s, ParameterSymbol).Mode <> VariableProperty.None Then
             _il.EmitArgument(OpCodes.Ldarg, DirectCast(s, ParameterSymbol).Index)
             lv.Prefix.Add(ClrType(DirectCast(s, ParameterSymbol).Type).MakeByRefType())
         ElseIf TypeOf s Is FieldSymbol AndAlso Not DirectCast(s, FieldSymbol).IsStatic Then

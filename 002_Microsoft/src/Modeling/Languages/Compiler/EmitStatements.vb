@@ -34,6 +34,7 @@ Partial Public Class LanguageCompiler
         ElseIf TypeOf s Is LocalVariableDeclaration Then
             For Each v As LocalVariableDeclarator In DirectCast(s, LocalVariableDeclaration).Declarators
                 Dim l As LocalSymbol = DirectCast(_info(v), LocalSymbol)
+                If EmitCapturedDeclarator(l, v.Initializer) Then Continue For
                 Dim slot As LocalBuilder = LocalSlot(l)
                 If v.Initializer IsNot Nothing Then
                     EmitInitializer(v.Initializer, l.Type)
@@ -124,6 +125,8 @@ Partial Public Class LanguageCompiler
             EndTry()
         ElseIf TypeOf s Is UsingStatement Then
             EmitUsing(DirectCast(s, UsingStatement))
+        ElseIf TypeOf s Is YieldReturnStatement OrElse TypeOf s Is YieldBreakStatement Then
+            EmitYield(s)
         End If
     End Sub
 
@@ -170,7 +173,7 @@ Partial Public Class LanguageCompiler
 
     Private Sub EmitForeach(ByVal f As ForeachStatement)
         Dim info As ForeachInfo = DirectCast(_info(f), ForeachInfo)
-        Dim variable As LocalBuilder = LocalSlot(info.Variable)
+        DeclareCaptured(info.Variable)
         Dim ct As Type = ResultOf(f.Collection)
         If ct.IsArray AndAlso ct.GetArrayRank() = 1 Then
             Dim arr As LocalBuilder = _il.DeclareLocal(ClrType(ct))
@@ -184,7 +187,7 @@ Partial Public Class LanguageCompiler
                             _il.Emit(OpCodes.Ldloc, index)
                             _il.Emit(OpCodes.Ldelem, ClrType(info.ElementType))
                             EmitConvert(info.ElementType, info.Variable.Type, False)
-                            _il.Emit(OpCodes.Stloc, variable)
+                            StoreLocal(info.Variable, False)
                         End Sub, Sub()
                                      _il.Emit(OpCodes.Ldloc, index)
                                      _il.Emit(OpCodes.Ldloc, arr)
@@ -233,7 +236,7 @@ Partial Public Class LanguageCompiler
                         loadEnumerator()
                         _il.Emit(If(enumeratorType.IsValueType, OpCodes.Call, OpCodes.Callvirt), current)
                         EmitConvert(If(ct.IsArray, GetType(Object), info.ElementType), info.Variable.Type, False)
-                        _il.Emit(OpCodes.Stloc, variable)
+                        StoreLocal(info.Variable, False)
                     End Sub, Sub()
                                  loadEnumerator()
                                  _il.Emit(If(enumeratorType.IsValueType, OpCodes.Call, OpCodes.Callvirt), moveNext)
@@ -328,7 +331,7 @@ Partial Public Class LanguageCompiler
                 _il.BeginCatchBlock(ClrType(If(DirectCast(et, Type), GetType(Object))))
                 Dim local As Object = Nothing
                 If _info.TryGetValue(c.Body, local) Then
-                    _il.Emit(OpCodes.Stloc, LocalSlot(DirectCast(local, LocalSymbol)))
+                    StoreLocal(DirectCast(local, LocalSymbol), True)
                 Else
                     _il.Emit(OpCodes.Pop)
                 End If

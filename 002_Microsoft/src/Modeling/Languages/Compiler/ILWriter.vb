@@ -31,12 +31,13 @@ Public Class ILWriter
     End Sub
 
     Public Function DeclareLocal(ByVal t As Type) As LocalBuilder
-        Dim l As LocalBuilder = _il.DeclareLocal(t)
+        Dim l As LocalBuilder = HoistLocal(_il.DeclareLocal(t))
         If _text IsNot Nothing Then _text.WriteLine("    .local " & l.LocalIndex & " " & t.ToString())
         Return l
     End Function
 
     Public Sub Emit(ByVal op As OpCode)
+        If MapThis(op) Then Return
         _il.Emit(op)
         Write(op, Nothing)
     End Sub
@@ -91,12 +92,14 @@ Public Class ILWriter
     End Sub
 
     Public Sub Emit(ByVal op As OpCode, ByVal operand As LocalBuilder)
+        If MapLocal(op, operand) Then Return
         _il.Emit(op, operand)
         Write(op, operand.LocalIndex.ToString())
     End Sub
 
     ''' <summary>An argument instruction (ldarg, ldarga, starg) for argument <paramref name="index"/>.</summary>
     Public Sub EmitArgument(ByVal op As OpCode, ByVal index As Integer)
+        If MapArgument(op, index) Then Return
         _il.Emit(op, CShort(index))
         Write(op, index.ToString())
     End Sub
@@ -104,19 +107,24 @@ Public Class ILWriter
     Public Sub BeginExceptionBlock()
         _il.BeginExceptionBlock()
         If _text IsNot Nothing Then _text.WriteLine("    .try {")
+        BeginIteratorTry()
     End Sub
 
     Public Sub BeginCatchBlock(ByVal t As Type)
+        EndIteratorTryBody()
         _il.BeginCatchBlock(t)
         If _text IsNot Nothing Then _text.WriteLine("    } catch " & t.ToString() & " {")
     End Sub
 
     Public Sub BeginFinallyBlock()
+        EndIteratorTryBody()
         _il.BeginFinallyBlock()
         If _text IsNot Nothing Then _text.WriteLine("    } finally {")
+        GuardIteratorFinally()
     End Sub
 
     Public Sub EndExceptionBlock()
+        EndIteratorTry()
         _il.EndExceptionBlock()
         If _text IsNot Nothing Then _text.WriteLine("    }")
     End Sub

@@ -104,10 +104,12 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>Reports an error at the node's position.</summary>
     Friend Sub ReportError(ByVal node As IAst, ByVal message As String)
+        If Suppressed() Then Return
         _reporter.ReportError(node.FileName, node.StartLine, node.StartColumn, message)
     End Sub
 
     Friend Sub ReportError(ByVal token As ParseTokenReference, ByVal message As String)
+        If Suppressed() Then Return
         _reporter.ReportError(token.FileName, token.StartLine, token.StartColumn, message)
     End Sub
 

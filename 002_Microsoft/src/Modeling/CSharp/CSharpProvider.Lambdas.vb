@@ -1,0 +1,71 @@
+Imports Microsoft.Modeling.Languages
+Imports Microsoft.Modeling.Languages.Expressions
+
+Namespace Modeling.CSharp
+
+' The rules for anonymous functions: their conversion to delegate types and the second phase of
+' type inference, where a lambda's return type fixes type parameters once its parameters' are.
+Partial Public Class CSharpProvider
+
+    ''' <summary>Hook of Implicit: an unbound anonymous function converts to a delegate type its body binds with.</summary>
+    Private Function ImplicitClosure(ByVal source As Expression, ByVal target As Type, ByRef result As Boolean) As Boolean
+        Dim e As ClosureExpression = TryCast(source, ClosureExpression)
+        If e Is Nothing OrElse e.ResultType IsNot Nothing Then Return False
+        result = _compiler.ClosureConvertible(e, target)
+        Return True
+    End Function
+
+    ''' <summary>Does <paramref name="t"/> mention a type parameter of <paramref name="gps"/> not yet inferred?</summary>
+    Private Shared Function Unfixed(ByVal t As Type, ByVal gps As Type(), ByVal result As Type()) As Boolean
+        If t.IsGenericParameter Then
+            Dim i As Integer = Array.IndexOf(gps, t)
+            Return i >= 0 AndAlso result(i) Is Nothing
+        End If
+        If t.HasElementType Then Return Unfixed(t.GetElementType(), gps, result)
+        If t.IsGenericType Then
+            For Each a As Type In t.GetGenericArguments()
+                If Unfixed(a, gps, result) Then Return True
+            Next
+        End If
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Hook of InferTypeArguments: for each anonymous function argument whose delegate parameter type
+    ''' has its parameter types inferred, the return type of the function (bound with them) infers
+    ''' the delegate's return type; repeated while something new is inferred. False on a conflict.
+    ''' </summary>
+    Private Function InferFromClosures(ByVal m As MethodSymbol, ByVal args As IList(Of ArgumentInfo), ByVal gps As Type(), ByVal result As Type()) As Boolean
+        Dim done As New List(Of Integer)
+        Dim progress As Boolean = True
+        While progress
+            progress = False
+            For i As Integer = 0 To Math.Min(args.Count, m.ParameterTypes.Length) - 1
+                Dim e As ClosureExpression = TryCast(args(i).Expression, ClosureExpression)
+                If e Is Nothing OrElse e.ResultType IsNot Nothing OrElse done.Contains(i) Then Continue For
+                Dim p As Type = m.ParameterTypes(i)
+                If Not IsDelegate(p) Then Continue For
+                Dim invoke As MethodSymbol = _compiler.FindInvoke(p)
+                If invoke Is Nothing Then Continue For
+                Dim ready As Boolean = True
+                For Each pt As Type In invoke.ParameterTypes
+                    If Unfixed(pt, gps, result) Then ready = False
+                Next
+                If Not ready Then Continue For
+                done.Add(i)
+                If Not Unfixed(invoke.ReturnType, gps, result) Then Continue For
+                Dim types(invoke.ParameterTypes.Length - 1) As Type
+                For k As Integer = 0 To types.Length - 1
+                    types(k) = _compiler.Substitute(invoke.ParameterTypes(k), Nothing, result)
+                Next
+                Dim returned As Type = _compiler.InferClosureReturnType(e, types)
+                If returned Is Nothing OrElse returned Is GetType(Void) Then Return False
+                If Not Infer(returned, invoke.ReturnType, gps, result) Then Return False
+                progress = True
+            Next
+        End While
+        Return True
+    End Function
+End Class
+
+End Namespace
