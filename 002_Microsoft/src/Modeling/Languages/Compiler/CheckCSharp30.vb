@@ -53,6 +53,32 @@ Partial Public Class LanguageCompiler
     End Function
 #End Region
 
+    ''' <summary>Hook of BindArrayCreation: "new[] { ... }" is an array of the type all its elements convert to.</summary>
+    Private Function BindImplicitArray(ByVal e As ArrayCreationExpression) As Boolean
+        Dim types As New List(Of Type)
+        If e.Initializer Is Nothing OrElse e.Initializer.Elements Is Nothing Then
+            ReportError(e, "No best type found for implicitly-typed array")
+            Return False
+        End If
+        For Each el As IExpression In e.Initializer.Elements
+            If TypeOf el Is ArrayInitializer OrElse Not Check(el) Then Return False
+            If ResultOf(el) IsNot Nothing Then types.Add(ResultOf(el))
+        Next
+        Dim t As Type = If(types.Count = 0, Nothing, CommonType(types))
+        If t Is Nothing OrElse t Is GetType(Void) Then
+            ReportError(e, "No best type found for implicitly-typed array")
+            Return False
+        End If
+        Dim rank As Integer = If(e.RankSpecifiers Is Nothing OrElse e.RankSpecifiers.Count = 0 OrElse e.RankSpecifiers(0) Is Nothing, 1, e.RankSpecifiers(0).Count + 1)
+        If rank <> 1 Then
+            NotSupported(e, "implicitly-typed multi-dimensional arrays")
+            Return False
+        End If
+        t = MakeArrayType(t, 1)
+        e.ResultType = t
+        Return CheckArrayInitializer(e.Initializer, t, Nothing, 0)
+    End Function
+
 #Region "Extension methods"
     ''' <summary>Hook of DeclareMember: a static method whose first parameter has "this" is an extension method (of a top-level static class).</summary>
     Private Sub DeclareExtension(ByVal t As SourceType, ByVal m As MethodSymbol, ByVal sig As SignatureDeclaration, ByVal at As IAst)
@@ -195,6 +221,7 @@ Partial Public Class LanguageCompiler
         Dim m As MethodSymbol = _provider.ResolveOverload(g.Methods, infos, g.TypeArguments, expanded, ambiguous)
         Dim receiver As Type = ResultOf(g.Instance)
         If m IsNot Nothing AndAlso Not (m.ParameterTypes(0) Is receiver OrElse CSharpProvider.ImplicitReference(receiver, m.ParameterTypes(0)) OrElse CSharpProvider.Boxing(receiver, m.ParameterTypes(0))) Then m = Nothing
+        If m Is Nothing AndAlso ReportClosureErrors(g.Methods, infos, g.TypeArguments) Then Return Nothing
         If m Is Nothing Then
             If ambiguous Then
                 ReportError(e, "The call is ambiguous between the extension methods '" & g.Methods(0).Name & "' for the arguments")

@@ -424,6 +424,7 @@ Partial Public Class LanguageCompiler
         If Not ok Then Return Nothing
         Dim expanded As Boolean, ambiguous As Boolean
         Dim m As MethodSymbol = _provider.ResolveOverload(candidates, infos, typeArguments, expanded, ambiguous)
+        If m Is Nothing AndAlso ReportClosureErrors(candidates, infos, typeArguments) Then Return Nothing
         If m Is Nothing Then
             Dim types As New List(Of String)
             For Each i As ArgumentInfo In infos
@@ -546,6 +547,7 @@ Partial Public Class LanguageCompiler
     End Function
 
     Private Function BindArrayCreation(ByVal e As ArrayCreationExpression) As Boolean
+        If IsVar(e.Type) Then Return BindImplicitArray(e)
         Dim t As Type = ResolveType(e.Type, _scope)
         If t Is Nothing Then Return False
         If e.Sizes Is Nothing AndAlso e.RankSpecifiers Is Nothing Then

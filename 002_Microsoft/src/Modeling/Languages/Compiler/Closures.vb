@@ -227,6 +227,47 @@ Partial Public Class LanguageCompiler
         Return False
     End Function
 
+    ''' <summary>
+    ''' Hook of a failed overload resolution: when one candidate alone fits every argument but the
+    ''' anonymous functions, these are converted to its parameter types to report their own errors.
+    ''' </summary>
+    Private Function ReportClosureErrors(ByVal candidates As IList(Of MethodSymbol), ByVal infos As IList(Of ArgumentInfo), ByVal typeArguments As Type()) As Boolean
+        Dim closures As New List(Of Integer)
+        For i As Integer = 0 To infos.Count - 1
+            If TypeOf infos(i).Expression Is ClosureExpression AndAlso infos(i).Type Is Nothing Then closures.Add(i)
+        Next
+        If closures.Count = 0 Then Return False
+        Dim fitting As New List(Of MethodSymbol)
+        For Each m As MethodSymbol In candidates
+            Dim c As MethodSymbol = m
+            If m.IsGenericDefinition Then
+                Dim targs As Type() = If(typeArguments, _provider.InferTypeArguments(m, infos))
+                If targs Is Nothing Then Continue For
+                c = InstantiateMethod(m, targs)
+            End If
+            If c.ParameterTypes.Length <> infos.Count Then Continue For
+            Dim fits As Boolean = True
+            For i As Integer = 0 To infos.Count - 1
+                If closures.Contains(i) AndAlso Not ArityFits(DirectCast(infos(i).Expression, ClosureExpression), c.ParameterTypes(i)) Then fits = False
+                If Not closures.Contains(i) AndAlso Not (infos(i).Mode = c.ParameterModes(i) AndAlso (infos(i).Mode <> VariableProperty.None OrElse _provider.Implicit(infos(i).Type, infos(i).Expression, c.ParameterTypes(i)))) Then fits = False
+            Next
+            If fits Then fitting.Add(c)
+        Next
+        If fitting.Count <> 1 Then Return False
+        Dim before As Integer = _reporter.ErrorCount
+        For Each i As Integer In closures
+            Coerce(infos(i).Expression, fitting(0).ParameterTypes(i))
+        Next
+        Return _reporter.ErrorCount > before
+    End Function
+
+    ''' <summary>Does the anonymous function have as many parameters as the delegate type <paramref name="t"/>?</summary>
+    Private Function ArityFits(ByVal e As ClosureExpression, ByVal t As Type) As Boolean
+        If Not IsDelegateType(t) Then Return False
+        If e.Signature Is Nothing Then Return True
+        Return If(e.Signature.Parameters Is Nothing, 0, e.Signature.Parameters.Count) = FindInvoke(t).ParameterTypes.Length
+    End Function
+
     ''' <summary>Called by the provider: can the unbound anonymous function be converted to <paramref name="t"/>? (A copy is bound with errors suppressed.)</summary>
     Friend Function ClosureConvertible(ByVal e As ClosureExpression, ByVal t As Type) As Boolean
         If Not IsDelegateType(t) Then Return False

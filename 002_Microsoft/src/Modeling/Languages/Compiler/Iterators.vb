@@ -39,7 +39,7 @@ Partial Public Class LanguageCompiler
             info.ElementType = r.GetGenericArguments()(0)
         Else
             ReportError(If(m.Declaration, CType(m.Body, IAst)), "The body of '" & m.Signature() & "' cannot be an iterator block because '" & N(r) & "' is not an iterator interface type")
-            Return
+            info.ElementType = GetType(Object)
         End If
         info.IsEnumerable = r Is GetType(IEnumerable) OrElse (r.IsGenericType AndAlso r.GetGenericTypeDefinition() Is GetType(IEnumerable(Of )))
         For Each mode As VariableProperty In m.ParameterModes
