@@ -27,7 +27,9 @@ Partial Public Class LanguageCompiler
             Next
         Next
         For Each t As SourceType In _context.Types
+            ListType(t)
             EmitBodies(t)
+            ListTypeEnd()
         Next
         For Each a As AttributeSection In _assemblyAttributes
             For Each b As CustomAttributeBuilder In AttributeBuilders(New List(Of AttributeSection)(New AttributeSection() {a}))
@@ -299,7 +301,8 @@ Partial Public Class LanguageCompiler
 
     Private Sub EmitBody(ByVal t As SourceType, ByVal m As MethodSymbol)
         Dim gen As ILGenerator = If(TypeOf m.Builder Is ConstructorBuilder, DirectCast(m.Builder, ConstructorBuilder).GetILGenerator(), DirectCast(m.Builder, MethodBuilder).GetILGenerator())
-        _il = New ILWriter(gen, Nothing)
+        _il = New ILWriter(gen, _asm)
+        ListMethod(m)
         _emitMethod = m
         _type = t
         _returnLabel = _il.DefineLabel()
@@ -334,6 +337,7 @@ Partial Public Class LanguageCompiler
         _il.MarkLabel(_returnLabel)
         If _returnLocal IsNot Nothing Then _il.Emit(OpCodes.Ldloc, _returnLocal)
         _il.Emit(OpCodes.Ret)
+        ListMethodEnd()
     End Sub
 
     ''' <summary>The add or remove method of a field-like event: combine or remove the handler on the field.</summary>

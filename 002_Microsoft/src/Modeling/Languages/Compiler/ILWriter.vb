@@ -11,6 +11,8 @@ Namespace Modeling.Languages
 Public Class ILWriter
     Private _il As ILGenerator
     Private _text As TextWriter
+    ' Of each open exception block: its end label, and whether its current handler is a finally.
+    Private _blocks As New Stack(Of KeyValuePair(Of Label, Boolean))
 
     Public Sub New(ByVal il As ILGenerator, ByVal text As TextWriter)
         _il = il
@@ -63,7 +65,7 @@ Public Class ILWriter
 
     Public Sub Emit(ByVal op As OpCode, ByVal operand As String)
         _il.Emit(op, operand)
-        Write(op, """" & operand & """")
+        Write(op, """" & operand.Replace("\", "\\").Replace("""", "\""").Replace(vbCr, "\r").Replace(vbLf, "\n") & """")
     End Sub
 
     Public Sub Emit(ByVal op As OpCode, ByVal operand As Type)
@@ -77,7 +79,9 @@ Public Class ILWriter
         Else
             _il.Emit(op, DirectCast(operand, MethodInfo))
         End If
-        Write(op, operand.DeclaringType.ToString() & "::" & operand.ToString())
+        ' A builder (or a method of a generic type instantiated with one) can't tell its parameters
+        ' before its type is created: its name stands for it.
+        Write(op, operand.DeclaringType.ToString() & "::" & If(operand.GetType().Namespace = "System.Reflection.Emit", operand.Name, operand.ToString()))
     End Sub
 
     Public Sub Emit(ByVal op As OpCode, ByVal operand As FieldInfo)
@@ -101,24 +105,31 @@ Public Class ILWriter
         Write(op, index.ToString())
     End Sub
 
+    ' The ILGenerator itself ends each clause with a leave to the block's end (endfinally for a
+    ' finally) and marks that end: the listing shows these too.
     Public Sub BeginExceptionBlock()
-        _il.BeginExceptionBlock()
+        _blocks.Push(New KeyValuePair(Of Label, Boolean)(_il.BeginExceptionBlock(), False))
         If _text IsNot Nothing Then _text.WriteLine("    .try {")
     End Sub
 
     Public Sub BeginCatchBlock(ByVal t As Type)
         _il.BeginCatchBlock(t)
+        Write(OpCodes.Leave, "L" & _blocks.Peek().Key.GetHashCode())
         If _text IsNot Nothing Then _text.WriteLine("    } catch " & t.ToString() & " {")
     End Sub
 
     Public Sub BeginFinallyBlock()
         _il.BeginFinallyBlock()
+        Write(OpCodes.Leave, "L" & _blocks.Peek().Key.GetHashCode())
+        _blocks.Push(New KeyValuePair(Of Label, Boolean)(_blocks.Pop().Key, True))
         If _text IsNot Nothing Then _text.WriteLine("    } finally {")
     End Sub
 
     Public Sub EndExceptionBlock()
         _il.EndExceptionBlock()
-        If _text IsNot Nothing Then _text.WriteLine("    }")
+        Dim block As KeyValuePair(Of Label, Boolean) = _blocks.Pop()
+        If block.Value Then Write(OpCodes.Endfinally, Nothing) Else Write(OpCodes.Leave, "L" & block.Key.GetHashCode())
+        If _text IsNot Nothing Then _text.WriteLine("    }" & vbLf & "  L" & block.Key.GetHashCode() & ":")
     End Sub
 End Class
 

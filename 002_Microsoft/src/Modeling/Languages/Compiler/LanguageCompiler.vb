@@ -115,10 +115,6 @@ Partial Public Class LanguageCompiler
     Friend Sub NotSupported(ByVal node As IAst, ByVal what As String)
         ReportError(node, what & " are not supported yet")
     End Sub
-
-    Public Sub GenerateAsm(ByVal asmFile As String, ByVal assemblyName As String, ByVal moduleName As String)
-        Throw New NotImplementedException("the IL listing is not implemented yet")
-    End Sub
 End Class
 
 ''' <summary>
