@@ -158,7 +158,8 @@ Partial Public Class LanguageCompiler
         Dim ctor As ConstructorBuilder = tb.DefineDefaultConstructor(MethodAttributes.Public)
 
         ' The iterator method: a new iterator object with the arguments and this.
-        Dim stub As New ILWriter(DirectCast(m.Builder, MethodBuilder).GetILGenerator(), Nothing)
+        ListMethod(m)
+        Dim stub As New ILWriter(DirectCast(m.Builder, MethodBuilder).GetILGenerator(), _asm)
         stub.Emit(OpCodes.Newobj, ctor)
         If thisField IsNot Nothing Then
             stub.Emit(OpCodes.Dup)
@@ -172,11 +173,13 @@ Partial Public Class LanguageCompiler
             stub.Emit(OpCodes.Stfld, arguments(p.Index))
         Next
         stub.Emit(OpCodes.Ret)
+        ListMethodEnd()
+        If _asm IsNot Nothing Then _asm.WriteLine("  .method bool " & tb.Name & ".MoveNext()" & vbLf & "  {")
 
         ' MoveNext: the body, resumed at the state's yield.
         Dim moveNext As MethodBuilder = tb.DefineMethod("MoveNext", MethodAttributes.Public Or MethodAttributes.Virtual Or MethodAttributes.Final Or MethodAttributes.HideBySig Or MethodAttributes.NewSlot, GetType(Boolean), Type.EmptyTypes)
         tb.DefineMethodOverride(moveNext, GetType(IEnumerator).GetMethod("MoveNext"))
-        _il = New ILWriter(moveNext.GetILGenerator(), Nothing)
+        _il = New ILWriter(moveNext.GetILGenerator(), _asm)
         _emitMethod = m
         _type = t
         _emitTryDepth = 0
@@ -206,6 +209,7 @@ Partial Public Class LanguageCompiler
         _il.Emit(OpCodes.Ret)
         _il.EndIterator(dispatch, start)
         _emitIterator = Nothing
+        ListMethodEnd()
 
         ' Current, Reset, Dispose and GetEnumerator.
         Dim il As ILGenerator = Implement(tb, "get_Current", element, InterfaceMethod(enumeratorT, GetType(IEnumerator(Of )), "get_Current"), True)
