@@ -5,7 +5,7 @@ Public Class CSharp30BackEndTests
 
     Private Const People As String =
         "using System; using System.Collections.Generic; using System.Linq;" & vbLf &
-        "class Person { public string Name; public int Age; public string City; }" & vbLf &
+        "class Person { public string Name; public int Age { get; set; } public string City { get; set; } }" & vbLf &
         "class Order { public string Who; public double Amount; }" & vbLf
 
     <Fact>

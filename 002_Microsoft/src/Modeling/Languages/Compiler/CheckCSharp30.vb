@@ -79,6 +79,44 @@ Partial Public Class LanguageCompiler
         Return CheckArrayInitializer(e.Initializer, t, Nothing, 0)
     End Function
 
+#Region "Automatic properties"
+    Private _automaticAccessors As New Dictionary(Of MethodSymbol, FieldSymbol)
+
+    ''' <summary>"T P { get; set; }" in a class or struct: both accessors without a body, the property neither abstract nor extern.</summary>
+    Private Shared Function IsAutomaticProperty(ByVal t As SourceType, ByVal accessors As IList, ByVal modifiers As List(Of MemberModifierCode), ByVal parameters As Type()) As Boolean
+        If t.Kind = TypeKind.Interface OrElse accessors Is Nothing OrElse accessors.Count <> 2 OrElse parameters.Length > 0 Then Return False
+        If HasModifier(modifiers, MemberModifierCode.Abstract) OrElse HasModifier(modifiers, MemberModifierCode.Extern) Then Return False
+        For Each a As Object In accessors
+            If Not TypeOf a Is AccessorDeclaration OrElse DirectCast(a, AccessorDeclaration).Body IsNot Nothing Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>Hook of DeclareProperty: an automatic property's backing field; its accessors read and write it.</summary>
+    Private Sub DeclareAutomaticProperty(ByVal t As SourceType, ByVal p As PropertySymbol)
+        If p.Getter Is Nothing OrElse p.Setter Is Nothing Then Return
+        Dim modifiers As New List(Of MemberModifierCode)(New MemberModifierCode() {MemberModifierCode.Private})
+        If p.IsStatic Then modifiers.Add(MemberModifierCode.Static)
+        Dim f As New FieldSymbol("<" & p.Name & ">k__BackingField", t, p.PropertyType, p.IsStatic, False, Nothing, Nothing, modifiers, Nothing)
+        t.Members.Add(f)
+        _automaticAccessors(p.Getter) = f
+        _automaticAccessors(p.Setter) = f
+    End Sub
+
+    ''' <summary>The body of an automatic property's accessor.</summary>
+    Private Function EmitAutomaticAccessor(ByVal m As MethodSymbol) As Boolean
+        Dim f As FieldSymbol = Nothing
+        If Not _automaticAccessors.TryGetValue(m, f) Then Return False
+        Dim il As ILGenerator = DirectCast(m.Builder, MethodBuilder).GetILGenerator()
+        Dim getter As Boolean = m.ReturnType IsNot GetType(Void)
+        If Not f.IsStatic Then il.Emit(OpCodes.Ldarg_0)
+        If Not getter Then il.Emit(If(f.IsStatic, OpCodes.Ldarg_0, OpCodes.Ldarg_1))
+        If getter Then il.Emit(If(f.IsStatic, OpCodes.Ldsfld, OpCodes.Ldfld), ClrField(f)) Else il.Emit(If(f.IsStatic, OpCodes.Stsfld, OpCodes.Stfld), ClrField(f))
+        il.Emit(OpCodes.Ret)
+        Return True
+    End Function
+#End Region
+
 #Region "Extension methods"
     ''' <summary>Hook of DeclareMember: a static method whose first parameter has "this" is an extension method (of a top-level static class).</summary>
     Private Sub DeclareExtension(ByVal t As SourceType, ByVal m As MethodSymbol, ByVal sig As SignatureDeclaration, ByVal at As IAst)

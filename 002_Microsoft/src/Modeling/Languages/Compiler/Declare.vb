@@ -432,6 +432,7 @@ Partial Public Class LanguageCompiler
         Dim types As Type() = Nothing, modes As VariableProperty() = Nothing, names As String() = Nothing, hasParams As Boolean
         If pt Is Nothing OrElse Not DeclareParameters(parameters, scope, types, modes, names, hasParams) Then Return
         Dim p As New PropertySymbol(name, t, pt, types, HasModifier(modifiers, MemberModifierCode.Static), decl, Nothing, modifiers)
+        Dim automatic As Boolean = IsAutomaticProperty(t, accessors, modifiers, types)
         If accessors IsNot Nothing Then
             For Each a As Object In accessors
                 Dim kind As AccessorType
@@ -448,10 +449,11 @@ Partial Public Class LanguageCompiler
                 Dim m As MethodSymbol = NewMethod(If(kind = AccessorType.Get, "get_", "set_") & name, t, DirectCast(a, Ast), accessorModifiers, If(kind = AccessorType.Get, pt, GetType(Void)), parameters, scope, False, If(kind = AccessorType.Get, Nothing, pt), "value")
                 If m Is Nothing Then Return
                 m.Body = body
-                If TypeOf a Is AccessorDeclaration Then CheckModifiers(t, m, DirectCast(a, Ast), body IsNot Nothing)
+                If TypeOf a Is AccessorDeclaration Then CheckModifiers(t, m, DirectCast(a, Ast), body IsNot Nothing OrElse automatic)
                 If kind = AccessorType.Get Then p.Getter = m Else p.Setter = m
             Next
         End If
+        If automatic Then DeclareAutomaticProperty(t, p)
         AddMember(t, p, decl)
     End Sub
 

@@ -109,27 +109,22 @@ Partial Public Class LanguageCompiler
     ''' <summary>Hook at the start of EmitBody: an iterator method, a method of an anonymous type; True when written here.</summary>
     Private Function EmitSpecialBody(ByVal t As SourceType, ByVal m As MethodSymbol) As Boolean
         MarkExtension(t, m)
-        If EmitAnonymousTypeMember(t, m) Then Return True
+        If EmitAnonymousTypeMember(t, m) OrElse EmitAutomaticAccessor(m) Then Return True
         Dim info As IteratorInfo = Nothing
         If Not _iterators.TryGetValue(m, info) Then Return False
         EmitIterator(t, m, info)
         Return True
     End Function
 
-    Private Shared Function InterfaceMethod(ByVal constructed As Type, ByVal definition As Type, ByVal name As String) As MethodInfo
-        If Not constructed.IsGenericType Then Return constructed.GetMethod(name)
-        Try
-            Return constructed.GetMethod(name)
-        Catch ex As NotSupportedException
-            Return TypeBuilder.GetMethod(constructed, definition.GetMethod(name))
-        End Try
-    End Function
-
-    ''' <summary>Defines a public or private interface implementation in the iterator class and starts its IL.</summary>
-    Private Shared Function Implement(ByVal tb As TypeBuilder, ByVal name As String, ByVal returnType As Type, ByVal implemented As MethodInfo, ByVal isPublic As Boolean) As ILGenerator
-        Dim attrs As MethodAttributes = If(isPublic, MethodAttributes.Public, MethodAttributes.Private) Or MethodAttributes.Virtual Or MethodAttributes.Final Or MethodAttributes.HideBySig Or MethodAttributes.NewSlot
-        Dim mb As MethodBuilder = tb.DefineMethod(name, attrs, returnType, Type.EmptyTypes)
-        tb.DefineMethodOverride(mb, implemented)
+    ''' <summary>
+    ''' Defines an interface implementation in the iterator class: private with an explicit override,
+    ''' or (<paramref name="implemented"/> Nothing: the methods of IEnumerator&lt;T&gt; and
+    ''' IEnumerable&lt;T&gt;, which Mono cannot name in an override) public, found by its name.
+    ''' </summary>
+    Private Shared Function Implement(ByVal tb As TypeBuilder, ByVal name As String, ByVal returnType As Type, ByVal implemented As MethodInfo, ByRef mb As MethodBuilder) As ILGenerator
+        Dim attrs As MethodAttributes = If(implemented Is Nothing, MethodAttributes.Public, MethodAttributes.Private) Or MethodAttributes.Virtual Or MethodAttributes.Final Or MethodAttributes.HideBySig Or MethodAttributes.NewSlot
+        mb = tb.DefineMethod(name, attrs, returnType, Type.EmptyTypes)
+        If implemented IsNot Nothing Then tb.DefineMethodOverride(mb, implemented)
         Return mb.GetILGenerator()
     End Function
 
@@ -212,20 +207,21 @@ Partial Public Class LanguageCompiler
         ListMethodEnd()
 
         ' Current, Reset, Dispose and GetEnumerator.
-        Dim il As ILGenerator = Implement(tb, "get_Current", element, InterfaceMethod(enumeratorT, GetType(IEnumerator(Of )), "get_Current"), True)
+        Dim mb As MethodBuilder = Nothing
+        Dim il As ILGenerator = Implement(tb, "get_Current", element, Nothing, mb)
         il.Emit(OpCodes.Ldarg_0)
         il.Emit(OpCodes.Ldfld, info.Current)
         il.Emit(OpCodes.Ret)
-        il = Implement(tb, "System.Collections.IEnumerator.get_Current", GetType(Object), GetType(IEnumerator).GetMethod("get_Current"), False)
+        il = Implement(tb, "System.Collections.IEnumerator.get_Current", GetType(Object), GetType(IEnumerator).GetMethod("get_Current"), mb)
         il.Emit(OpCodes.Ldarg_0)
         il.Emit(OpCodes.Ldfld, info.Current)
         If info.ElementType.IsValueType Then il.Emit(OpCodes.Box, element)
         il.Emit(OpCodes.Ret)
-        il = Implement(tb, "Reset", GetType(Void), GetType(IEnumerator).GetMethod("Reset"), True)
+        il = Implement(tb, "Reset", GetType(Void), GetType(IEnumerator).GetMethod("Reset"), mb)
         il.Emit(OpCodes.Newobj, GetType(NotSupportedException).GetConstructor(Type.EmptyTypes))
         il.Emit(OpCodes.Throw)
         ' Dispose: a suspended iterator is resumed to leave through its finally blocks.
-        il = Implement(tb, "Dispose", GetType(Void), GetType(IDisposable).GetMethod("Dispose"), True)
+        il = Implement(tb, "Dispose", GetType(Void), GetType(IDisposable).GetMethod("Dispose"), mb)
         Dim done As Label = il.DefineLabel()
         il.Emit(OpCodes.Ldarg_0)
         il.Emit(OpCodes.Ldfld, info.State)
@@ -244,15 +240,15 @@ Partial Public Class LanguageCompiler
         il.Emit(OpCodes.Ret)
         If info.IsEnumerable Then
             ' Each GetEnumerator: a copy of the object as the method made it.
-            il = Implement(tb, "GetEnumerator", enumeratorT, InterfaceMethod(enumerableT, GetType(IEnumerable(Of )), "GetEnumerator"), True)
+            il = Implement(tb, "GetEnumerator", enumeratorT, Nothing, mb)
+            Dim generic As MethodBuilder = mb
             il.Emit(OpCodes.Ldarg_0)
             il.Emit(OpCodes.Call, GetType(Object).GetMethod("MemberwiseClone", BindingFlags.Instance Or BindingFlags.NonPublic))
             il.Emit(OpCodes.Castclass, tb)
             il.Emit(OpCodes.Ret)
-            Dim generic As MethodInfo = InterfaceMethod(enumerableT, GetType(IEnumerable(Of )), "GetEnumerator")
-            il = Implement(tb, "System.Collections.IEnumerable.GetEnumerator", GetType(IEnumerator), GetType(IEnumerable).GetMethod("GetEnumerator"), False)
+            il = Implement(tb, "System.Collections.IEnumerable.GetEnumerator", GetType(IEnumerator), GetType(IEnumerable).GetMethod("GetEnumerator"), mb)
             il.Emit(OpCodes.Ldarg_0)
-            il.Emit(OpCodes.Callvirt, generic)
+            il.Emit(OpCodes.Call, generic)
             il.Emit(OpCodes.Ret)
         End If
     End Sub
