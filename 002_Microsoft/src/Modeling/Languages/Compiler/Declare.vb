@@ -194,10 +194,9 @@ Partial Public Class LanguageCompiler
         If sig IsNot Nothing Then
             If sig.Parameters IsNot Nothing Then
                 For Each p As FixedParameter In sig.Parameters
-                    If p.Modifier = VariableProperty.This Then NotSupported(p, "extension methods")
                     Dim t As Type = ResolveType(p.Type, scope)
                     If t Is Nothing Then ok = False
-                    ts.Add(t) : ms.Add(p.Modifier) : ns.Add(p.Name.GetTextString())
+                    ts.Add(t) : ms.Add(If(p.Modifier = VariableProperty.This, VariableProperty.None, p.Modifier)) : ns.Add(p.Name.GetTextString())
                 Next
             End If
             If sig.ParameterArray IsNot Nothing Then
@@ -368,6 +367,7 @@ Partial Public Class LanguageCompiler
                 Return
             End If
             m.Body = d.Body
+            DeclareExtension(t, m, h.Parameters, d)
             CheckModifiers(t, m, d, d.Body IsNot Nothing)
             AddMember(t, m, h.Name)
         ElseIf TypeOf member Is ConstructorDeclaration Then
@@ -434,6 +434,7 @@ Partial Public Class LanguageCompiler
         Dim types As Type() = Nothing, modes As VariableProperty() = Nothing, names As String() = Nothing, hasParams As Boolean
         If pt Is Nothing OrElse Not DeclareParameters(parameters, scope, types, modes, names, hasParams) Then Return
         Dim p As New PropertySymbol(name, t, pt, types, HasModifier(modifiers, MemberModifierCode.Static), decl, Nothing, modifiers)
+        Dim automatic As Boolean = IsAutomaticProperty(t, accessors, modifiers, types)
         If accessors IsNot Nothing Then
             For Each a As Object In accessors
                 Dim kind As AccessorType
@@ -450,10 +451,11 @@ Partial Public Class LanguageCompiler
                 Dim m As MethodSymbol = NewMethod(If(kind = AccessorType.Get, "get_", "set_") & name, t, DirectCast(a, Ast), accessorModifiers, If(kind = AccessorType.Get, pt, GetType(Void)), parameters, scope, False, If(kind = AccessorType.Get, Nothing, pt), "value")
                 If m Is Nothing Then Return
                 m.Body = body
-                If TypeOf a Is AccessorDeclaration Then CheckModifiers(t, m, DirectCast(a, Ast), body IsNot Nothing)
+                If TypeOf a Is AccessorDeclaration Then CheckModifiers(t, m, DirectCast(a, Ast), body IsNot Nothing OrElse automatic)
                 If kind = AccessorType.Get Then p.Getter = m Else p.Setter = m
             Next
         End If
+        If automatic Then DeclareAutomaticProperty(t, p)
         AddMember(t, p, decl)
     End Sub
 

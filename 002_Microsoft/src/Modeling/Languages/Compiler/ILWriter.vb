@@ -11,6 +11,8 @@ Namespace Modeling.Languages
 Public Class ILWriter
     Private _il As ILGenerator
     Private _text As TextWriter
+    ' Of each open exception block: its end label, and whether its current handler is a finally.
+    Private _blocks As New Stack(Of KeyValuePair(Of Label, Boolean))
 
     Public Sub New(ByVal il As ILGenerator, ByVal text As TextWriter)
         _il = il
@@ -31,7 +33,7 @@ Public Class ILWriter
     End Sub
 
     Public Function DeclareLocal(ByVal t As Type) As LocalBuilder
-        Dim l As LocalBuilder = _il.DeclareLocal(t)
+        Dim l As LocalBuilder = HoistLocal(_il.DeclareLocal(t))
         If _text IsNot Nothing Then _text.WriteLine("    .local " & l.LocalIndex & " " & t.ToString())
         Return l
     End Function
@@ -44,6 +46,7 @@ Public Class ILWriter
     End Function
 
     Public Sub Emit(ByVal op As OpCode)
+        If MapThis(op) Then Return
         _il.Emit(op)
         Write(op, Nothing)
     End Sub
@@ -70,7 +73,7 @@ Public Class ILWriter
 
     Public Sub Emit(ByVal op As OpCode, ByVal operand As String)
         _il.Emit(op, operand)
-        Write(op, """" & operand & """")
+        Write(op, """" & operand.Replace("\", "\\").Replace("""", "\""").Replace(vbCr, "\r").Replace(vbLf, "\n") & """")
     End Sub
 
     Public Sub Emit(ByVal op As OpCode, ByVal operand As Type)
@@ -84,7 +87,9 @@ Public Class ILWriter
         Else
             _il.Emit(op, DirectCast(operand, MethodInfo))
         End If
-        Write(op, operand.DeclaringType.ToString() & "::" & operand.ToString())
+        ' A builder (or a method of a generic type instantiated with one) can't tell its parameters
+        ' before its type is created: its name stands for it.
+        Write(op, operand.DeclaringType.ToString() & "::" & If(operand.GetType().Namespace = "System.Reflection.Emit", operand.Name, operand.ToString()))
     End Sub
 
     Public Sub Emit(ByVal op As OpCode, ByVal operand As FieldInfo)
@@ -98,34 +103,48 @@ Public Class ILWriter
     End Sub
 
     Public Sub Emit(ByVal op As OpCode, ByVal operand As LocalBuilder)
+        If MapLocal(op, operand) Then Return
         _il.Emit(op, operand)
         Write(op, operand.LocalIndex.ToString())
     End Sub
 
     ''' <summary>An argument instruction (ldarg, ldarga, starg) for argument <paramref name="index"/>.</summary>
     Public Sub EmitArgument(ByVal op As OpCode, ByVal index As Integer)
+        If MapArgument(op, index) Then Return
         _il.Emit(op, CShort(index))
         Write(op, index.ToString())
     End Sub
 
+    ' The ILGenerator itself ends each clause with a leave to the block's end (endfinally for a
+    ' finally) and marks that end: the listing shows these too.
     Public Sub BeginExceptionBlock()
-        _il.BeginExceptionBlock()
+        _blocks.Push(New KeyValuePair(Of Label, Boolean)(_il.BeginExceptionBlock(), False))
         If _text IsNot Nothing Then _text.WriteLine("    .try {")
+        BeginIteratorTry()
     End Sub
 
     Public Sub BeginCatchBlock(ByVal t As Type)
+        EndIteratorTryBody()
         _il.BeginCatchBlock(t)
+        Write(OpCodes.Leave, "L" & _blocks.Peek().Key.GetHashCode())
         If _text IsNot Nothing Then _text.WriteLine("    } catch " & t.ToString() & " {")
     End Sub
 
     Public Sub BeginFinallyBlock()
+        EndIteratorTryBody()
         _il.BeginFinallyBlock()
+        Write(OpCodes.Leave, "L" & _blocks.Peek().Key.GetHashCode())
+        _blocks.Push(New KeyValuePair(Of Label, Boolean)(_blocks.Pop().Key, True))
         If _text IsNot Nothing Then _text.WriteLine("    } finally {")
+        GuardIteratorFinally()
     End Sub
 
     Public Sub EndExceptionBlock()
+        EndIteratorTry()
         _il.EndExceptionBlock()
-        If _text IsNot Nothing Then _text.WriteLine("    }")
+        Dim block As KeyValuePair(Of Label, Boolean) = _blocks.Pop()
+        If block.Value Then Write(OpCodes.Endfinally, Nothing) Else Write(OpCodes.Leave, "L" & block.Key.GetHashCode())
+        If _text IsNot Nothing Then _text.WriteLine("    }" & vbLf & "  L" & block.Key.GetHashCode() & ":")
     End Sub
 End Class
 

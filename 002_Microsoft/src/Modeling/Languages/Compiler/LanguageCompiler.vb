@@ -105,24 +105,18 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>Reports an error at the node's position.</summary>
     Friend Sub ReportError(ByVal node As IAst, ByVal message As String)
+        If Suppressed() Then Return
         _reporter.ReportError(node.FileName, node.StartLine, node.StartColumn, message)
     End Sub
 
     Friend Sub ReportError(ByVal token As ParseTokenReference, ByVal message As String)
+        If Suppressed() Then Return
         _reporter.ReportError(token.FileName, token.StartLine, token.StartColumn, message)
     End Sub
 
     ''' <summary>A construct of a later section of the language: reported, never compiled.</summary>
     Friend Sub NotSupported(ByVal node As IAst, ByVal what As String)
         ReportError(node, what & " are not supported yet")
-    End Sub
-
-    Public Sub GenerateAsm(ByVal asmFile As String, ByVal assemblyName As String, ByVal moduleName As String)
-        Throw New NotImplementedException("the IL listing is not implemented yet")
-    End Sub
-
-    Public Sub GenerateSource(ByVal dir As String)
-        Throw New NotImplementedException("source generation is not implemented yet")
     End Sub
 End Class
 
