@@ -79,7 +79,7 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>An anonymous function has no type: it is bound when it is converted to a delegate type.</summary>
     Private Function BindClosure(ByVal e As ClosureExpression) As Boolean
-        Return True
+        Return Not InGenericContext(e, If(e.IsLambda, "lambda expressions", "anonymous methods"))
     End Function
 
     ''' <summary>Hook of Coerce: converts an anonymous function to the delegate type <paramref name="t"/>, binding its body.</summary>

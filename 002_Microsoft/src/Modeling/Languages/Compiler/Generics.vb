@@ -326,6 +326,16 @@ Partial Public Class LanguageCompiler
         Next
     End Sub
 
+    ''' <summary>
+    ''' Inside a generic type or method the generated classes of iterators and anonymous functions
+    ''' would need type parameters of their own: reported as not supported.
+    ''' </summary>
+    Private Function InGenericContext(ByVal at As IAst, ByVal what As String) As Boolean
+        If Not IsInGeneric(_type) AndAlso (_method Is Nothing OrElse _method.TypeParameters Is Nothing) Then Return False
+        NotSupported(at, what & " in generic types and methods")
+        Return True
+    End Function
+
     ''' <summary>A type parameter named in the scope (of the type or of a generic method).</summary>
     Private Function LookupTypeParameter(ByVal scope As Scope, ByVal name As String, ByVal arity As Integer) As Type
         If arity > 0 Then Return Nothing

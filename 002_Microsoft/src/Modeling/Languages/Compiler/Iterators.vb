@@ -31,6 +31,7 @@ Partial Public Class LanguageCompiler
         Dim yields As New List(Of IStatement)
         FindYields(m.Body, False, yields)
         If yields.Count = 0 Then Return
+        InGenericContext(If(m.Declaration, CType(m.Body, IAst)), "iterators")
         Dim info As New IteratorInfo()
         Dim r As Type = m.ReturnType
         If r Is GetType(IEnumerable) OrElse r Is GetType(IEnumerator) Then
