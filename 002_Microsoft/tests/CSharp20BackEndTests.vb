@@ -1,0 +1,97 @@
+Imports System.IO
+Imports Xunit
+
+''' <summary>The rest of C# 2.0 and the project's extensions, compiled by qc and run under mono.</summary>
+Public Class CSharp20BackEndTests
+
+    <Fact>
+    Public Sub GenericTypesAndMethodsWithConstraintsAndExplicitImplementations()
+        Dim output As String = CompileAndRun(
+            "using System; using System.Collections; using System.Collections.Generic;" & vbLf &
+            "class Stack<T> where T : IComparable<T> { T[] items = new T[8]; int n; public void Push(T x) { items[n++] = x; } public T Pop() { return items[--n]; }" & vbLf &
+            "  public int Count { get { return n; } } public override string ToString() { return ""Stack("" + items[0] + "")""; } }" & vbLf &
+            "interface IBox<T> { T Get(); } struct Pair<A, B> : IBox<A> { A a; B b; public Pair(A a, B b) { this.a = a; this.b = b; } public A Get() { return a; } public Pair<B, A> Swap() { return new Pair<B, A>(b, a); } }" & vbLf &
+            "class Bag<T> : IEnumerable<T> where T : class { List<T> l = new List<T>(); public void Add(T x) { l.Add(x); } public T Any() { return l.Count == 0 ? null : l[0]; }" & vbLf &
+            "  IEnumerator<T> IEnumerable<T>.GetEnumerator() { return l.GetEnumerator(); } IEnumerator IEnumerable.GetEnumerator() { return l.GetEnumerator(); } }" & vbLf &
+            "interface IGreeter { string Greet(string n); int Level { get; } } class G : IGreeter { string IGreeter.Greet(string n) { return ""hi "" + n; } int IGreeter.Level { get { return 3; } } }" & vbLf &
+            "delegate R Fn<A, R>(A a); class Make<T> where T : new() { public T New() { return new T(); } }" & vbLf &
+            "class P { static T Max<T>(T a, T b) where T : IComparable<T> { return a.CompareTo(b) > 0 ? a : b; } static void Swap<T>(ref T a, ref T b) { T t = a; a = b; b = t; }" & vbLf &
+            "  static U Apply<T, U>(T x, Fn<T, U> f) { return f(x); } static string Show(int i) { return ""#"" + i; }" & vbLf &
+            "  static void Main() { Stack<int> s = new Stack<int>(); s.Push(1); s.Push(2); Console.WriteLine(s.Pop() + "" "" + s.Count + "" "" + s + "" "" + Max(3, 7) + Max<string>(""x"", ""b""));" & vbLf &
+            "    Pair<int, string> p = new Pair<int, string>(1, ""one""); IBox<string> box = p.Swap(); int i = 1, j = 2; Swap(ref i, ref j); Console.WriteLine(box.Get() + i + j + Apply<int, string>(5, Show));" & vbLf &
+            "    Bag<string> bag = new Bag<string>(); bag.Add(""a""); bag.Add(""b""); foreach (string x in bag) Console.Write(x); IGreeter g = new G();" & vbLf &
+            "    Console.WriteLine("" "" + bag.Any() + "" "" + g.Greet(""bob"") + g.Level + new Make<List<int>>().New().Count + new Make<int>().New()); } }")
+        Assert.Equal("2 1 Stack(1) 7x" & vbLf & "one21#5" & vbLf & "ab a hi bob300" & vbLf & "exit 0", output)
+    End Sub
+
+    <Fact>
+    Public Sub OperatorsConversionsNullablesAndEventAccessors()
+        Dim output As String = CompileAndRun(
+            "using System;" & vbLf &
+            "struct Complex { public double Re, Im; public Complex(double re, double im) { Re = re; Im = im; }" & vbLf &
+            "  public static Complex operator +(Complex a, Complex b) { return new Complex(a.Re + b.Re, a.Im + b.Im); } public static Complex operator -(Complex a) { return new Complex(-a.Re, -a.Im); }" & vbLf &
+            "  public static bool operator ==(Complex a, Complex b) { return a.Re == b.Re && a.Im == b.Im; } public static bool operator !=(Complex a, Complex b) { return !(a == b); }" & vbLf &
+            "  public static implicit operator Complex(double d) { return new Complex(d, 0); } public static explicit operator double(Complex c) { return c.Re; }" & vbLf &
+            "  public override bool Equals(object o) { return o is Complex && this == (Complex)o; } public override int GetHashCode() { return 0; } public override string ToString() { return ""("" + Re + "", "" + Im + "")""; } }" & vbLf &
+            "class Clock { EventHandler h; public event EventHandler Tick { add { Console.Write(""add;""); h += value; } remove { h -= value; } } public void Fire() { if (h != null) h(this, EventArgs.Empty); } }" & vbLf &
+            "class P { static void OnTick(object s, EventArgs e) { Console.Write(""tick;""); } static string S(int? x) { return x.HasValue ? x.Value.ToString() : ""null""; }" & vbLf &
+            "  static void Main() { Complex a = new Complex(1, 2); Complex b = 3.5; Complex c = a + b; c += 1; Console.WriteLine(c + "" "" + (c == new Complex(5.5, 2)) + "" "" + (a != c) + "" "" + -a + (double)c);" & vbLf &
+            "    int? x = 5, y = null; long? l = x; x++; Console.WriteLine(S(x + y) + "" "" + S(x * 2) + "" "" + (y ?? -1) + "" "" + (x ?? 0) + "" "" + (l + 1) + "" "" + S(-y));" & vbLf &
+            "    Console.WriteLine((x > 3) + "" "" + (y > 3) + "" "" + (y == null) + "" "" + (x != null) + "" "" + (x == 6) + "" "" + (int)x + (object)y + (y == x));" & vbLf &
+            "    Clock k = new Clock(); k.Tick += OnTick; k.Fire(); k.Tick -= OnTick; k.Fire(); Console.WriteLine(new DateTime(2020, 1, 2) - new DateTime(2020, 1, 1)); } }")
+        Assert.Equal("(5.5, 2) True True (-1, -2)5.5" & vbLf & "null 12 -1 6 6 null" & vbLf & "True False True True True 6False" & vbLf & "add;tick;1.00:00:00" & vbLf & "exit 0", output)
+    End Sub
+
+    <Fact>
+    Public Sub UnsafeCodeGotoAndTheProjectsExtensions()
+        Dim output As String = CompileAndRun(
+            "using System; using System.Collections.Generic;" & vbLf &
+            "struct Pt { public int X, Y; }" & vbLf &
+            "class P { static unsafe int Sum(int[] a) { int s = 0; fixed (int* p = a) { for (int* q = p; q < p + a.Length; q++) s += *q; p[0] = 100; } return s; }" & vbLf &
+            "  static int Loop(int n) { int i = 0, sum = 0; top: if (i >= n) goto done; sum += i; i++; goto top; done: return sum; }" & vbLf &
+            "  static string Sw(int k) { switch (k) { case 1: goto case 2; case 2: return ""low""; default: return ""high""; } }" & vbLf &
+            "  pure static int Twice(object`read x) { return 2 * (int)x; } isolated async static void Log(string`const s) { Console.WriteLine(s); }" & vbLf &
+            "  static unsafe void Main() { int[] a = { 1, 2, 3, 4 }; Console.WriteLine(Sum(a) + "" "" + a[0]);" & vbLf &
+            "    Pt pt; pt.X = 1; pt.Y = 2; Pt* pp = &pt; pp->X = 7; pp->Y += pp->X; int n = 5; int* pn = &n; *pn += 1; (*pn)++;" & vbLf &
+            "    Console.WriteLine(pt.X + "","" + pt.Y + "" "" + n + "" "" + sizeof(Pt) + "" "" + (pn != null) + "" "" + Loop(5) + Sw(1) + Sw(3));" & vbLf &
+            "    List<int> l = new List<int>(); l.Add(1); l.Add(2); int t = 0; interleave (int x in l) { t += x * 10; } interleave { t += 1; t *= 2; } shared { t--; } Log(""t="" + t + "" "" + Twice(21)); } }")
+        Assert.Equal("10 100" & vbLf & "7,9 7 8 True 10lowhigh" & vbLf & "t=61 42" & vbLf & "exit 0", output)
+    End Sub
+
+    <Fact>
+    Public Sub GenericLibraryUsedByAnExe()
+        Dim library As String = Source("using System; namespace Lib { public class Stack<T> where T : IComparable<T> { T[] items = new T[8]; int n; public void Push(T x) { items[n++] = x; } public T Pop() { return items[--n]; }" & vbLf &
+            "  public T Max() { T m = items[0]; for (int i = 1; i < n; i++) if (items[i].CompareTo(m) > 0) m = items[i]; return m; } } public static class Algo { public static T Max<T>(T a, T b) where T : IComparable<T> { return a.CompareTo(b) >= 0 ? a : b; } } }")
+        Dim dll As String = Path.ChangeExtension(library, ".dll")
+        Assert.Equal(0, Run("-out:" & dll, library).Item1)
+        Dim main As String = Source("using Lib; class P { static void Main() { Stack<int> s = new Stack<int>(); s.Push(3); s.Push(9); s.Push(4); System.Console.WriteLine(s.Max() + "" "" + s.Pop() + Algo.Max(""pear"", ""apple"")); } }")
+        Dim exe As String = Path.ChangeExtension(main, ".exe")
+        Assert.Equal(0, Run("-reference:" & dll, "-out:" & exe, main).Item1)
+        Assert.Equal("9 4pear" & vbLf & "exit 0", Execute(exe, ""))
+        Dim bad As String = Source("using Lib; class X { } class P { static void Main() { Stack<X> s = null; } }")
+        Assert.Contains(bad & "(1,55): error: The type 'X' must be convertible to 'System.IComparable<X>' in order to use it as parameter 'T' in the generic type or method 'Lib.Stack<T>'", Run("-reference:" & dll, bad).Item3)
+    End Sub
+
+    <Fact>
+    Public Sub MisusedGenericsOperatorsPointersAndLabelsAreReported()
+        Dim file As String = Source(
+            "using System;" & vbLf &
+            "interface I { void M(); } class C : I { void I.M() { } void I.N() { } }" & vbLf &
+            "class D { public Complex F() { return null; } }" & vbLf &
+            "struct Complex { public Complex operator +(Complex a, Complex b) { return a; } public static bool operator ==(Complex a, Complex b) { return true; } }" & vbLf &
+            "class G<T> where T : struct { public T Make() { return new T(); } } class H<T> { public T Make() { return new T(); } }" & vbLf &
+            "class P { static void Main() { G<string> g = null; int* p = null; object o = null; object* q = null; goto nowhere; } }")
+        Dim r = Run(file)
+        Assert.NotEqual(0, r.Item1)
+        For Each expected As String In {"(2,61): error: 'C.I.N()' in explicit interface declaration is not a member of interface",
+                                        "(3,39): error: Cannot convert null to 'Complex' because it is a value type",
+                                        "(4,18): error: User-defined operator 'Complex.operator +' must be declared static and public",
+                                        "(4,80): error: The operator 'Complex.operator ==' requires a matching operator '!=' to also be defined",
+                                        "(5,107): error: Cannot create an instance of the variable type 'T' because it does not have the new() constraint",
+                                        "(6,32): error: The type 'string' must be a non-nullable value type in order to use it as parameter 'T' in the generic type or method 'G<T>'",
+                                        "(6,84): error: Cannot take the address of, get the size of, or declare a pointer to a managed type ('object')",
+                                        "(6,102): error: No such label 'nowhere' within the scope of the goto statement"}
+            Assert.Contains(file & expected, r.Item3)
+        Next
+    End Sub
+End Class
