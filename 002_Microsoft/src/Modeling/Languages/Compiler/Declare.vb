@@ -479,11 +479,11 @@ Partial Public Class LanguageCompiler
         Dim abstractPublic As MemberModifierCode() = {MemberModifierCode.Public, MemberModifierCode.Abstract}
         If TypeOf member Is InterfaceMethodDeclaration Then
             Dim d As InterfaceMethodDeclaration = DirectCast(member, InterfaceMethodDeclaration)
-            If d.TypeParameters IsNot Nothing Then
-                NotSupported(d, "generic methods")
-                Return
-            End If
-            AddMember(t, NewMethod(d.Name.GetTextString(), t, d, WithModifiers(d.Modifiers, abstractPublic), ResolveType(d.ReturnType, scope), d.Parameters, scope, False, Nothing, Nothing), d)
+            Dim typeParameters As GenericParameter() = Nothing
+            Dim methodScope As Scope = DeclareMethodTypeParameters(d.TypeParameters, scope, typeParameters)
+            Dim m As MethodSymbol = NewMethod(d.Name.GetTextString(), t, d, WithModifiers(d.Modifiers, abstractPublic), ResolveType(d.ReturnType, methodScope), d.Parameters, methodScope, False, Nothing, Nothing)
+            FinishGenericMethod(m, typeParameters, d.Constraints, methodScope)
+            AddMember(t, m, d)
         ElseIf TypeOf member Is InterfacePropertyDeclaration Then
             Dim d As InterfacePropertyDeclaration = DirectCast(member, InterfacePropertyDeclaration)
             DeclareProperty(t, d, d.Name.GetTextString(), d.Type, Nothing, WithModifiers(d.Modifiers, abstractPublic), d.Accessors, scope)

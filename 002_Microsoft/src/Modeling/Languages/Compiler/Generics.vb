@@ -257,6 +257,38 @@ Partial Public Class MethodSymbol
         End Set
     End Property
 
+    ''' <summary>The number of type parameters of a generic method definition (0 for others).</summary>
+    Public ReadOnly Property GenericArity() As Integer
+        Get
+            Return If(IsGenericDefinition, GenericParameters.Length, 0)
+        End Get
+    End Property
+
+    ''' <summary>The same type, where the type parameters of two generic methods stand for each other by position.</summary>
+    Public Shared Function SameType(ByVal a As Type, ByVal b As Type) As Boolean
+        If a Is b Then Return True
+        If a Is Nothing OrElse b Is Nothing Then Return False
+        If a.IsGenericParameter AndAlso b.IsGenericParameter Then
+            Return IsMethodParameter(a) AndAlso IsMethodParameter(b) AndAlso a.GenericParameterPosition = b.GenericParameterPosition
+        End If
+        If a.IsArray OrElse b.IsArray OrElse a.IsByRef OrElse b.IsByRef OrElse a.IsPointer OrElse b.IsPointer Then
+            Return a.IsArray = b.IsArray AndAlso a.IsByRef = b.IsByRef AndAlso a.IsPointer = b.IsPointer AndAlso (Not a.IsArray OrElse a.GetArrayRank() = b.GetArrayRank()) AndAlso SameType(a.GetElementType(), b.GetElementType())
+        End If
+        If a.IsGenericType AndAlso b.IsGenericType AndAlso Not a.IsGenericTypeDefinition AndAlso Not b.IsGenericTypeDefinition AndAlso a.GetGenericTypeDefinition() Is b.GetGenericTypeDefinition() Then
+            Dim x As Type() = a.GetGenericArguments(), y As Type() = b.GetGenericArguments()
+            For i As Integer = 0 To x.Length - 1
+                If Not SameType(x(i), y(i)) Then Return False
+            Next
+            Return True
+        End If
+        Return False
+    End Function
+
+    Private Shared Function IsMethodParameter(ByVal t As Type) As Boolean
+        If TypeOf t Is GenericParameter Then Return DirectCast(t, GenericParameter).Method IsNot Nothing
+        Return t.DeclaringMethod IsNot Nothing
+    End Function
+
     ''' <summary>The type parameters of a generic method definition, declared or imported.</summary>
     Public ReadOnly Property GenericParameters() As Type()
         Get

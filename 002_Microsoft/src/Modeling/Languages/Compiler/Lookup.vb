@@ -274,7 +274,7 @@ Partial Public Class LanguageCompiler
             Next
             If found Is Nothing Then
                 ReportError(If(m.Declaration, CType(t.Declarations(0), IAst)), "'" & m.Signature() & "': no suitable method found to override")
-            ElseIf found.ReturnType IsNot m.ReturnType Then
+            ElseIf Not MethodSymbol.SameType(found.ReturnType, m.ReturnType) Then
                 ReportError(If(m.Declaration, CType(t.Declarations(0), IAst)), "'" & m.Signature() & "': return type must be '" & MemberSymbol.TypeName(found.ReturnType) & "' to match overridden member '" & found.Signature() & "'")
             End If
         Next
@@ -291,7 +291,7 @@ Partial Public Class LanguageCompiler
                 Dim impl As MethodSymbol = FindExplicitImplementation(t, i, im)
                 For Each level As Type In chain
                     For Each c As MethodSymbol In MethodsOf(level)
-                        If impl Is Nothing AndAlso c.Name = im.Name AndAlso c.SameParameters(im) AndAlso Not c.IsStatic AndAlso c.ReturnType Is im.ReturnType AndAlso (c.Info IsNot Nothing OrElse c.HasModifier(MemberModifierCode.Public)) Then impl = c
+                        If impl Is Nothing AndAlso c.Name = im.Name AndAlso c.SameParameters(im) AndAlso Not c.IsStatic AndAlso MethodSymbol.SameType(c.ReturnType, im.ReturnType) AndAlso (c.Info IsNot Nothing OrElse c.HasModifier(MemberModifierCode.Public)) Then impl = c
                     Next
                     If impl IsNot Nothing Then Exit For
                 Next

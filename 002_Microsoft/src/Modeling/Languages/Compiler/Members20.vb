@@ -57,6 +57,13 @@ Partial Public Class LanguageCompiler
         If i Is Nothing Then Return
         Dim e As New MethodSymbol(N(i) & "." & m.Name, t, False, d, Nothing, PrivateModifiers(d.Header.Modifiers), m.ReturnType, m.ParameterTypes, m.ParameterModes, m.ParameterNames, m.HasParamArray, False)
         e.Body = d.Body
+        e.TypeParameters = m.TypeParameters
+        If m.TypeParameters IsNot Nothing Then
+            For Each p As GenericParameter In m.TypeParameters
+                p.Method = e
+            Next
+            _memberScopes(e) = _memberScopes(m)
+        End If
         If d.Body Is Nothing Then ReportError(d, "'" & e.Signature() & "' must declare a body because it is not marked abstract or extern")
         MarkExplicit(e, i, m.Name, d.Header.Name)
         AddMember(t, e, d.Header.Name)
@@ -79,7 +86,7 @@ Partial Public Class LanguageCompiler
         For Each m As MethodSymbol In AllMethods(t)
             Dim e As ExplicitImplementation = Nothing
             If Not _explicitImplementations.TryGetValue(m, e) OrElse e.Interface IsNot i Then Continue For
-            If e.Name = im.Name AndAlso m.SameParameters(im) AndAlso m.ReturnType Is im.ReturnType Then
+            If e.Name = im.Name AndAlso m.SameParameters(im) AndAlso MethodSymbol.SameType(m.ReturnType, im.ReturnType) Then
                 e.Target = im
                 Return m
             End If

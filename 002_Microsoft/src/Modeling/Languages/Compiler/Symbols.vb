@@ -630,9 +630,9 @@ Partial Public Class MethodSymbol
 
     ''' <summary>The same signature: parameter types and modes.</summary>
     Public Function SameParameters(ByVal other As MethodSymbol) As Boolean
-        If other._parameterTypes.Length <> _parameterTypes.Length Then Return False
+        If other._parameterTypes.Length <> _parameterTypes.Length OrElse other.GenericArity <> GenericArity Then Return False
         For i As Integer = 0 To _parameterTypes.Length - 1
-            If other._parameterTypes(i) IsNot _parameterTypes(i) OrElse (other._parameterModes(i) = VariableProperty.None) <> (_parameterModes(i) = VariableProperty.None) Then Return False
+            If Not SameType(other._parameterTypes(i), _parameterTypes(i)) OrElse (other._parameterModes(i) = VariableProperty.None) <> (_parameterModes(i) = VariableProperty.None) Then Return False
         Next
         Return True
     End Function
@@ -646,9 +646,9 @@ Partial Public Class MethodSymbol
             ps.Add(p)
         Next
         Dim typeArgs As String = ""
-        If _typeArguments IsNot Nothing Then
+        If _typeArguments IsNot Nothing OrElse _typeParameters IsNot Nothing Then
             Dim ts As New List(Of String)
-            For Each t As Type In _typeArguments
+            For Each t As Type In If(_typeArguments, CType(_typeParameters, Type()))
                 ts.Add(TypeName(t))
             Next
             typeArgs = "<" & String.Join(", ", ts.ToArray()) & ">"
