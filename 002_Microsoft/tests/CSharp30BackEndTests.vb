@@ -28,7 +28,7 @@ Public Class CSharp30BackEndTests
             "using System; using System.Collections.Generic;" & vbLf &
             "static class Ext { public static string Shout(this string s, int n) { return s.ToUpper() + new string('!', n); } }" & vbLf &
             "class Box { public List<int> Items = new List<int>(); public string Label { get { return label; } set { label = value; } } string label; }" & vbLf &
-            "class P { static int Apply(Func<int, int> f, int x) { return f(f(x)); }" & vbLf &
+            "class P { static T Apply<T>(Func<T, T> f, T x) { return f(f(x)); }" & vbLf &
             "  static void Main() { var list = new List<int> { 4, 7, 10, 13 }; int limit = 5;" & vbLf &
             "    List<int> big = list.FindAll(x => x > limit); limit = 11; Console.WriteLine(big.Count + "" "" + list.FindAll(x => { return x > limit; }).Count);" & vbLf &
             "    Console.WriteLine(Apply(x => x * 3, 2) + "" "" + Apply((int x) => x - limit, 0) + "" "" + ""hi"".Shout(3));" & vbLf &
