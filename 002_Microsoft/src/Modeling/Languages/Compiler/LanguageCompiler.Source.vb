@@ -15,12 +15,14 @@ Partial Public Class LanguageCompiler
     Public Sub GenerateSource(ByVal dir As String)
         Dim directory As String = If(dir = "\", ".", dir.Replace("\"c, Path.DirectorySeparatorChar))
         IO.Directory.CreateDirectory(directory)
-        For Each unit As CompilationUnit In _forest.CompUnits
-            Dim name As String = Path.GetFileName(unit.FileName.Replace("\"c, Path.DirectorySeparatorChar))
-            Using writer As New StreamWriter(Path.Combine(directory, Path.ChangeExtension(name, ".cs")))
-                Call New CSharpSourceWriter(writer).WriteCompilationUnit(unit)
-            End Using
-        Next
+        ' The units are written independently of each other, ThreadsPerPass at a time.
+        Pass("Generate Source", Sub() Threading.Tasks.Parallel.ForEach(_forest.CompUnits, New Threading.Tasks.ParallelOptions With {.MaxDegreeOfParallelism = Math.Max(1, _threadsPerPass)},
+            Sub(unit As CompilationUnit)
+                Dim name As String = Path.GetFileName(unit.FileName.Replace("\"c, Path.DirectorySeparatorChar))
+                Using writer As New StreamWriter(Path.Combine(directory, Path.ChangeExtension(name, ".cs")))
+                    Call New CSharpSourceWriter(writer).WriteCompilationUnit(unit)
+                End Using
+            End Sub))
     End Sub
 End Class
 
