@@ -26,6 +26,8 @@ Friend Class ClosureInfo
     Public Fields As New Dictionary(Of Object, FieldSymbol)
     Public ThisField As FieldSymbol
     Public Constructor As MethodSymbol
+    ''' <summary>The type parameters in view (of the type and method it is in), which its class takes as its own.</summary>
+    Public TypeParameters As GenericParameter()
 End Class
 
 ' Anonymous methods and lambdas: binding when converted to a delegate type (trial bindings of a
@@ -79,7 +81,7 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>An anonymous function has no type: it is bound when it is converted to a delegate type.</summary>
     Private Function BindClosure(ByVal e As ClosureExpression) As Boolean
-        Return Not InGenericContext(e, If(e.IsLambda, "lambda expressions", "anonymous methods"))
+        Return True
     End Function
 
     ''' <summary>Hook of Coerce: converts an anonymous function to the delegate type <paramref name="t"/>, binding its body.</summary>
@@ -150,6 +152,7 @@ Partial Public Class LanguageCompiler
         ci.Expression = e
         ci.DelegateType = delegateType
         ci.Owner = _type
+        ci.TypeParameters = If(_currentClosure IsNot Nothing, _currentClosure.TypeParameters, ContextTypeParameters(_type, _method))
         Dim invoke As MethodSymbol = If(delegateType Is Nothing, Nothing, FindInvoke(delegateType))
         Dim modes(types.Length - 1) As VariableProperty
         Dim names(types.Length - 1) As String
@@ -403,6 +406,7 @@ Partial Public Class LanguageCompiler
             Dim c As New SourceType("<>c__Closure" & _closureMethods.Count, owner.Namespace, owner, TypeKind.Class)
             c.SetBaseType(GetType(Object))
             c.Modifiers.Add(MemberModifierCode.Sealed)
+            c.GenericParameters = ci.TypeParameters
             Dim publicModifier As New List(Of MemberModifierCode)(New MemberModifierCode() {MemberModifierCode.Public})
             For Each v As Object In ci.Captured
                 Dim name As String = If(TypeOf v Is LocalSymbol, DirectCast(v, LocalSymbol).Name, DirectCast(v, ParameterSymbol).Name)

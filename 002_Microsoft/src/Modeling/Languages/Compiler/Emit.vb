@@ -20,8 +20,10 @@ Partial Public Class LanguageCompiler
             DefineType(t)
         Next
         For Each t As SourceType In _context.Types
+            _typeMap = TypeMapOf(t)
             DefineMembers(t)
         Next
+        _typeMap = Nothing
         For Each t As SourceType In _context.Types
             If t.Declarations.Count = 0 Then Continue For
             For Each b As CustomAttributeBuilder In AttributeBuilders(t.Declarations(0).Attributes)
@@ -30,7 +32,9 @@ Partial Public Class LanguageCompiler
         Next
         For Each t As SourceType In _context.Types
             ListType(t)
+            _typeMap = TypeMapOf(t)
             EmitBodies(t)
+            _typeMap = Nothing
             ListTypeEnd()
         Next
         For Each a As AttributeSection In _assemblyAttributes

@@ -310,6 +310,12 @@ Partial Public Class LanguageCompiler
     Private _pendingConstraintChecks As New List(Of Object())
     Private _constraintsKnown As Boolean
     Private _instanceTypes As New Dictionary(Of SourceType, Type)
+    ''' <summary>
+    ''' While the members of a generated generic class are defined and written: the class's own
+    ''' parameter for each type parameter of the type or method it was made for (Nothing elsewhere).
+    ''' </summary>
+    Private _typeMap As Dictionary(Of GenericParameter, Type)
+    Private _typeMaps As New Dictionary(Of SourceType, Dictionary(Of GenericParameter, Type))
 
     ''' <summary>"Name`n" for a generic type of arity n.</summary>
     Private Shared Function GenericName(ByVal name As String, ByVal arity As Integer) As String
@@ -359,13 +365,15 @@ Partial Public Class LanguageCompiler
     End Sub
 
     ''' <summary>
-    ''' Inside a generic type or method the generated classes of iterators and anonymous functions
-    ''' would need type parameters of their own: reported as not supported.
+    ''' The type parameters in view in a method of <paramref name="t"/>: the type's, then the method's.
+    ''' The class generated for an iterator or an anonymous function there has one type parameter for
+    ''' each (Nothing when there are none).
     ''' </summary>
-    Private Function InGenericContext(ByVal at As IAst, ByVal what As String) As Boolean
-        If Not IsInGeneric(_type) AndAlso (_method Is Nothing OrElse _method.TypeParameters Is Nothing) Then Return False
-        NotSupported(at, what & " in generic types and methods")
-        Return True
+    Private Shared Function ContextTypeParameters(ByVal t As SourceType, ByVal m As MethodSymbol) As GenericParameter()
+        Dim all As New List(Of GenericParameter)
+        If t IsNot Nothing AndAlso t.GenericParameters IsNot Nothing Then all.AddRange(t.GenericParameters)
+        If m IsNot Nothing AndAlso m.TypeParameters IsNot Nothing Then all.AddRange(m.TypeParameters)
+        Return If(all.Count = 0, Nothing, all.ToArray())
     End Function
 
     ''' <summary>A type parameter named in the scope (of the type or of a generic method).</summary>
@@ -664,11 +672,16 @@ Partial Public Class LanguageCompiler
 #Region "Code generation"
     ''' <summary>The runtime types for the declared type parameters, generic types, constructed declared types and pointers; Nothing for other types.</summary>
     Private Function ClrDeclaredType(ByVal t As Type) As Type
-        If TypeOf t Is GenericParameter Then Return DirectCast(t, GenericParameter).Builder
+        If TypeOf t Is GenericParameter Then
+            Dim mapped As Type = Nothing
+            If _typeMap IsNot Nothing AndAlso _typeMap.TryGetValue(DirectCast(t, GenericParameter), mapped) Then Return mapped
+            Return DirectCast(t, GenericParameter).Builder
+        End If
         If TypeOf t Is PointerType Then Return ClrType(t.GetElementType()).MakePointerType()
         Dim st As SourceType = TryCast(t, SourceType)
         If st IsNot Nothing AndAlso st.GenericParameters IsNot Nothing Then
             Dim result As Type = Nothing
+            If _typeMap IsNot Nothing Then Return st.Builder.MakeGenericType(ClrTypes(st.GenericParameters, Nothing))
             If Not _instanceTypes.TryGetValue(st, result) Then
                 result = st.Builder.MakeGenericType(ClrTypes(st.GenericParameters, Nothing))
                 _instanceTypes.Add(st, result)
@@ -721,11 +734,20 @@ Partial Public Class LanguageCompiler
             names(i) = t.GenericParameters(i).Name
         Next
         Dim builders As GenericTypeParameterBuilder() = t.Builder.DefineGenericParameters(names)
+        Dim map As New Dictionary(Of GenericParameter, Type)
         For i As Integer = 0 To names.Length - 1
-            t.GenericParameters(i).Builder = builders(i)
+            If t.GenericParameters(i).DeclaringType Is t AndAlso t.GenericParameters(i).Method Is Nothing Then t.GenericParameters(i).Builder = builders(i) Else map(t.GenericParameters(i)) = builders(i)
         Next
+        If map.Count > 0 Then _typeMaps(t) = map
         If t.Kind <> TypeKind.Interface Then t.Builder.SetParent(ClrType(t.BaseType))
     End Sub
+
+    ''' <summary>The map of a type whose type parameters stand for others (Nothing for the rest).</summary>
+    Private Function TypeMapOf(ByVal t As SourceType) As Dictionary(Of GenericParameter, Type)
+        Dim map As Dictionary(Of GenericParameter, Type) = Nothing
+        _typeMaps.TryGetValue(t, map)
+        Return map
+    End Function
 
     Private Sub SetConstraints(ByVal ps As GenericParameter())
         If ps Is Nothing Then Return
@@ -734,9 +756,10 @@ Partial Public Class LanguageCompiler
             If p.ReferenceConstraint Then attrs = attrs Or GenericParameterAttributes.ReferenceTypeConstraint
             If p.ValueConstraint Then attrs = attrs Or GenericParameterAttributes.NotNullableValueTypeConstraint Or GenericParameterAttributes.DefaultConstructorConstraint
             If p.ConstructorConstraint Then attrs = attrs Or GenericParameterAttributes.DefaultConstructorConstraint
-            p.Builder.SetGenericParameterAttributes(attrs)
-            If p.ClassConstraint IsNot Nothing Then p.Builder.SetBaseTypeConstraint(ClrType(p.ClassConstraint))
-            If p.InterfaceConstraints.Count > 0 Then p.Builder.SetInterfaceConstraints(ClrTypes(p.InterfaceConstraints.ToArray(), Nothing))
+            Dim b As GenericTypeParameterBuilder = DirectCast(ClrType(p), GenericTypeParameterBuilder)
+            b.SetGenericParameterAttributes(attrs)
+            If p.ClassConstraint IsNot Nothing Then b.SetBaseTypeConstraint(ClrType(p.ClassConstraint))
+            If p.InterfaceConstraints.Count > 0 Then b.SetInterfaceConstraints(ClrTypes(p.InterfaceConstraints.ToArray(), Nothing))
         Next
     End Sub
 

@@ -19,6 +19,8 @@ Partial Public Class ILWriter
     ''' <summary>What the writer keeps while it writes an iterator's MoveNext.</summary>
     Private Class IteratorState
         Public Owner As TypeBuilder
+        ''' <summary>The owner as its code refers to it: instantiated with its own type parameters when it has some.</summary>
+        Public Self As Type
         Public Arguments As Dictionary(Of Integer, FieldInfo)
         Public Suspending As FieldInfo
         Public Hoisted As New Dictionary(Of LocalBuilder, FieldInfo)
@@ -65,9 +67,10 @@ Partial Public Class ILWriter
     ''' Starts writing MoveNext of the iterator class <paramref name="owner"/>: the state is read into
     ''' a local and set to -1 (running), then control goes to the dispatch that EndIterator writes.
     ''' </summary>
-    Public Sub BeginIterator(ByVal owner As TypeBuilder, ByVal arguments As Dictionary(Of Integer, FieldInfo), ByVal state As FieldInfo, ByVal suspending As FieldInfo, ByVal dispatch As Label)
+    Public Sub BeginIterator(ByVal owner As TypeBuilder, ByVal self As Type, ByVal arguments As Dictionary(Of Integer, FieldInfo), ByVal state As FieldInfo, ByVal suspending As FieldInfo, ByVal dispatch As Label)
         _iterator = New IteratorState()
         _iterator.Owner = owner
+        _iterator.Self = self
         _iterator.Arguments = arguments
         _iterator.Suspending = suspending
         _iterator.ResumeState = _il.DeclareLocal(GetType(Integer))
@@ -152,8 +155,9 @@ Partial Public Class ILWriter
         Return True
     End Function
 
-    ''' <summary>ldloc, ldloca or stloc done on a field of the iterator.</summary>
+    ''' <summary>ldloc, ldloca or stloc done on a field of the iterator (a field builder, referred to on Self).</summary>
     Private Sub MapField(ByVal op As OpCode, ByVal f As FieldInfo, ByVal t As Type)
+        If _iterator.Self IsNot _iterator.Owner Then f = TypeBuilder.GetField(_iterator.Self, f)
         If op.Value = OpCodes.Stloc.Value Then
             Dim tmp As LocalBuilder = Nothing
             If Not _iterator.Temps.TryGetValue(t, tmp) Then

@@ -31,7 +31,6 @@ Partial Public Class LanguageCompiler
         Dim yields As New List(Of IStatement)
         FindYields(m.Body, False, yields)
         If yields.Count = 0 Then Return
-        InGenericContext(If(m.Declaration, CType(m.Body, IAst)), "iterators")
         Dim info As New IteratorInfo()
         Dim r As Type = m.ReturnType
         If r Is GetType(IEnumerable) OrElse r Is GetType(IEnumerator) Then
@@ -129,10 +128,40 @@ Partial Public Class LanguageCompiler
         Return mb.GetILGenerator()
     End Function
 
+    ''' <summary>
+    ''' The iterator class of a method in a generic type or a generic method has a type parameter for
+    ''' each in view there; its code refers to its own fields and methods on itself instantiated with
+    ''' them (<paramref name="self"/>), the iterator method on it instantiated with the method's.
+    ''' </summary>
+    Private Shared Function OnInstance(ByVal self As Type, ByVal member As MemberInfo) As MemberInfo
+        If TypeOf self Is TypeBuilder Then Return member
+        If TypeOf member Is FieldInfo Then Return TypeBuilder.GetField(self, DirectCast(member, FieldInfo))
+        If TypeOf member Is ConstructorInfo Then Return TypeBuilder.GetConstructor(self, DirectCast(member, ConstructorInfo))
+        Return TypeBuilder.GetMethod(self, DirectCast(member, MethodInfo))
+    End Function
+
     Private Sub EmitIterator(ByVal t As SourceType, ByVal m As MethodSymbol, ByVal info As IteratorInfo)
-        Dim element As Type = ClrType(info.ElementType)
         Dim tb As TypeBuilder = t.Builder.DefineNestedType("<" & m.Name & ">d__" & _iteratorTypes.Count, TypeAttributes.NestedPrivate Or TypeAttributes.Sealed Or TypeAttributes.Class, GetType(Object))
         _iteratorTypes.Add(tb)
+        Dim outerMap As Dictionary(Of GenericParameter, Type) = _typeMap
+        Dim self As Type = tb, outer As Type = tb
+        Dim ps As GenericParameter() = ContextTypeParameters(t, m)
+        If ps IsNot Nothing Then
+            Dim outerArgs As Type() = ClrTypes(ps, Nothing)
+            Dim names(ps.Length - 1) As String
+            For i As Integer = 0 To ps.Length - 1
+                names(i) = ps(i).Name
+            Next
+            Dim builders As GenericTypeParameterBuilder() = tb.DefineGenericParameters(names)
+            outer = tb.MakeGenericType(outerArgs)
+            _typeMap = New Dictionary(Of GenericParameter, Type)
+            For i As Integer = 0 To ps.Length - 1
+                _typeMap(ps(i)) = builders(i)
+            Next
+            SetConstraints(ps)
+            self = tb.MakeGenericType(builders)
+        End If
+        Dim element As Type = ClrType(info.ElementType)
         Dim enumeratorT As Type = GetType(IEnumerator(Of )).MakeGenericType(element)
         Dim enumerableT As Type = GetType(IEnumerable(Of )).MakeGenericType(element)
         If info.IsEnumerable Then
@@ -142,34 +171,39 @@ Partial Public Class LanguageCompiler
         tb.AddInterfaceImplementation(enumeratorT)
         tb.AddInterfaceImplementation(GetType(IEnumerator))
         tb.AddInterfaceImplementation(GetType(IDisposable))
-        info.State = tb.DefineField("<>1__state", GetType(Integer), FieldAttributes.Public)
-        info.Current = tb.DefineField("<>2__current", element, FieldAttributes.Public)
-        info.Disposing = tb.DefineField("<>3__disposing", GetType(Boolean), FieldAttributes.Public)
-        Dim suspending As FieldBuilder = tb.DefineField("<>4__suspending", GetType(Boolean), FieldAttributes.Public)
+        info.State = DirectCast(OnInstance(self, tb.DefineField("<>1__state", GetType(Integer), FieldAttributes.Public)), FieldInfo)
+        info.Current = DirectCast(OnInstance(self, tb.DefineField("<>2__current", element, FieldAttributes.Public)), FieldInfo)
+        info.Disposing = DirectCast(OnInstance(self, tb.DefineField("<>3__disposing", GetType(Boolean), FieldAttributes.Public)), FieldInfo)
+        Dim suspending As FieldInfo = DirectCast(OnInstance(self, tb.DefineField("<>4__suspending", GetType(Boolean), FieldAttributes.Public)), FieldInfo)
         Dim thisField As FieldBuilder = If(m.IsStatic, Nothing, tb.DefineField("<>4__this", ClrType(t), FieldAttributes.Public))
+        Dim argumentFields As New Dictionary(Of Integer, FieldBuilder)
         Dim arguments As New Dictionary(Of Integer, FieldInfo)
         For Each p As ParameterSymbol In m.Parameters
-            arguments(p.Index) = tb.DefineField("<>3__" & p.Name, ClrType(p.Type), FieldAttributes.Public)
+            argumentFields(p.Index) = tb.DefineField("<>3__" & p.Name, ClrType(p.Type), FieldAttributes.Public)
+            arguments(p.Index) = argumentFields(p.Index)
         Next
         Dim ctor As ConstructorBuilder = tb.DefineDefaultConstructor(MethodAttributes.Public)
 
         ' The iterator method: a new iterator object with the arguments and this.
+        Dim innerMap As Dictionary(Of GenericParameter, Type) = _typeMap
+        _typeMap = outerMap
         ListMethod(m)
         Dim stub As New ILWriter(DirectCast(m.Builder, MethodBuilder).GetILGenerator(), _asm)
-        stub.Emit(OpCodes.Newobj, ctor)
+        stub.Emit(OpCodes.Newobj, DirectCast(OnInstance(outer, ctor), ConstructorInfo))
         If thisField IsNot Nothing Then
             stub.Emit(OpCodes.Dup)
             stub.Emit(OpCodes.Ldarg_0)
             If t.IsValueType Then stub.Emit(OpCodes.Ldobj, ClrType(t))
-            stub.Emit(OpCodes.Stfld, thisField)
+            stub.Emit(OpCodes.Stfld, DirectCast(OnInstance(outer, thisField), FieldInfo))
         End If
         For Each p As ParameterSymbol In m.Parameters
             stub.Emit(OpCodes.Dup)
             stub.EmitArgument(OpCodes.Ldarg, p.Index)
-            stub.Emit(OpCodes.Stfld, arguments(p.Index))
+            stub.Emit(OpCodes.Stfld, DirectCast(OnInstance(outer, argumentFields(p.Index)), FieldInfo))
         Next
         stub.Emit(OpCodes.Ret)
         ListMethodEnd()
+        _typeMap = innerMap
         If _asm IsNot Nothing Then _asm.WriteLine("  .method bool " & tb.Name & ".MoveNext()" & vbLf & "  {")
 
         ' MoveNext: the body, resumed at the state's yield.
@@ -184,12 +218,12 @@ Partial Public Class LanguageCompiler
         _boxLocals = New Dictionary(Of Object, LocalBuilder)
         _emitClosure = Nothing
         _emitIterator = info
-        If thisField IsNot Nothing Then _il.SetThisField(thisField, t.IsValueType)
+        If thisField IsNot Nothing Then _il.SetThisField(DirectCast(OnInstance(self, thisField), FieldInfo), t.IsValueType)
         Dim dispatch As Label = _il.DefineLabel()
         Dim start As Label = _il.DefineLabel()
         info.EndLabel = _il.DefineLabel()
         info.ReturnTrue = _il.DefineLabel()
-        _il.BeginIterator(tb, arguments, info.State, suspending, dispatch)
+        _il.BeginIterator(tb, self, arguments, info.State, suspending, dispatch)
         _il.MarkLabel(start)
         BoxParameters(m)
         EmitStatement(m.Body)
@@ -232,7 +266,7 @@ Partial Public Class LanguageCompiler
         il.Emit(OpCodes.Ldc_I4_1)
         il.Emit(OpCodes.Stfld, info.Disposing)
         il.Emit(OpCodes.Ldarg_0)
-        il.Emit(OpCodes.Call, moveNext)
+        il.Emit(OpCodes.Call, DirectCast(OnInstance(self, moveNext), MethodInfo))
         il.Emit(OpCodes.Pop)
         il.MarkLabel(done)
         il.Emit(OpCodes.Ldarg_0)
@@ -245,13 +279,14 @@ Partial Public Class LanguageCompiler
             Dim generic As MethodBuilder = mb
             il.Emit(OpCodes.Ldarg_0)
             il.Emit(OpCodes.Call, GetType(Object).GetMethod("MemberwiseClone", BindingFlags.Instance Or BindingFlags.NonPublic))
-            il.Emit(OpCodes.Castclass, tb)
+            il.Emit(OpCodes.Castclass, self)
             il.Emit(OpCodes.Ret)
             il = Implement(tb, "System.Collections.IEnumerable.GetEnumerator", GetType(IEnumerator), GetType(IEnumerable).GetMethod("GetEnumerator"), mb)
             il.Emit(OpCodes.Ldarg_0)
-            il.Emit(OpCodes.Call, generic)
+            il.Emit(OpCodes.Call, DirectCast(OnInstance(self, generic), MethodInfo))
             il.Emit(OpCodes.Ret)
         End If
+        _typeMap = outerMap
     End Sub
 
     ''' <summary>Hook of EmitStatement: yield return stores the value and returns true, to resume right after; yield break ends the iteration.</summary>
