@@ -102,10 +102,7 @@ Partial Public Class LanguageCompiler
             name = DirectCast(decl, DelegateDeclaration).Name : kind = TypeKind.Delegate : typeParameters = DirectCast(decl, DelegateDeclaration).TypeParameters
         End If
         Dim text As String = name.GetTextString()
-        If typeParameters IsNot Nothing Then
-            If Not GenericTypeAllowed(decl, kind, enclosing) Then Return
-            text = GenericName(text, typeParameters.Count)
-        End If
+        If typeParameters IsNot Nothing Then text = GenericName(text, typeParameters.Count)
         Dim t As SourceType = Nothing
         Dim key As String = If(enclosing IsNot Nothing, enclosing.FullName & "+", If(ns = "", "", ns & ".")) & text
         If _sourceTypes.TryGetValue(key, t) Then
@@ -118,7 +115,7 @@ Partial Public Class LanguageCompiler
             _sourceTypes.Add(key, t)
             _context.Types.Add(t)
             If enclosing IsNot Nothing Then enclosing.NestedTypes.Add(t)
-            If typeParameters IsNot Nothing Then DeclareTypeParameters(t, typeParameters, enclosing)
+            DeclareTypeParameters(t, typeParameters, enclosing)
         End If
         Dim typeScope As New Scope(scope, Nothing, Nothing, t)
         t.Declarations.Add(decl)
@@ -563,6 +560,8 @@ Partial Public Class LanguageCompiler
                 args(i) = ResolveType(e.TypeArguments(i), scope)
                 If args(i) Is Nothing Then Return Nothing
             Next
+            args = WithOuterArguments(DirectCast(r, Type), args)
+            If TypeOf r Is ConstructedType Then r = DirectCast(r, Type).GetGenericTypeDefinition()
             CheckTypeArguments(DirectCast(r, Type), args, e)
             Return MakeGenericType(DirectCast(r, Type), args)
         End If
@@ -587,9 +586,10 @@ Partial Public Class LanguageCompiler
 
     Private Function LookupNestedType(ByVal t As Type, ByVal name As String, ByVal arity As Integer) As Type
         While t IsNot Nothing
-            If TypeOf t Is SourceType Then
-                For Each n As SourceType In DirectCast(t, SourceType).NestedTypes
-                    If n.Name = GenericName(name, arity) Then Return n
+            Dim declared As SourceType = TryCast(If(IsConstructedDeclared(t), t.GetGenericTypeDefinition(), t), SourceType)
+            If declared IsNot Nothing Then
+                For Each n As SourceType In declared.NestedTypes
+                    If n.Name = GenericName(name, arity) Then Return NestedInstance(n, t)
                 Next
             ElseIf Not TypeOf t Is ConstructedType Then
                 Dim n As Type = t.GetNestedType(name & If(arity > 0, "`" & arity, ""), BindingFlags.Public Or BindingFlags.NonPublic)

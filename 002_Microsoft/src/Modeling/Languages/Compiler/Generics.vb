@@ -224,7 +224,7 @@ Partial Public Class SourceType
 
     Public Overrides Function GetGenericArguments() As Type()
         If _genericParameters Is Nothing Then Return Type.EmptyTypes
-        Return DirectCast(_genericParameters.Clone(), Type())
+        Return New List(Of Type)(_genericParameters).ToArray()
     End Function
 
     Public Overrides Function GetGenericTypeDefinition() As Type
@@ -329,32 +329,51 @@ Partial Public Class LanguageCompiler
     End Function
 
 #Region "Declaration"
-    ''' <summary>The type parameters of a type declaration; False (reported) where they are not supported.</summary>
-    Private Function GenericTypeAllowed(ByVal decl As ModifiedDeclaration, ByVal kind As TypeKind, ByVal enclosing As SourceType) As Boolean
-        If enclosing IsNot Nothing AndAlso IsInGeneric(enclosing) Then
-            NotSupported(decl, "nested types of generic types")
-            Return False
-        End If
-        Return True
-    End Function
-
-    Private Shared Function IsInGeneric(ByVal t As SourceType) As Boolean
-        While t IsNot Nothing
-            If t.GenericParameters IsNot Nothing Then Return True
-            t = TryCast(t.DeclaringType, SourceType)
-        End While
-        Return False
-    End Function
-
+    ''' <summary>
+    ''' The type parameters of a generic type, or of a type (not an enum) nested in one: those of the
+    ''' enclosing type come first (the same parameters, so inside the enclosing type the nested type's
+    ''' name is its own instance), then its own, numbered after them.
+    ''' </summary>
     Private Sub DeclareTypeParameters(ByVal t As SourceType, ByVal typeParameters As List(Of TypeParameter), ByVal enclosing As SourceType)
         If t.GenericParameters IsNot Nothing Then Return
-        Dim ps(typeParameters.Count - 1) As GenericParameter
-        For i As Integer = 0 To ps.Length - 1
-            ps(i) = New GenericParameter(typeParameters(i).Name.GetTextString(), i, t)
-        Next
-        CheckTypeParameterNames(typeParameters)
-        t.GenericParameters = ps
+        Dim ps As New List(Of GenericParameter)
+        If enclosing IsNot Nothing AndAlso enclosing.GenericParameters IsNot Nothing AndAlso t.Kind <> TypeKind.Enum Then ps.AddRange(enclosing.GenericParameters)
+        If typeParameters IsNot Nothing Then
+            Dim outer As Integer = ps.Count
+            For i As Integer = 0 To typeParameters.Count - 1
+                ps.Add(New GenericParameter(typeParameters(i).Name.GetTextString(), outer + i, t))
+            Next
+            CheckTypeParameterNames(typeParameters)
+        End If
+        If ps.Count > 0 Then t.GenericParameters = ps.ToArray()
     End Sub
+
+    ''' <summary>
+    ''' A type <paramref name="n"/> nested in a generic type, found in <paramref name="level"/> (the
+    ''' generic type, or a type constructed from it): constructed with the level's type arguments
+    ''' (its own parameters still open); other types as they are.
+    ''' </summary>
+    Private Function NestedInstance(ByVal n As SourceType, ByVal level As Type) As Type
+        If n.GenericParameters Is Nothing OrElse Not level.IsGenericType Then Return n
+        Dim outer As Type() = level.GetGenericArguments()
+        If outer.Length > n.GenericParameters.Length Then Return n
+        Dim args As Type() = n.GetGenericArguments()
+        Array.Copy(outer, args, outer.Length)
+        Return MakeGenericType(n, args)
+    End Function
+
+    ''' <summary>The type arguments written after a name, after those a nested type takes from its enclosing type.</summary>
+    Private Shared Function WithOuterArguments(ByVal found As Type, ByVal args As Type()) As Type()
+        Dim definition As Type = If(TypeOf found Is ConstructedType, found.GetGenericTypeDefinition(), found)
+        If Not TypeOf definition Is SourceType Then Return args
+        Dim all As Type() = found.GetGenericArguments()
+        Dim outer As Integer = all.Length - args.Length
+        If outer <= 0 Then Return args
+        ReDim Preserve all(outer - 1)
+        Dim result As New List(Of Type)(all)
+        result.AddRange(args)
+        Return result.ToArray()
+    End Function
 
     Private Sub CheckTypeParameterNames(ByVal typeParameters As List(Of TypeParameter))
         Dim seen As New List(Of String)
