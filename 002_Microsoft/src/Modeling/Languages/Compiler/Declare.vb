@@ -440,7 +440,7 @@ Partial Public Class LanguageCompiler
                 If TypeOf a Is AccessorDeclaration Then
                     Dim ad As AccessorDeclaration = DirectCast(a, AccessorDeclaration)
                     kind = ad.Kind : body = ad.Body
-                    If ad.Modifiers IsNot Nothing AndAlso ad.Modifiers.Count > 0 Then NotSupported(ad, "accessor modifiers")
+                    If ad.Modifiers IsNot Nothing AndAlso ad.Modifiers.Count > 0 Then accessorModifiers = RestrictedAccessorModifiers(t, decl, name, modifiers, ad, accessors)
                 Else
                     kind = DirectCast(a, InterfaceAccessor).Kind
                     accessorModifiers = WithModifiers(modifiers, MemberModifierCode.Public, MemberModifierCode.Abstract)
@@ -455,6 +455,40 @@ Partial Public Class LanguageCompiler
         If automatic Then DeclareAutomaticProperty(t, p)
         AddMember(t, p, decl)
     End Sub
+
+    ''' <summary>Access levels, from the least accessible: private, protected and internal, protected internal, public.</summary>
+    Private Shared Function AccessRank(ByVal modifiers As List(Of MemberModifierCode)) As Integer
+        If HasModifier(modifiers, MemberModifierCode.Public) Then Return 3
+        If HasModifier(modifiers, MemberModifierCode.Protected) AndAlso HasModifier(modifiers, MemberModifierCode.Internal) Then Return 2
+        If HasModifier(modifiers, MemberModifierCode.Protected) OrElse HasModifier(modifiers, MemberModifierCode.Internal) Then Return 1
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' The modifiers of an accessor with an access modifier of its own ("private set"): the property's,
+    ''' with that access instead. It must be more restrictive than the property's, and only one accessor
+    ''' of a property with both may have one.
+    ''' </summary>
+    Private Function RestrictedAccessorModifiers(ByVal t As SourceType, ByVal decl As Ast, ByVal name As String, ByVal modifiers As List(Of MemberModifierCode), ByVal ad As AccessorDeclaration, ByVal accessors As IList) As List(Of MemberModifierCode)
+        Dim result As New List(Of MemberModifierCode)
+        For Each m As MemberModifierCode In If(modifiers, New List(Of MemberModifierCode))
+            If m <> MemberModifierCode.Public AndAlso m <> MemberModifierCode.Protected AndAlso m <> MemberModifierCode.Internal AndAlso m <> MemberModifierCode.Private Then result.Add(m)
+        Next
+        result.AddRange(ad.Modifiers)
+        Dim what As String = MemberSymbol.TypeName(t) & "." & If(name = "Item", "this", name) & "." & If(ad.Kind = AccessorType.Get, "get", "set")
+        Dim withModifier As Integer = 0
+        For Each a As Object In accessors
+            If TypeOf a Is AccessorDeclaration AndAlso DirectCast(a, AccessorDeclaration).Modifiers IsNot Nothing AndAlso DirectCast(a, AccessorDeclaration).Modifiers.Count > 0 Then withModifier += 1
+        Next
+        If accessors.Count < 2 Then
+            ReportError(ad, "'" & what & "': accessibility modifiers on accessors may only be used if the property or indexer has both a get and a set accessor")
+        ElseIf withModifier > 1 Then
+            If ad Is accessors(1) Then ReportError(decl, "Cannot specify accessibility modifiers for both accessors of the property or indexer '" & MemberSymbol.TypeName(t) & "." & If(name = "Item", "this", name) & "'")
+        ElseIf AccessRank(result) >= AccessRank(modifiers) Then
+            ReportError(ad, "The accessibility modifier of the '" & what & "' accessor must be more restrictive than the property or indexer '" & MemberSymbol.TypeName(t) & "." & If(name = "Item", "this", name) & "'")
+        End If
+        Return result
+    End Function
 
     ''' <summary>Checks abstract, virtual, override, static and the body of a method or accessor of a class or struct.</summary>
     Private Sub CheckModifiers(ByVal t As SourceType, ByVal m As MethodSymbol, ByVal at As Ast, ByVal hasBody As Boolean)
