@@ -44,6 +44,9 @@ Partial Public Class LanguageCompiler
         ElseIf TypeOf x.Symbol Is PropertySymbol AndAlso DirectCast(x.Symbol, PropertySymbol).Getter Is Nothing Then
             ReportError(x, "The property or indexer '" & x.Symbol.ToString() & "' cannot be used in this context because it lacks the get accessor")
             Return False
+        ElseIf TypeOf x.Symbol Is PropertySymbol AndAlso Not IsAccessible(DirectCast(x.Symbol, PropertySymbol).Getter, _scope) Then
+            ReportError(x, "The property or indexer '" & PropertyName(DirectCast(x.Symbol, PropertySymbol)) & "' cannot be used in this context because the get accessor is inaccessible")
+            Return False
         ElseIf TypeOf x.Symbol Is EventSymbol Then
             ReportError(x, "The event '" & DirectCast(x.Symbol, EventSymbol).Name & "' can only appear on the left hand side of += or -=")
             Return False
@@ -274,6 +277,7 @@ Partial Public Class LanguageCompiler
 #Region "Names"
     Private Function BindSimpleName(ByVal e As SimpleName) As Boolean
         Dim s As Scope = _scope
+        Dim inaccessible As MemberSymbol = Nothing
         While s IsNot Nothing
             If s.Locals IsNot Nothing Then
                 Dim v As Object = Nothing
@@ -293,17 +297,21 @@ Partial Public Class LanguageCompiler
                     Return True
                 End If
             ElseIf s.Type IsNot Nothing Then
-                Dim members As List(Of MemberSymbol) = LookupMembers(s.Type, e.Name)
+                Dim members As List(Of MemberSymbol) = AccessibleMembers(LookupMembers(s.Type, e.Name), inaccessible)
                 If members.Count > 0 Then NoteMembersCapture(members, e)
                 If members.Count > 0 Then Return BindMember(e, members, Nothing, True)
             End If
             s = s.Parent
         End While
         Dim r As Object = LookupTypeOrNamespace(e.Name, 0, _scope, e)
-        If r Is Nothing Then
+        If r Is Nothing AndAlso inaccessible IsNot Nothing Then
+            ReportInaccessible(e, inaccessible)
+            Return False
+        ElseIf r Is Nothing Then
             ReportError(e, "The name '" & e.Name & "' does not exist in the current context")
             Return False
         End If
+        If Not CheckTypeAccess(r, e, _scope) Then Return False
         e.Symbol = r
         Return True
     End Function
@@ -337,15 +345,21 @@ Partial Public Class LanguageCompiler
             container = ResolveType(DirectCast(e.Container, IScopeExpression), _scope)
             If container Is Nothing Then Return False
         End If
-        Dim members As List(Of MemberSymbol) = LookupMembers(container, e.MemberName)
+        Dim inaccessible As MemberSymbol = Nothing
+        Dim members As List(Of MemberSymbol) = AccessibleMembers(LookupMembers(container, e.MemberName), inaccessible)
         If BindExtensionGroup(e, members, instance) Then Return True
         If members.Count = 0 Then
             If instance Is Nothing Then
                 Dim nested As Type = LookupNestedType(container, e.MemberName, 0)
                 If nested IsNot Nothing Then
+                    If Not CheckTypeAccess(nested, e, _scope) Then Return False
                     e.Symbol = nested
                     Return True
                 End If
+            End If
+            If inaccessible IsNot Nothing Then
+                ReportInaccessible(e, inaccessible)
+                Return False
             End If
             ReportError(e, "'" & N(container) & "' does not contain a definition for '" & e.MemberName & "'")
             Return False
@@ -502,8 +516,12 @@ Partial Public Class LanguageCompiler
             e.ResultType = t.GetElementType()
             Return True
         End If
-        Dim indexers As List(Of PropertySymbol) = LookupIndexers(t)
-        If indexers.Count = 0 Then
+        Dim inaccessible As MemberSymbol = Nothing
+        Dim indexers As List(Of PropertySymbol) = AccessibleMembers(LookupIndexers(t), inaccessible)
+        If indexers.Count = 0 AndAlso inaccessible IsNot Nothing Then
+            ReportInaccessible(e, inaccessible)
+            Return False
+        ElseIf indexers.Count = 0 Then
             ReportError(e, "Cannot apply indexing with [] to an expression of type '" & N(t) & "'")
             Return False
         End If
@@ -546,7 +564,9 @@ Partial Public Class LanguageCompiler
             Return False
         End If
         If t.IsValueType AndAlso args.Count = 0 Then Return True
-        Dim m As MethodSymbol = ResolveCall(LookupConstructors(t), Nothing, args, e, N(t), Nothing)
+        Dim ctors As List(Of MethodSymbol) = AccessibleConstructors(t, e)
+        If ctors Is Nothing Then Return False
+        Dim m As MethodSymbol = ResolveCall(ctors, Nothing, args, e, N(t), Nothing)
         If m Is Nothing Then Return False
         e.Symbol = m
         Return True
@@ -646,6 +666,10 @@ Partial Public Class LanguageCompiler
             ok = DirectCast(s, PropertySymbol).Setter IsNot Nothing
             If Not ok Then
                 ReportError(e, "Property or indexer '" & s.ToString() & "' cannot be assigned to -- it is read only")
+                Return False
+            End If
+            If Not IsAccessible(DirectCast(s, PropertySymbol).Setter, _scope) Then
+                ReportError(e, "The property or indexer '" & PropertyName(DirectCast(s, PropertySymbol)) & "' cannot be used in this context because the set accessor is inaccessible")
                 Return False
             End If
         End If

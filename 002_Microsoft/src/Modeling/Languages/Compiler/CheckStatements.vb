@@ -191,7 +191,9 @@ Partial Public Class LanguageCompiler
         Dim target As Type = If(init IsNot Nothing AndAlso init.Kind = "this", CType(t, Type), t.BaseType)
         Dim args As List(Of IExpression) = If(init Is Nothing OrElse init.Arguments Is Nothing, New List(Of IExpression), init.Arguments)
         _isStatic = True
-        Dim ctor As MethodSymbol = ResolveCall(LookupConstructors(target), Nothing, args, If(init, CType(If(decl, CType(t.Declarations(0), IAst)), IAst)), MemberSymbol.TypeName(target), Nothing)
+        Dim at As IAst = If(init, CType(If(decl, CType(t.Declarations(0), IAst)), IAst))
+        Dim ctors As List(Of MethodSymbol) = AccessibleConstructors(target, at)
+        Dim ctor As MethodSymbol = If(ctors Is Nothing, Nothing, ResolveCall(ctors, Nothing, args, at, MemberSymbol.TypeName(target), Nothing))
         _isStatic = False
         If ctor IsNot Nothing Then _info(m) = ctor
     End Sub

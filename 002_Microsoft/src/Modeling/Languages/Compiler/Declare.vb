@@ -588,6 +588,7 @@ Partial Public Class LanguageCompiler
             If report Then ReportError(e, "The type or namespace name '" & e.Name & "' could not be found")
             Return Nothing
         End If
+        If report AndAlso Not CheckTypeAccess(r, e, scope) Then Return Nothing
         If arity > 0 AndAlso TypeOf r Is Type Then
             Dim args(arity - 1) As Type
             For i As Integer = 0 To arity - 1
