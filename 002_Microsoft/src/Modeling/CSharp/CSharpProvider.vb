@@ -375,6 +375,11 @@ Partial Public Class CSharpProvider
                 leftType = lt : rightType = rt
                 Return GetType(Boolean)
             End If
+            ' a value of a type parameter not known to be a value type compared with null: boxed (false for a value)
+            If (IsNull(left) AndAlso r.IsGenericParameter AndAlso Not r.IsValueType) OrElse (IsNull(right) AndAlso l.IsGenericParameter AndAlso Not l.IsValueType) Then
+                leftType = GetType(Object) : rightType = GetType(Object)
+                Return GetType(Boolean)
+            End If
         End If
         Return Nothing
     End Function

@@ -130,7 +130,6 @@ Partial Public Class CSharpProvider
         Dim lt As Type = Nothing, rt As Type = Nothing
         Dim result As Type = BinaryOperator(op, Operand(left, lu), Operand(right, ru), lt, rt)
         If result Is Nothing OrElse lt Is Nothing OrElse Not lt.IsValueType OrElse Not rt.IsValueType Then Return Nothing
-        If lt Is GetType(Boolean) AndAlso Not isRelational Then Return Nothing
         leftType = _compiler.MakeGenericType(GetType(Nullable(Of )), New Type() {lt})
         rightType = _compiler.MakeGenericType(GetType(Nullable(Of )), New Type() {rt})
         If isRelational Then Return GetType(Boolean)

@@ -24,6 +24,7 @@ Partial Public Class LanguageCompiler
     Private _importedExtensions As Dictionary(Of String, List(Of Type))
     Private _extensionGroups As New HashSet(Of MethodGroup)
     Private _extensionCalls As New Dictionary(Of InvocationExpression, List(Of IExpression))
+    Private _extensionFallbacks As New Dictionary(Of MethodGroup, List(Of MethodSymbol))
     Private _invocationTarget As IExpression
     Private _anonymousTypes As New List(Of AnonymousTypeInfo)
     Private _extensionMarked As Boolean
@@ -256,9 +257,8 @@ Partial Public Class LanguageCompiler
         Next
         If Not ok Then Return Nothing
         Dim expanded As Boolean, ambiguous As Boolean
-        Dim m As MethodSymbol = _provider.ResolveOverload(g.Methods, infos, g.TypeArguments, expanded, ambiguous)
+        Dim m As MethodSymbol = ResolveExtension(g.Methods, g, infos, expanded, ambiguous)
         Dim receiver As Type = ResultOf(g.Instance)
-        If m IsNot Nothing AndAlso Not (m.ParameterTypes(0) Is receiver OrElse CSharpProvider.ImplicitReference(receiver, m.ParameterTypes(0)) OrElse CSharpProvider.Boxing(receiver, m.ParameterTypes(0))) Then m = Nothing
         If m Is Nothing AndAlso ReportClosureErrors(g.Methods, infos, g.TypeArguments) Then Return Nothing
         If m Is Nothing Then
             If ambiguous Then
@@ -268,11 +268,49 @@ Partial Public Class LanguageCompiler
             End If
             Return Nothing
         End If
+        FinishExtensionCall(e, m, args, infos, expanded)
+        Return m
+    End Function
+
+    ''' <summary>The extension method of the candidates the call is, its receiver (the first argument) converting to its first parameter by an identity, reference or boxing conversion.</summary>
+    Private Function ResolveExtension(ByVal candidates As List(Of MethodSymbol), ByVal g As MethodGroup, ByVal infos As List(Of ArgumentInfo), ByRef expanded As Boolean, ByRef ambiguous As Boolean) As MethodSymbol
+        Dim m As MethodSymbol = _provider.ResolveOverload(candidates, infos, g.TypeArguments, expanded, ambiguous)
+        Dim receiver As Type = ResultOf(g.Instance)
+        If m IsNot Nothing AndAlso Not (m.ParameterTypes(0) Is receiver OrElse CSharpProvider.ImplicitReference(receiver, m.ParameterTypes(0)) OrElse CSharpProvider.Boxing(receiver, m.ParameterTypes(0))) Then m = Nothing
+        Return m
+    End Function
+
+    Private Sub FinishExtensionCall(ByVal e As InvocationExpression, ByVal m As MethodSymbol, ByVal args As List(Of IExpression), ByVal infos As List(Of ArgumentInfo), ByVal expanded As Boolean)
         For i As Integer = 0 To args.Count - 1
             If infos(i).Mode = VariableProperty.None Then Coerce(args(i), CSharpProvider.ParameterType(m, i, expanded))
         Next
         If expanded Then _expandedCalls(e) = True
         _extensionCalls(e) = args
+    End Sub
+
+    ''' <summary>Hook of BindMemberAccess: for "e.Name(...)" where e's type has methods Name, the extension methods Name in scope, tried when none of those applies.</summary>
+    Private Sub NoteExtensionFallback(ByVal e As MemberAccess, ByVal instance As IExpression)
+        If instance Is Nothing OrElse e IsNot _invocationTarget OrElse Not TypeOf e.Symbol Is MethodGroup Then Return
+        Dim candidates As List(Of MethodSymbol) = ExtensionCandidates(e.MemberName)
+        If candidates.Count > 0 Then _extensionFallbacks(DirectCast(e.Symbol, MethodGroup)) = candidates
+    End Sub
+
+    ''' <summary>
+    ''' Hook of ResolveCall when no instance method of the group applies (C# 3.0: instance methods
+    ''' first, then extension methods): the extension method the call is; Nothing when none applies.
+    ''' </summary>
+    Private Function ResolveExtensionFallback(ByVal g As MethodGroup, ByVal args As List(Of IExpression), ByVal infos As List(Of ArgumentInfo), ByVal at As IAst) As MethodSymbol
+        Dim candidates As List(Of MethodSymbol) = Nothing
+        If g Is Nothing OrElse Not TypeOf at Is InvocationExpression OrElse Not _extensionFallbacks.TryGetValue(g, candidates) Then Return Nothing
+        Dim allArgs As New List(Of IExpression)(New IExpression() {g.Instance})
+        allArgs.AddRange(args)
+        Dim allInfos As New List(Of ArgumentInfo)(New ArgumentInfo() {New ArgumentInfo(ResultOf(g.Instance), VariableProperty.None, DirectCast(g.Instance, Expression))})
+        allInfos.AddRange(infos)
+        Dim expanded As Boolean, ambiguous As Boolean
+        Dim m As MethodSymbol = ResolveExtension(candidates, g, allInfos, expanded, ambiguous)
+        If m Is Nothing Then Return Nothing
+        _extensionGroups.Add(g)
+        FinishExtensionCall(DirectCast(at, InvocationExpression), m, allArgs, allInfos, expanded)
         Return m
     End Function
 #End Region

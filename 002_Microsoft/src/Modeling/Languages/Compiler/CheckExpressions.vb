@@ -364,7 +364,9 @@ Partial Public Class LanguageCompiler
             ReportError(e, "'" & N(container) & "' does not contain a definition for '" & e.MemberName & "'")
             Return False
         End If
-        Return BindMember(e, members, instance, False)
+        If Not BindMember(e, members, instance, False) Then Return False
+        NoteExtensionFallback(e, instance)
+        Return True
     End Function
 
     ''' <summary>Binds a name to the members lookup found: a method group, or a field, property or event.</summary>
@@ -441,6 +443,10 @@ Partial Public Class LanguageCompiler
         If Not ok Then Return Nothing
         Dim expanded As Boolean, ambiguous As Boolean
         Dim m As MethodSymbol = _provider.ResolveOverload(candidates, infos, typeArguments, expanded, ambiguous)
+        If m Is Nothing AndAlso Not ambiguous Then
+            Dim extension As MethodSymbol = ResolveExtensionFallback(group, args, infos, at)
+            If extension IsNot Nothing Then Return extension
+        End If
         If m Is Nothing AndAlso ReportClosureErrors(candidates, infos, typeArguments) Then Return Nothing
         If m Is Nothing Then
             Dim types As New List(Of String)

@@ -353,7 +353,14 @@ Partial Public Class LanguageCompiler
             EmitStatement(DirectCast(u.Resource, IStatement))
             For Each v As LocalVariableDeclarator In DirectCast(u.Resource, LocalVariableDeclaration).Declarators
                 Dim l As LocalSymbol = DirectCast(_info(v), LocalSymbol)
-                resources.Add(New KeyValuePair(Of LocalBuilder, Type)(LocalSlot(l), l.Type))
+                Dim slot As LocalBuilder = LocalSlot(l)
+                If IsCaptured(l) Then
+                    ' a resource captured by an anonymous function lives in its box: disposed from a copy (it is read-only)
+                    EmitBoxRef(l)
+                    _il.Emit(OpCodes.Ldfld, ClrField(BoxValue(l)))
+                    _il.Emit(OpCodes.Stloc, slot)
+                End If
+                resources.Add(New KeyValuePair(Of LocalBuilder, Type)(slot, l.Type))
             Next
         Else
             Dim e As IExpression = DirectCast(u.Resource, IExpression)

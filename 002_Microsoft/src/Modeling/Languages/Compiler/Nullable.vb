@@ -128,7 +128,8 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>
     ''' A lifted operator on the two nullable operands on the stack: null when either is null
-    ''' (relational: false; == and !=: equal when both are null), else the operator on their values.
+    ''' (relational: false; == and !=: equal when both are null), else the operator on their values;
+    ''' bool? &amp; and | are three-valued.
     ''' </summary>
     Private Sub EmitLiftedOperator(ByVal op As PrimitiveOperator, ByVal lt As Type, ByVal rt As Type, ByVal result As Type, ByVal checked As Boolean)
         Dim right As LocalBuilder = _il.DeclareLocal(ClrType(rt))
@@ -157,6 +158,21 @@ Partial Public Class LanguageCompiler
             _il.MarkLabel(done)
             Return
         End If
+        Dim dominant As Label = _il.DefineLabel()
+        Dim logic As Boolean = lu Is GetType(Boolean) AndAlso (op = PrimitiveOperator.BitAnd OrElse op = PrimitiveOperator.BitOr)
+        If logic Then
+            ' bool? & and |: false (true for |) when either is, else null when either is null.
+            For Each side As LocalBuilder In New LocalBuilder() {left, right}
+                Dim skip As Label = _il.DefineLabel()
+                EmitNullableCall(side, lt, "GetValueOrDefault")
+                _il.Emit(OpCodes.Brtrue, If(op = PrimitiveOperator.BitOr, dominant, skip))
+                If op = PrimitiveOperator.BitAnd Then
+                    EmitNullableCall(side, lt, "get_HasValue")
+                    _il.Emit(OpCodes.Brtrue, dominant)
+                End If
+                _il.MarkLabel(skip)
+            Next
+        End If
         EmitNullableCall(left, lt, "get_HasValue")
         EmitNullableCall(right, rt, "get_HasValue")
         _il.Emit(OpCodes.And)
@@ -171,6 +187,12 @@ Partial Public Class LanguageCompiler
             _il.Emit(OpCodes.Newobj, NullableConstructor(result))
         End If
         _il.Emit(OpCodes.Br, done)
+        If logic Then
+            _il.MarkLabel(dominant)
+            _il.Emit(If(op = PrimitiveOperator.BitOr, OpCodes.Ldc_I4_1, OpCodes.Ldc_I4_0))
+            _il.Emit(OpCodes.Newobj, NullableConstructor(result))
+            _il.Emit(OpCodes.Br, done)
+        End If
         _il.MarkLabel(none)
         If result Is GetType(Boolean) Then _il.Emit(OpCodes.Ldc_I4_0) Else EmitDefault(result)
         _il.MarkLabel(done)
