@@ -73,14 +73,35 @@ Public Class CSharp20BackEndTests
     End Sub
 
     <Fact>
-    Public Sub MisusedGenericsOperatorsPointersAndLabelsAreReported()
+    Public Sub ClosuresIteratorsAndNestedTypesInGenericsAccessorModifiersAndSmallerRules()
+        Dim output As String = CompileAndRun(
+            "using System; using System.Collections.Generic;" & vbLf &
+            "static class Ext { public static string Add(this List<int> l, string s) { return s + l.Count; } }" & vbLf &
+            "class Res : IDisposable { public void Dispose() { Console.Write(""disposed ""); } }" & vbLf &
+            "class Outer<T> { public class Node { public T V; public Node Next; } Node head; public int Count { get; private set; }" & vbLf &
+            "  public void Push(T v) { Node n = new Node(); n.V = v; n.Next = head; head = n; Count++; }" & vbLf &
+            "  public IEnumerable<T> Items() { for (Node n = head; n != null; n = n.Next) yield return n.V; }" & vbLf &
+            "  public Func<int, T> At() { return delegate(int k) { Node n = head; while (k-- > 0) n = n.Next; return n.V; }; }" & vbLf &
+            "  public IEnumerable<U> Map<U>(Func<T, U> f) { foreach (T x in Items()) yield return f(x); } }" & vbLf &
+            "class P { static bool IsNull<T>(T x) { return x == null; } static string S(bool? b) { return b.HasValue ? b.Value.ToString() : ""null""; }" & vbLf &
+            "  static void Main() { Outer<string> o = new Outer<string>(); o.Push(""a""); o.Push(""b""); Outer<string>.Node n = new Outer<string>.Node(); n.V = ""c"";" & vbLf &
+            "    foreach (int x in o.Map(s => s.Length + o.Count)) Console.Write(x); Console.WriteLine("" "" + o.At()(1) + n.V + o.Count + IsNull<string>(null) + IsNull(0));" & vbLf &
+            "    bool? t = true, f = false, u = null; Console.WriteLine(S(f & u) + S(t & u) + S(t | u) + S(f | u) + "" "" + new List<int>().Add(""n""));" & vbLf &
+            "    Func<string> g; using (Res r = new Res()) g = () => r.ToString(); Console.WriteLine(g()); } }", "-3.0")
+        Assert.Equal("33 ac2TrueFalse" & vbLf & "FalsenullTruenull n0" & vbLf & "disposed Res" & vbLf & "exit 0", output)
+    End Sub
+
+    <Fact>
+    Public Sub MisusedGenericsOperatorsPointersLabelsAndAccessAreReported()
         Dim file As String = Source(
             "using System;" & vbLf &
             "interface I { void M(); } class C : I { void I.M() { } void I.N() { } }" & vbLf &
             "class D { public Complex F() { return null; } }" & vbLf &
             "struct Complex { public Complex operator +(Complex a, Complex b) { return a; } public static bool operator ==(Complex a, Complex b) { return true; } }" & vbLf &
             "class G<T> where T : struct { public T Make() { return new T(); } } class H<T> { public T Make() { return new T(); } }" & vbLf &
-            "class P { static void Main() { G<string> g = null; int* p = null; object o = null; object* q = null; goto nowhere; } }")
+            "class P { static void Main() { G<string> g = null; int* p = null; object o = null; object* q = null; goto nowhere; } }" & vbLf &
+            "class A { int secret; protected int prot; class Hidden { } public int P { get { return 0; } private set { } } A(int x) { } public A() { } public int Q { private get { return 0; } private set { } } }" & vbLf &
+            "class B { void M(A a) { int x = a.secret + a.prot; A.Hidden h = null; a.P = 1; A b = new A(1); } }")
         Dim r = Run(file)
         Assert.NotEqual(0, r.Item1)
         For Each expected As String In {"(2,61): error: 'C.I.N()' in explicit interface declaration is not a member of interface",
@@ -90,7 +111,13 @@ Public Class CSharp20BackEndTests
                                         "(5,107): error: Cannot create an instance of the variable type 'T' because it does not have the new() constraint",
                                         "(6,32): error: The type 'string' must be a non-nullable value type in order to use it as parameter 'T' in the generic type or method 'G<T>'",
                                         "(6,84): error: Cannot take the address of, get the size of, or declare a pointer to a managed type ('object')",
-                                        "(6,102): error: No such label 'nowhere' within the scope of the goto statement"}
+                                        "(6,102): error: No such label 'nowhere' within the scope of the goto statement",
+                                        "(7,139): error: Cannot specify accessibility modifiers for both accessors of the property or indexer 'A.Q'",
+                                        "(8,33): error: 'A.secret' is inaccessible due to its protection level",
+                                        "(8,44): error: 'A.prot' is inaccessible due to its protection level",
+                                        "(8,52): error: 'A.Hidden' is inaccessible due to its protection level",
+                                        "(8,71): error: The property or indexer 'A.P' cannot be used in this context because the set accessor is inaccessible",
+                                        "(8,86): error: 'A.A(int)' is inaccessible due to its protection level"}
             Assert.Contains(file & expected, r.Item3)
         Next
     End Sub

@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports Microsoft.Modeling.CSharp
 
 Namespace Modeling.Languages
 
@@ -109,13 +110,26 @@ Partial Public Class LanguageCompiler
         Return result
     End Function
 
-    ''' <summary>The constructors of <paramref name="t"/> the current scope can access; Nothing (reported) when it can access none of them.</summary>
-    Private Function AccessibleConstructors(ByVal t As Type, ByVal at As IAst) As List(Of MethodSymbol)
-        Dim inaccessible As MemberSymbol = Nothing
-        Dim result As List(Of MethodSymbol) = AccessibleMembers(LookupConstructors(t), inaccessible)
-        If result.Count > 0 OrElse inaccessible Is Nothing Then Return result
-        ReportInaccessible(at, inaccessible)
-        Return Nothing
+    ''' <summary>The constructors of <paramref name="t"/> the current scope can access; <paramref name="hidden"/>: those it cannot.</summary>
+    Private Function AccessibleConstructors(ByVal t As Type, ByRef hidden As List(Of MethodSymbol)) As List(Of MethodSymbol)
+        Dim result As New List(Of MethodSymbol)
+        hidden = New List(Of MethodSymbol)
+        For Each c As MethodSymbol In LookupConstructors(t)
+            If IsAccessible(c, _scope) Then result.Add(c) Else hidden.Add(c)
+        Next
+        Return result
+    End Function
+
+    ''' <summary>Hook of a failed overload resolution: True (reported) when the call would be to one of the <paramref name="hidden"/> candidates.</summary>
+    Private Function ReportHiddenCandidate(ByVal candidates As List(Of MethodSymbol), ByVal hidden As List(Of MethodSymbol), ByVal infos As List(Of ArgumentInfo), ByVal typeArguments As Type(), ByVal at As IAst) As Boolean
+        If hidden Is Nothing OrElse hidden.Count = 0 Then Return False
+        Dim all As New List(Of MethodSymbol)(candidates)
+        all.AddRange(hidden)
+        Dim expanded As Boolean, ambiguous As Boolean
+        Dim best As MethodSymbol = _provider.ResolveOverload(all, infos, typeArguments, expanded, ambiguous)
+        If best Is Nothing OrElse Not hidden.Contains(best) Then Return False
+        ReportInaccessible(at, best)
+        Return True
     End Function
 
     ''' <summary>A type found by name: reported (False) when the scope cannot access it.</summary>

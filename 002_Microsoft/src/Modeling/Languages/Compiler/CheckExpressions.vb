@@ -421,7 +421,7 @@ Partial Public Class LanguageCompiler
     ''' Checks the arguments and picks the method of <paramref name="candidates"/> they call (C# overload
     ''' resolution), converting each argument to its parameter; Nothing after reporting why none.
     ''' </summary>
-    Private Function ResolveCall(ByVal candidates As List(Of MethodSymbol), ByVal group As MethodGroup, ByVal args As List(Of IExpression), ByVal at As IAst, ByVal name As String, ByVal typeArguments As Type()) As MethodSymbol
+    Private Function ResolveCall(ByVal candidates As List(Of MethodSymbol), ByVal group As MethodGroup, ByVal args As List(Of IExpression), ByVal at As IAst, ByVal name As String, ByVal typeArguments As Type(), Optional ByVal hidden As List(Of MethodSymbol) = Nothing) As MethodSymbol
         If args Is Nothing Then args = New List(Of IExpression)
         Dim infos As New List(Of ArgumentInfo)
         Dim ok As Boolean = True
@@ -447,7 +447,7 @@ Partial Public Class LanguageCompiler
             Dim extension As MethodSymbol = ResolveExtensionFallback(group, args, infos, at)
             If extension IsNot Nothing Then Return extension
         End If
-        If m Is Nothing AndAlso ReportClosureErrors(candidates, infos, typeArguments) Then Return Nothing
+        If m Is Nothing AndAlso (ReportHiddenCandidate(candidates, hidden, infos, typeArguments, at) OrElse ReportClosureErrors(candidates, infos, typeArguments)) Then Return Nothing
         If m Is Nothing Then
             Dim types As New List(Of String)
             For Each i As ArgumentInfo In infos
@@ -570,9 +570,9 @@ Partial Public Class LanguageCompiler
             Return False
         End If
         If t.IsValueType AndAlso args.Count = 0 Then Return True
-        Dim ctors As List(Of MethodSymbol) = AccessibleConstructors(t, e)
-        If ctors Is Nothing Then Return False
-        Dim m As MethodSymbol = ResolveCall(ctors, Nothing, args, e, N(t), Nothing)
+        Dim hidden As List(Of MethodSymbol) = Nothing
+        Dim ctors As List(Of MethodSymbol) = AccessibleConstructors(t, hidden)
+        Dim m As MethodSymbol = ResolveCall(ctors, Nothing, args, e, N(t), Nothing, hidden)
         If m Is Nothing Then Return False
         e.Symbol = m
         Return True

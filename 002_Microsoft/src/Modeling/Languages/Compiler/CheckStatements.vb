@@ -192,8 +192,8 @@ Partial Public Class LanguageCompiler
         Dim args As List(Of IExpression) = If(init Is Nothing OrElse init.Arguments Is Nothing, New List(Of IExpression), init.Arguments)
         _isStatic = True
         Dim at As IAst = If(init, CType(If(decl, CType(t.Declarations(0), IAst)), IAst))
-        Dim ctors As List(Of MethodSymbol) = AccessibleConstructors(target, at)
-        Dim ctor As MethodSymbol = If(ctors Is Nothing, Nothing, ResolveCall(ctors, Nothing, args, at, MemberSymbol.TypeName(target), Nothing))
+        Dim hidden As List(Of MethodSymbol) = Nothing
+        Dim ctor As MethodSymbol = ResolveCall(AccessibleConstructors(target, hidden), Nothing, args, at, MemberSymbol.TypeName(target), Nothing, hidden)
         _isStatic = False
         If ctor IsNot Nothing Then _info(m) = ctor
     End Sub
