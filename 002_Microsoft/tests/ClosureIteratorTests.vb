@@ -27,7 +27,7 @@ Public Class ClosureIteratorTests
             "delegate int F();" & vbLf &
             "class P { string name = ""fib"";" & vbLf &
             "  static IEnumerable<long> Fib(int max) { long a = 0, b = 1; try { for (int i = 0; i < max; i++) { yield return a; long t = a + b; a = b; b = t; } } finally { Console.WriteLine(""finally""); } }" & vbLf &
-            "  IEnumerator Names() { yield return name; yield return name.Length; yield break; }" & vbLf &
+            "  IEnumerator Names() { yield return name; ; yield return name.Length; yield break; }" & vbLf &
             "  static IEnumerable<int> Nested(List<int> xs) { foreach (int x in xs) { try { yield return x * 10; } finally { Console.Write(""f"" + x + "" ""); } } }" & vbLf &
             "  static IEnumerable<F> Makers(int n) { for (int i = 0; i < n; i++) { int j = i; yield return delegate { return j * 10 + n; }; } }" & vbLf &
             "  static void Main() { foreach (long f in Fib(50)) { if (f > 20) break; Console.Write(f + "" ""); }" & vbLf &

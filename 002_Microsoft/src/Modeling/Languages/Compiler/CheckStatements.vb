@@ -174,7 +174,7 @@ Partial Public Class LanguageCompiler
                 If AssignsOut(x, name) Then Return True
             Next
         ElseIf TypeOf node Is Ast Then
-            For Each p As System.Reflection.PropertyInfo In node.GetType().GetProperties()
+            For Each p As System.Reflection.PropertyInfo In node.GetType().GetProperties(System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.Instance)
                 If p.DeclaringType Is GetType(Ast) OrElse p.GetIndexParameters().Length > 0 OrElse p.DeclaringType Is GetType(Expression) Then Continue For
                 Dim v As Object = p.GetValue(node, Nothing)
                 If (TypeOf v Is Ast OrElse TypeOf v Is IList) AndAlso AssignsOut(v, name) Then Return True

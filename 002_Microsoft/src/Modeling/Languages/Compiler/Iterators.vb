@@ -64,7 +64,7 @@ Partial Public Class LanguageCompiler
                 FindYields(x, inTryWithCatch, yields)
             Next
         ElseIf TypeOf node Is IStatement OrElse TypeOf node Is CatchClauses OrElse TypeOf node Is CatchClause OrElse TypeOf node Is FinallyClause OrElse TypeOf node Is SwitchSection Then
-            For Each p As PropertyInfo In node.GetType().GetProperties()
+            For Each p As PropertyInfo In node.GetType().GetProperties(BindingFlags.Public Or BindingFlags.Instance)
                 If p.DeclaringType Is GetType(Ast) OrElse p.GetIndexParameters().Length > 0 Then Continue For
                 Dim v As Object = p.GetValue(node, Nothing)
                 If TypeOf v Is IStatement OrElse TypeOf v Is IList OrElse TypeOf v Is CatchClauses OrElse TypeOf v Is CatchClause OrElse TypeOf v Is FinallyClause Then FindYields(v, inTryWithCatch, yields)
