@@ -122,9 +122,10 @@ Public Class CodeGenTests
             "  System.Console.WriteLine(f * d + "" "" + (m * 3 + 0.5m) + "" "" + (ch + 1) + (char)(ch + 2) + unchecked((byte)(b + 100)) + 'c' + true + null + 2.5);" & vbLf &
             "  foreach (string w in new string[] { ""one"", ""two"", ""six"" }) switch (w) { case ""one"": System.Console.Write(1); break; case ""two"": case ""three"": System.Console.Write(23); break; default: System.Console.Write(""?""); break; }" & vbLf &
             "  System.Console.WriteLine(string.Format("" {0}-{1}"", 3, ""y""));" & vbLf &
+            "  const double z = 0.0; System.Console.WriteLine(1 / -0.0 + "" "" + 1 / -z + "" "" + unchecked(long.MinValue - 1));" & vbLf &
             "  int x = int.MaxValue; try { x = x + 1; System.Console.WriteLine(x); } catch (System.OverflowException) { System.Console.WriteLine(""overflow""); }" & vbLf &
             "  try { checked { int y = int.MinValue; y--; } } catch (System.OverflowException) { System.Console.WriteLine(""checked block""); } } }"
-        Dim expected As String = "195 18000000 -3 -1 -4 4000000001 1103511627776 6000000000000000000" & vbLf & "3.375 3.8 66C44cTrue2.5" & vbLf & "123? 3-y" & vbLf
+        Dim expected As String = "195 18000000 -3 -1 -4 4000000001 1103511627776 6000000000000000000" & vbLf & "3.375 3.8 66C44cTrue2.5" & vbLf & "123? 3-y" & vbLf & "-Infinity -Infinity 9223372036854775807" & vbLf
         Assert.Equal(expected & "-2147483648" & vbLf & "checked block" & vbLf & "exit 0", CompileAndRunBothWays(text))
         Assert.Equal(expected & "overflow" & vbLf & "checked block" & vbLf & "exit 0", CompileAndRunBothWays(text, "-checked"))
     End Sub

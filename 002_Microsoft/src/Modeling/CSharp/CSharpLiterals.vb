@@ -62,16 +62,18 @@ Public NotInheritable Class CSharpLiterals
         Dim suffix As Char = Char.ToUpperInvariant(text(text.Length - 1))
         Dim number As String = If("FDM".IndexOf(suffix) >= 0, text.Substring(0, text.Length - 1), text)
         Dim result As Object
+        ' Parsed without its sign and negated, so that -0.0 keeps its sign (Parse drops it).
+        Dim sign As Integer = If(number.StartsWith("-"), -1, 1)
         Try
             Select Case suffix
                 Case "F"c
-                    Dim f As Single = Single.Parse(number, NumberStyles.Float, CultureInfo.InvariantCulture)
+                    Dim f As Single = sign * Single.Parse(number.TrimStart("-"c), NumberStyles.Float, CultureInfo.InvariantCulture)
                     If Single.IsInfinity(f) Then Return ErrorLiteral(text)
                     result = f
                 Case "M"c
                     result = Decimal.Parse(number, NumberStyles.Float, CultureInfo.InvariantCulture)
                 Case Else
-                    Dim d As Double = Double.Parse(number, NumberStyles.Float, CultureInfo.InvariantCulture)
+                    Dim d As Double = sign * Double.Parse(number.TrimStart("-"c), NumberStyles.Float, CultureInfo.InvariantCulture)
                     If Double.IsInfinity(d) Then Return ErrorLiteral(text)
                     result = d
             End Select

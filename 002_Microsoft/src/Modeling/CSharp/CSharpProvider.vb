@@ -423,7 +423,7 @@ Partial Public Class CSharpProvider
             End If
             Dim bits As Integer = If(c = TypeCode.Char, 16, If(c <= TypeCode.Byte, 8, If(c <= TypeCode.UInt16, 16, If(c <= TypeCode.UInt32, 32, 64))))
             Dim signed As Boolean = IsSigned(c)
-            Dim span As Decimal = CDec(2 ^ bits)
+            Dim span As Decimal = CDec(1UL << (bits - 1)) * 2D
             Dim min As Decimal = If(signed, -span / 2, 0D)
             Dim max As Decimal = If(signed, span / 2 - 1, span - 1)
             If d < min OrElse d > max Then
@@ -462,6 +462,7 @@ Partial Public Class CSharpProvider
             Case PrimitiveOperator.Plus
                 Return ConvertConstant(v, t, checked, ok)
             Case PrimitiveOperator.Minus
+                If t Is GetType(Double) OrElse t Is GetType(Single) Then Return ConvertConstant(-Convert.ToDouble(v), t, checked, ok)
                 Return FoldBinary(PrimitiveOperator.Minus, ConvertConstant(0, t, checked, ok), ConvertConstant(v, t, checked, ok), t, checked, ok)
             Case PrimitiveOperator.BitNot
                 Return ConvertConstant(-Convert.ToDecimal(ConvertConstant(v, t, checked, ok)) - 1D, t, False, ok)

@@ -966,9 +966,9 @@ Public Class CSharpSourceWriter
             Case TypeCode.UInt64
                 Return CULng(v).ToString(inv) & "UL"
             Case TypeCode.Single
-                Return CSng(v).ToString("R", inv) & "f"
+                Return If(CSng(v) = 0 AndAlso 1 / CSng(v) < 0, "-0", CSng(v).ToString("R", inv)) & "f"
             Case TypeCode.Double
-                Dim text As String = CDbl(v).ToString("R", inv)
+                Dim text As String = If(CDbl(v) = 0 AndAlso 1 / CDbl(v) < 0, "-0", CDbl(v).ToString("R", inv))
                 Return If(text.IndexOfAny(".E".ToCharArray()) < 0, text & ".0", text)
             Case TypeCode.Decimal
                 Return CDec(v).ToString(inv) & "m"
