@@ -181,7 +181,8 @@ Partial Public Class SourceType
             Case TypeKind.Class
                 If HasModifier(MemberModifierCode.Abstract) OrElse HasModifier(MemberModifierCode.Static) Then a = a Or TypeAttributes.Abstract
                 If HasModifier(MemberModifierCode.Sealed) OrElse HasModifier(MemberModifierCode.Static) Then a = a Or TypeAttributes.Sealed
-                a = a Or TypeAttributes.BeforeFieldInit
+                ' An explicit static constructor runs exactly at the first use of the class (no beforefieldinit).
+                If Not _members.Exists(Function(m) m.IsStatic AndAlso TypeOf m Is MethodSymbol AndAlso DirectCast(m, MethodSymbol).IsConstructor) Then a = a Or TypeAttributes.BeforeFieldInit
             Case Else
                 a = a Or TypeAttributes.Sealed
         End Select
