@@ -171,7 +171,7 @@ Partial Public Class LanguageCompiler
             Dim t As Type = ResolveType(b.Type, _scope)
             If Not Check(b.Operand) OrElse t Is Nothing Then Return False
             If b.Operator = PrimitiveOperator.As Then
-                If Not CSharpProvider.IsReferenceType(t) Then
+                If Not CSharpProvider.IsReferenceType(t) AndAlso Not CSharpProvider.IsNullable(t) Then
                     ReportError(b, "The as operator must be used with a reference type ('" & N(t) & "' is a value type)")
                     Return False
                 End If

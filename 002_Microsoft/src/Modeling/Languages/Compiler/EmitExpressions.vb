@@ -97,6 +97,8 @@ Partial Public Class LanguageCompiler
             If b.Operator = PrimitiveOperator.Is Then
                 _il.Emit(OpCodes.Ldnull)
                 _il.Emit(OpCodes.Cgt_Un)
+            ElseIf CSharpProvider.IsNullable(DirectCast(b.Symbol, Type)) Then
+                _il.Emit(OpCodes.Unbox_Any, ClrType(DirectCast(b.Symbol, Type)))
             End If
         ElseIf TypeOf x Is ConditionalExpression Then
             Dim c As ConditionalExpression = DirectCast(x, ConditionalExpression)
