@@ -171,7 +171,7 @@ Partial Public Class LanguageCompiler
             _il.Emit(OpCodes.Ldnull)
             _il.Emit(OpCodes.Ldftn, ClrMethod(m))
         Else
-            If g.Instance Is Nothing Then
+            If g.Instance Is Nothing OrElse TypeOf g.Instance Is BaseAccess Then
                 _il.Emit(OpCodes.Ldarg_0)
                 If _type.IsValueType Then
                     _il.Emit(OpCodes.Ldobj, ClrType(_type))
@@ -186,7 +186,7 @@ Partial Public Class LanguageCompiler
                 _il.Emit(OpCodes.Dup)
                 _il.Emit(OpCodes.Ldvirtftn, ClrMethod(m))
             Else
-                _il.Emit(OpCodes.Ldftn, ClrMethod(m))
+                _il.Emit(OpCodes.Ldftn, ClrMethod(If(TypeOf g.Instance Is BaseAccess, BaseImplementation(m, _type.BaseType), m)))
             End If
         End If
         Dim ctor As MethodSymbol = LookupConstructors(delegateType)(0)
@@ -239,6 +239,7 @@ Partial Public Class LanguageCompiler
                 receiverType = Nothing
                 _il.Emit(OpCodes.Ldarg_0)
                 useCall = True
+                m = BaseImplementation(m, _type.BaseType)
             Else
                 receiverType = FinalType(DirectCast(instance, Expression))
                 If receiverType.IsGenericParameter Then

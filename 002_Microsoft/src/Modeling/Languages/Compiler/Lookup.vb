@@ -83,6 +83,22 @@ Partial Public Class LanguageCompiler
         Return result
     End Function
 
+    ''' <summary>
+    ''' The method base.M() runs: lookup finds the virtual method first declared, the call runs its
+    ''' most derived override in <paramref name="t"/> (the base class) and its bases.
+    ''' </summary>
+    Friend Function BaseImplementation(ByVal m As MethodSymbol, ByVal t As Type) As MethodSymbol
+        If m.IsStatic OrElse Not m.IsVirtual Then Return m
+        Dim d As MethodSymbol = If(m.GenericDefinition, m)
+        For Each level As Type In TypeChain(t)
+            If MethodSymbol.SameType(level, d.DeclaringType) Then Exit For
+            For Each c As MethodSymbol In MethodsOf(level)
+                If c.Name = d.Name AndAlso Not c.IsStatic AndAlso c.SameParameters(d) AndAlso IsOverride(c) Then Return If(m.GenericDefinition Is Nothing, c, InstantiateMethod(c, m.TypeArguments))
+            Next
+        Next
+        Return m
+    End Function
+
     Private Shared Function IsOverride(ByVal m As MethodSymbol) As Boolean
         If m.Info Is Nothing Then Return m.HasModifier(MemberModifierCode.Override)
         Dim mi As MethodInfo = TryCast(m.Info, MethodInfo)
