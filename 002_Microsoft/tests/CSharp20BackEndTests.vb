@@ -20,8 +20,8 @@ Public Class CSharp20BackEndTests
             "  static void Main() { Stack<int> s = new Stack<int>(); s.Push(1); s.Push(2); Console.WriteLine(s.Pop() + "" "" + s.Count + "" "" + s + "" "" + Max(3, 7) + Max<string>(""x"", ""b""));" & vbLf &
             "    Pair<int, string> p = new Pair<int, string>(1, ""one""); IBox<string> box = p.Swap(); int i = 1, j = 2; Swap(ref i, ref j); Console.WriteLine(box.Get() + i + j + Apply<int, string>(5, Show));" & vbLf &
             "    Bag<string> bag = new Bag<string>(); bag.Add(""a""); bag.Add(""b""); foreach (string x in bag) Console.Write(x); IGreeter g = new G(); Console.Write(""x;""); Reg<int>.N++;" & vbLf &
-            "    Console.WriteLine("" "" + bag.Any() + "" "" + g.Greet(""bob"") + g.Level + new Make<List<int>>().New().Count + new Make<int>().New()); } }")
-        Assert.Equal("2 1 Stack(1) 7x" & vbLf & "one21#5" & vbLf & "abx;init; a hi bob300" & vbLf & "exit 0", output)
+            "    Console.WriteLine("" "" + bag.Any() + "" "" + g.Greet(""bob"") + g.Level + new Make<List<int>>().New().Count + new Make<int>().New() + typeof(Dictionary<,>).Name + typeof(Fn<,>).IsGenericTypeDefinition); } }")
+        Assert.Equal("2 1 Stack(1) 7x" & vbLf & "one21#5" & vbLf & "abx;init; a hi bob300Dictionary`2True" & vbLf & "exit 0", output)
     End Sub
 
     <Fact>

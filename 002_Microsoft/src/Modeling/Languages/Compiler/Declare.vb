@@ -590,6 +590,7 @@ Partial Public Class LanguageCompiler
         End If
         If report AndAlso Not CheckTypeAccess(r, e, scope) Then Return Nothing
         If arity > 0 AndAlso TypeOf r Is Type Then
+            If e.TypeArguments(0) Is Nothing Then Return r ' unbound (typeof(List<>)): the generic type definition
             Dim args(arity - 1) As Type
             For i As Integer = 0 To arity - 1
                 args(i) = ResolveType(e.TypeArguments(i), scope)
