@@ -156,12 +156,12 @@ Public Class CodeGenTests
 
     <Fact>
     Public Sub LibraryReferencedByAnExe()
-        Dim library As String = Source("namespace Lib { public class Greeter { string n; public Greeter(string n) { this.n = n; } public string Greet() { return ""hello "" + n; } public static int Twice(int x) { return 2 * x; } } public enum Mode { A, B } }")
+        Dim library As String = Source("namespace Lib { public class Greeter { string n; public Greeter(string n) { this.n = n; } public string Greet() { return ""hello "" + n; } public static int Twice(int x) { return 2 * x; } public const decimal Rate = -1.25m; } public enum Mode { A, B } }")
         Dim dll As String = Path.ChangeExtension(library, ".dll")
         Assert.Equal(0, Run("-out:" & dll, library).Item1)
-        Dim main As String = Source("using Lib; class P { static void Main() { System.Console.WriteLine(new Greeter(""bob"").Greet() + Greeter.Twice(21) + Mode.B); } }")
+        Dim main As String = Source("using Lib; class P { static void Main() { const decimal m = decimal.MinusOne; System.Console.WriteLine(new Greeter(""bob"").Greet() + Greeter.Twice(21) + Mode.B + Greeter.Rate + m); } }")
         Dim exe As String = Path.ChangeExtension(main, ".exe")
         Assert.Equal(0, Run("-reference:" & dll, "-out:" & exe, main).Item1)
-        Assert.Equal("hello bob42B" & vbLf & "exit 0", Execute(exe, ""))
+        Assert.Equal("hello bob42B-1.25-1" & vbLf & "exit 0", Execute(exe, ""))
     End Sub
 End Class

@@ -192,8 +192,16 @@ Partial Public Class LanguageCompiler
         If f.IsStatic Then attrs = attrs Or FieldAttributes.Static
         If f.IsReadOnly Then attrs = attrs Or FieldAttributes.InitOnly
         If f.IsConstant Then attrs = FieldAttributes.Static Or FieldAttributes.Literal Or FieldAttributes.HasDefault Or If(t.Kind = TypeKind.Enum, FieldAttributes.Public, CType(Access(f), FieldAttributes))
+        ' A decimal constant: a static readonly field with a DecimalConstantAttribute, set by the static constructor.
+        If f.IsConstant AndAlso f.FieldType Is GetType(Decimal) Then attrs = (attrs And Not (FieldAttributes.Literal Or FieldAttributes.HasDefault)) Or FieldAttributes.InitOnly
         Dim fb As FieldBuilder = t.Builder.DefineField(f.Name, ClrType(f.FieldType), attrs)
-        If f.IsConstant Then fb.SetConstant(f.ConstantValue)
+        If f.IsConstant AndAlso f.FieldType Is GetType(Decimal) Then
+            Dim bits As Integer() = Decimal.GetBits(CDec(f.ConstantValue))
+            fb.SetCustomAttribute(New CustomAttributeBuilder(GetType(System.Runtime.CompilerServices.DecimalConstantAttribute).GetConstructor(New Type() {GetType(Byte), GetType(Byte), GetType(UInteger), GetType(UInteger), GetType(UInteger)}), _
+                New Object() {CByte((bits(3) >> 16) And &HFF), CByte(If(bits(3) < 0, 1, 0)), CUInt(bits(2) And &HFFFFFFFFL), CUInt(bits(1) And &HFFFFFFFFL), CUInt(bits(0) And &HFFFFFFFFL)}))
+        ElseIf f.IsConstant Then
+            fb.SetConstant(f.ConstantValue)
+        End If
         Dim sections As Object = Nothing
         If _info.TryGetValue(f, sections) Then
             For Each b As CustomAttributeBuilder In AttributeBuilders(DirectCast(sections, List(Of AttributeSection)))
@@ -315,7 +323,7 @@ Partial Public Class LanguageCompiler
     Private Shared Function StaticInitialized(ByVal m As MemberSymbol) As FieldSymbol
         Dim f As FieldSymbol = TryCast(m, FieldSymbol)
         If TypeOf m Is EventSymbol Then f = DirectCast(m, EventSymbol).Field
-        If f IsNot Nothing AndAlso f.IsStatic AndAlso Not f.IsConstant AndAlso f.Initializer IsNot Nothing Then Return f
+        If f IsNot Nothing AndAlso f.IsStatic AndAlso (Not f.IsConstant OrElse f.FieldType Is GetType(Decimal)) AndAlso f.Initializer IsNot Nothing Then Return f
         Return Nothing
     End Function
 
@@ -336,7 +344,7 @@ Partial Public Class LanguageCompiler
             Dim chained As Boolean = target IsNot Nothing AndAlso DirectCast(target, MethodSymbol).DeclaringType Is t
             For Each member As MemberSymbol In t.Members
                 Dim f As FieldSymbol = If(TypeOf member Is EventSymbol, DirectCast(member, EventSymbol).Field, TryCast(member, FieldSymbol))
-                If f Is Nothing OrElse f.IsConstant OrElse f.Initializer Is Nothing OrElse f.IsStatic <> m.IsStatic OrElse chained Then Continue For
+                If f Is Nothing OrElse (f.IsConstant AndAlso f.FieldType IsNot GetType(Decimal)) OrElse f.Initializer Is Nothing OrElse f.IsStatic <> m.IsStatic OrElse chained Then Continue For
                 If Not f.IsStatic Then _il.Emit(OpCodes.Ldarg_0)
                 EmitInitializer(f.Initializer, f.FieldType)
                 _il.Emit(If(f.IsStatic, OpCodes.Stsfld, OpCodes.Stfld), ClrField(f))

@@ -424,6 +424,19 @@ Public Class FieldSymbol
             _isConstant = True
             _constantValue = info.GetRawConstantValue()
             _state = 2
+        ElseIf info IsNot Nothing AndAlso info.IsStatic AndAlso info.IsInitOnly AndAlso info.FieldType.FullName = "System.Decimal" Then
+            ' A decimal constant (decimal.MaxValue) is a static readonly field with a DecimalConstantAttribute.
+            For Each a As CustomAttributeData In CustomAttributeData.GetCustomAttributes(info)
+                If a.Constructor.DeclaringType.FullName <> "System.Runtime.CompilerServices.DecimalConstantAttribute" Then Continue For
+                Dim bits(2) As Integer
+                For i As Integer = 0 To 2
+                    Dim v As Object = a.ConstructorArguments(4 - i).Value
+                    bits(i) = If(TypeOf v Is UInteger, BitConverter.ToInt32(BitConverter.GetBytes(CUInt(v)), 0), CInt(v))
+                Next
+                _isConstant = True
+                _constantValue = New Decimal(bits(0), bits(1), bits(2), CByte(a.ConstructorArguments(1).Value) <> 0, CByte(a.ConstructorArguments(0).Value))
+                _state = 2
+            Next
         End If
     End Sub
 
