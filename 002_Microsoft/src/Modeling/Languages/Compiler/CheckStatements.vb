@@ -490,6 +490,8 @@ Partial Public Class LanguageCompiler
     Private Function CheckSwitch(ByVal s As SwitchStatement) As Boolean
         If Not Check(s.Expression) Then Return True
         Dim t As Type = ResultOf(s.Expression)
+        Dim nullable As Type = t
+        t = CSharpProvider.LiftedUnderlying(t) ' a nullable value: case null, and the cases compared with its value
         If t Is Nothing OrElse Not (CSharpProvider.IsIntegral(t) OrElse t.IsEnum OrElse t Is GetType(String)) Then
             ReportError(s.Expression, "A value of an integral type expected")
             Return True
@@ -503,7 +505,7 @@ Partial Public Class LanguageCompiler
                 If label Is Nothing Then
                     If hasDefault Then ReportError(section, "The label 'default:' already occurs in this switch statement")
                     hasDefault = True
-                ElseIf Check(label) AndAlso Coerce(label, t) Then
+                ElseIf Check(label) AndAlso Coerce(label, If(IsNullLiteral(DirectCast(label, Expression)), nullable, t)) Then
                     Dim e As Expression = DirectCast(label, Expression)
                     If Not e.IsConstant Then
                         ReportError(label, "A constant value is expected")

@@ -276,6 +276,18 @@ Partial Public Class LanguageCompiler
         Dim value As LocalBuilder = _il.DeclareLocal(ClrType(t))
         EmitExpr(s.Expression)
         _il.Emit(OpCodes.Stloc, value)
+        Dim nullable As Type = Nothing, noValue As Label, nullLabel As Object = Nothing
+        If CSharpProvider.IsNullable(t) Then
+            ' without a value: to case null (or default); else the cases compare the value
+            nullable = t
+            t = CSharpProvider.NullableUnderlying(t)
+            noValue = _il.DefineLabel()
+            EmitNullableCall(value, nullable, "get_HasValue")
+            _il.Emit(OpCodes.Brfalse, noValue)
+            EmitNullableCall(value, nullable, "GetValueOrDefault")
+            value = _il.DeclareLocal(ClrType(t))
+            _il.Emit(OpCodes.Stloc, value)
+        End If
         Dim breakLabel As Label = _il.DefineLabel()
         Dim labels As New Dictionary(Of Object, Label)
         Dim sectionLabels As New List(Of Label)
@@ -291,6 +303,10 @@ Partial Public Class LanguageCompiler
                 End If
                 Dim v As Object = ConstantOf(label, t)
                 labels(If(v, labels)) = l
+                If nullable IsNot Nothing AndAlso v Is Nothing Then
+                    nullLabel = l
+                    Continue For
+                End If
                 _il.Emit(OpCodes.Ldloc, value)
                 If t Is GetType(String) Then
                     If v Is Nothing Then
@@ -307,6 +323,10 @@ Partial Public Class LanguageCompiler
             Next
         Next
         _il.Emit(OpCodes.Br, defaultLabel)
+        If nullable IsNot Nothing Then
+            _il.MarkLabel(noValue)
+            _il.Emit(OpCodes.Br, If(nullLabel Is Nothing, defaultLabel, DirectCast(nullLabel, Label)))
+        End If
         Dim saved As Object = _currentSwitch
         _currentSwitch = s
         _targets(s) = New Object() {breakLabel, labels, _emitTryDepth}
