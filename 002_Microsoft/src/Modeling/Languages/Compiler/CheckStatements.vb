@@ -152,32 +152,30 @@ Partial Public Class LanguageCompiler
             ReportError(If(m.Declaration IsNot Nothing AndAlso TypeOf m.Declaration Is MethodDeclaration, CType(DirectCast(m.Declaration, MethodDeclaration).Header.Name, IAst), CType(If(m.Declaration, m.Body), IAst)), "'" & m.Signature() & "': not all code paths return a value")
         End If
         For i As Integer = 0 To ps.Count - 1
-            If ps(i).Mode = VariableProperty.Out AndAlso reachable AndAlso Not AssignsOut(m.Body, ps(i).Name) Then
+            If ps(i).Mode = VariableProperty.Out AndAlso reachable AndAlso Not AssignsOut(m.Body, ps(i).Name, If(m.ParameterTypes(i).IsByRef, m.ParameterTypes(i).GetElementType(), m.ParameterTypes(i)).IsValueType) Then
                 ReportError(If(m.Declaration, CType(m.Body, IAst)), "The out parameter '" & ps(i).Name & "' must be assigned to before control leaves the current method")
             End If
         Next
     End Sub
 
     ''' <summary>A rough definite assignment test for out parameters: some assignment to the name or use as out/ref argument.</summary>
-    Private Shared Function AssignsOut(ByVal node As Object, ByVal name As String) As Boolean
+    Private Shared Function AssignsOut(ByVal node As Object, ByVal name As String, ByVal isStruct As Boolean) As Boolean
         If node Is Nothing Then Return False
-        If TypeOf node Is Assignment Then
-            Dim sn As SimpleName = TryCast(DirectCast(node, Assignment).Target, SimpleName)
-            If sn IsNot Nothing AndAlso sn.Name = name Then Return True
-        End If
-        If TypeOf node Is VariableReference Then
-            Dim sn As SimpleName = TryCast(DirectCast(node, VariableReference).Variable, SimpleName)
-            If sn IsNot Nothing AndAlso sn.Name = name Then Return True
-        End If
+        Dim target As Object = Nothing
+        If TypeOf node Is Assignment Then target = DirectCast(node, Assignment).Target
+        If TypeOf node Is VariableReference Then target = DirectCast(node, VariableReference).Variable
+        ' the parameter, or (a struct) a field of it
+        If isStruct AndAlso TypeOf target Is MemberAccess Then target = DirectCast(target, MemberAccess).Container
+        If TypeOf target Is SimpleName AndAlso DirectCast(target, SimpleName).Name = name Then Return True
         If TypeOf node Is IList Then
             For Each x As Object In DirectCast(node, IList)
-                If AssignsOut(x, name) Then Return True
+                If AssignsOut(x, name, isStruct) Then Return True
             Next
         ElseIf TypeOf node Is Ast Then
             For Each p As System.Reflection.PropertyInfo In node.GetType().GetProperties(System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.Instance)
                 If p.DeclaringType Is GetType(Ast) OrElse p.GetIndexParameters().Length > 0 OrElse p.DeclaringType Is GetType(Expression) Then Continue For
                 Dim v As Object = p.GetValue(node, Nothing)
-                If (TypeOf v Is Ast OrElse TypeOf v Is IList) AndAlso AssignsOut(v, name) Then Return True
+                If (TypeOf v Is Ast OrElse TypeOf v Is IList) AndAlso AssignsOut(v, name, isStruct) Then Return True
             Next
         End If
         Return False
