@@ -24,7 +24,17 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>The value of an expression the core does not know: user-defined operators, nullable ??, new T(), sizeof, pointers. False for others.</summary>
     Private Function EmitValue20(ByVal x As Expression, ByVal needValue As Boolean) As Boolean
-        If (TypeOf x Is BinaryExpression OrElse TypeOf x Is UnaryExpression) AndAlso TypeOf x.Symbol Is MethodSymbol Then
+        If TypeOf x.Symbol Is MethodSymbol AndAlso _liftedOperators.ContainsKey(DirectCast(x.Symbol, MethodSymbol)) Then
+            Dim lifted As MethodSymbol = DirectCast(x.Symbol, MethodSymbol)
+            If TypeOf x Is UnaryExpression Then
+                EmitLiftedUnary(DirectCast(x, UnaryExpression), _liftedOperators(lifted))
+            Else
+                EmitExpr(DirectCast(x, BinaryExpression).Left)
+                EmitExpr(DirectCast(x, BinaryExpression).Right)
+                EmitLiftedOperator(DirectCast(x, BinaryExpression).Operator, lifted.ParameterTypes(0), lifted.ParameterTypes(1), x.ResultType, False, _liftedOperators(lifted))
+            End If
+            If Not needValue Then _il.Emit(OpCodes.Pop)
+        ElseIf (TypeOf x Is BinaryExpression OrElse TypeOf x Is UnaryExpression) AndAlso TypeOf x.Symbol Is MethodSymbol Then
             Dim operands As New List(Of IExpression)
             If TypeOf x Is BinaryExpression Then
                 operands.Add(DirectCast(x, BinaryExpression).Left)

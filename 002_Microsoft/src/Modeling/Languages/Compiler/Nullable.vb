@@ -49,18 +49,21 @@ Partial Public Class LanguageCompiler
     End Function
 
 #Region "Code generation"
-    Private Sub EmitLiftedUnary(ByVal e As UnaryExpression)
+    ''' <summary>A lifted unary operator: null when the operand is null, else the operator (or the user-defined <paramref name="user"/>) on its value.</summary>
+    Private Sub EmitLiftedUnary(ByVal e As UnaryExpression, Optional ByVal user As MethodSymbol = Nothing)
         Dim t As Type = e.ResultType
         Dim u As Type = CSharpProvider.NullableUnderlying(t)
-        Dim tmp As LocalBuilder = _il.DeclareLocal(ClrType(t))
+        Dim ot As Type = FinalType(DirectCast(e.Operand, Expression))
+        Dim tmp As LocalBuilder = _il.DeclareLocal(ClrType(ot))
         Dim none As Label = _il.DefineLabel(), done As Label = _il.DefineLabel()
         EmitExpr(e.Operand)
         _il.Emit(OpCodes.Stloc, tmp)
-        EmitNullableCall(tmp, t, "get_HasValue")
+        EmitNullableCall(tmp, ot, "get_HasValue")
         _il.Emit(OpCodes.Brfalse, none)
-        If e.Operator = PrimitiveOperator.Minus AndAlso IsChecked(e) AndAlso CSharpProvider.IsIntegral(u) Then EmitConstant(0, u)
-        EmitNullableCall(tmp, t, "GetValueOrDefault")
-        Select Case e.Operator
+        If user Is Nothing AndAlso e.Operator = PrimitiveOperator.Minus AndAlso IsChecked(e) AndAlso CSharpProvider.IsIntegral(u) Then EmitConstant(0, u)
+        EmitNullableCall(tmp, ot, "GetValueOrDefault")
+        If user IsNot Nothing Then _il.Emit(OpCodes.Call, ClrMethod(user))
+        Select Case If(user Is Nothing, e.Operator, PrimitiveOperator.None)
             Case PrimitiveOperator.Minus
                 If u Is GetType(Decimal) Then
                     _il.Emit(OpCodes.Call, GetType(Decimal).GetMethod("op_UnaryNegation"))
@@ -75,6 +78,11 @@ Partial Public Class LanguageCompiler
         _il.MarkLabel(none)
         EmitDefault(t)
         _il.MarkLabel(done)
+    End Sub
+
+    ''' <summary>The operator on the two values: predefined, or a call of the user-defined operator.</summary>
+    Private Sub EmitLiftedCore(ByVal op As PrimitiveOperator, ByVal lu As Type, ByVal ru As Type, ByVal result As Type, ByVal checked As Boolean, ByVal user As MethodSymbol)
+        If user IsNot Nothing Then _il.Emit(OpCodes.Call, ClrMethod(user)) Else EmitOperator(op, lu, ru, result, checked)
     End Sub
 
     ''' <summary>A method of a nullable type (HasValue, GetValueOrDefault, Value) as the IL calls it.</summary>
@@ -131,7 +139,7 @@ Partial Public Class LanguageCompiler
     ''' (relational: false; == and !=: equal when both are null), else the operator on their values;
     ''' bool? &amp; and | are three-valued.
     ''' </summary>
-    Private Sub EmitLiftedOperator(ByVal op As PrimitiveOperator, ByVal lt As Type, ByVal rt As Type, ByVal result As Type, ByVal checked As Boolean)
+    Private Sub EmitLiftedOperator(ByVal op As PrimitiveOperator, ByVal lt As Type, ByVal rt As Type, ByVal result As Type, ByVal checked As Boolean, Optional ByVal user As MethodSymbol = Nothing)
         Dim right As LocalBuilder = _il.DeclareLocal(ClrType(rt))
         Dim left As LocalBuilder = _il.DeclareLocal(ClrType(lt))
         _il.Emit(OpCodes.Stloc, right)
@@ -148,7 +156,7 @@ Partial Public Class LanguageCompiler
             _il.Emit(OpCodes.Brfalse, bothNull)
             EmitNullableCall(left, lt, "GetValueOrDefault")
             EmitNullableCall(right, rt, "GetValueOrDefault")
-            EmitOperator(op, lu, ru, GetType(Boolean), checked)
+            EmitLiftedCore(op, lu, ru, GetType(Boolean), checked, user)
             _il.Emit(OpCodes.Br, done)
             _il.MarkLabel(bothNull)
             _il.Emit(If(op = PrimitiveOperator.Equals, OpCodes.Ldc_I4_1, OpCodes.Ldc_I4_0))
@@ -180,10 +188,10 @@ Partial Public Class LanguageCompiler
         EmitNullableCall(left, lt, "GetValueOrDefault")
         EmitNullableCall(right, rt, "GetValueOrDefault")
         If result Is GetType(Boolean) Then
-            EmitOperator(op, lu, ru, result, checked)
+            EmitLiftedCore(op, lu, ru, result, checked, user)
         Else
             Dim u As Type = CSharpProvider.NullableUnderlying(result)
-            EmitOperator(op, lu, ru, u, checked)
+            EmitLiftedCore(op, lu, ru, u, checked, user)
             _il.Emit(OpCodes.Newobj, NullableConstructor(result))
         End If
         _il.Emit(OpCodes.Br, done)

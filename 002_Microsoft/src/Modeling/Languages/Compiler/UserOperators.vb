@@ -10,6 +10,11 @@ Namespace Modeling.Languages
 ' types, and called.
 Partial Public Class LanguageCompiler
     Private _userConversions As New Dictionary(Of Tuple(Of Type, Type, Boolean), MethodSymbol)
+    Private _liftedOperators As New Dictionary(Of MethodSymbol, MethodSymbol)
+
+    Private Shared Function IsNonNullableValueType(ByVal t As Type) As Boolean
+        Return t IsNot Nothing AndAlso t.IsValueType AndAlso Not t.IsGenericParameter AndAlso Not t.IsPointer AndAlso Not CSharpProvider.IsNullable(t)
+    End Function
 
     ''' <summary>The method name of an operator with the number of its parameters (op_Addition ...); Nothing when there is none.</summary>
     Private Shared Function OperatorMethodName(ByVal op As PrimitiveOperator, ByVal count As Integer) As String
@@ -160,16 +165,33 @@ Partial Public Class LanguageCompiler
         Return False
     End Function
 
-    ''' <summary>Overload resolution among the user-defined operators of the operand types; Nothing when none applies.</summary>
-    Private Function ResolveUserOperator(ByVal name As String, ByVal operands As Expression()) As MethodSymbol
+    ''' <summary>
+    ''' Overload resolution among the user-defined operators of the operand types; Nothing when none
+    ''' applies. With <paramref name="lift"/>, an operator on non-nullable value types also has its
+    ''' lifted form (operands and result nullable; == != &lt; &gt; &lt;= &gt;= keep bool), kept in _liftedOperators.
+    ''' </summary>
+    Private Function ResolveUserOperator(ByVal name As String, ByVal operands As Expression(), Optional ByVal lift As Boolean = False) As MethodSymbol
         If name Is Nothing Then Return Nothing
         Dim candidates As New List(Of MethodSymbol)
         For Each o As Expression In operands
-            For Each m As MethodSymbol In OperatorMethods(o.ResultType, name)
+            For Each m As MethodSymbol In OperatorMethods(If(lift, CSharpProvider.LiftedUnderlying(o.ResultType), o.ResultType), name)
                 If Not ContainsMethod(candidates, m) Then candidates.Add(m)
             Next
         Next
         If candidates.Count = 0 Then Return Nothing
+        For Each m As MethodSymbol In If(lift, candidates.ToArray(), New MethodSymbol() {})
+            Dim ps As Type() = CType(m.ParameterTypes.Clone(), Type())
+            Dim liftable As Boolean = IsNonNullableValueType(m.ReturnType)
+            For i As Integer = 0 To ps.Length - 1
+                liftable = liftable AndAlso IsNonNullableValueType(ps(i))
+                If liftable Then ps(i) = MakeNullable(ps(i))
+            Next
+            If Not liftable Then Continue For
+            Dim comparison As Boolean = m.ReturnType Is GetType(Boolean) AndAlso Array.IndexOf(New String() {"op_Equality", "op_Inequality", "op_LessThan", "op_GreaterThan", "op_LessThanOrEqual", "op_GreaterThanOrEqual"}, name) >= 0
+            Dim lifted As New MethodSymbol(m.Name, m.DeclaringType, True, m.Declaration, m.Info, m.Modifiers, If(comparison, m.ReturnType, MakeNullable(m.ReturnType)), ps, m.ParameterModes, m.ParameterNames, False, False)
+            _liftedOperators(lifted) = m
+            candidates.Add(lifted)
+        Next
         Dim args As New List(Of ArgumentInfo)
         For Each o As Expression In operands
             args.Add(New ArgumentInfo(o.ResultType, VariableProperty.None, o))
@@ -184,7 +206,7 @@ Partial Public Class LanguageCompiler
     Private Function BindUserBinary(ByVal e As BinaryExpression) As Boolean
         Dim l As Expression = DirectCast(e.Left, Expression)
         Dim r As Expression = DirectCast(e.Right, Expression)
-        Dim m As MethodSymbol = ResolveUserOperator(OperatorMethodName(e.Operator, 2), New Expression() {l, r})
+        Dim m As MethodSymbol = ResolveUserOperator(OperatorMethodName(e.Operator, 2), New Expression() {l, r}, True)
         If m Is Nothing Then Return False
         Coerce(l, m.ParameterTypes(0))
         Coerce(r, m.ParameterTypes(1))
@@ -195,7 +217,7 @@ Partial Public Class LanguageCompiler
 
     Private Function BindUserUnary(ByVal e As UnaryExpression) As Boolean
         Dim x As Expression = DirectCast(e.Operand, Expression)
-        Dim m As MethodSymbol = ResolveUserOperator(OperatorMethodName(e.Operator, 1), New Expression() {x})
+        Dim m As MethodSymbol = ResolveUserOperator(OperatorMethodName(e.Operator, 1), New Expression() {x}, True)
         If m Is Nothing Then Return False
         Coerce(x, m.ParameterTypes(0))
         e.Symbol = m
