@@ -15,6 +15,25 @@ Partial Public Class CSharpProvider
         Return True
     End Function
 
+    ''' <summary>
+    ''' Hook of Better: an anonymous function converts better to the one of two delegate types with the
+    ''' same parameter types whose return type its own (inferred) return type converts to better.
+    ''' </summary>
+    Private Function BetterClosureConversion(ByVal source As Expression, ByVal t1 As Type, ByVal t2 As Type) As Integer
+        Dim e As ClosureExpression = TryCast(source, ClosureExpression)
+        If e Is Nothing OrElse e.ResultType IsNot Nothing OrElse Not IsDelegate(t1) OrElse Not IsDelegate(t2) Then Return 0
+        Dim i1 As MethodSymbol = _compiler.FindInvoke(t1)
+        Dim i2 As MethodSymbol = _compiler.FindInvoke(t2)
+        If i1 Is Nothing OrElse i2 Is Nothing OrElse i1.ParameterTypes.Length <> i2.ParameterTypes.Length Then Return 0
+        For k As Integer = 0 To i1.ParameterTypes.Length - 1
+            If i1.ParameterTypes(k) IsNot i2.ParameterTypes(k) Then Return 0
+        Next
+        Dim x As Type = _compiler.InferClosureReturnType(e, i1.ParameterTypes)
+        If x Is Nothing OrElse x Is GetType(Void) Then Return 0
+        If i1.ReturnType Is GetType(Void) OrElse i2.ReturnType Is GetType(Void) Then Return If(i1.ReturnType Is i2.ReturnType, 0, If(i1.ReturnType Is GetType(Void), 2, 1))
+        Return BetterConversion(x, i1.ReturnType, i2.ReturnType)
+    End Function
+
     ''' <summary>Does <paramref name="t"/> mention a type parameter of <paramref name="gps"/> not yet inferred?</summary>
     Private Shared Function Unfixed(ByVal t As Type, ByVal gps As Type(), ByVal result As Type()) As Boolean
         If t.IsGenericParameter Then

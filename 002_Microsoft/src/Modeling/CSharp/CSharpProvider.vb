@@ -623,6 +623,7 @@ Partial Public Class CSharpProvider
             If p1 IsNot p2 Then same = False
             If args(i).Mode <> VariableProperty.None Then Continue For
             Dim b As Integer = BetterConversion(args(i).Type, p1, p2)
+            If b = 0 AndAlso args(i).Type Is Nothing Then b = BetterClosureConversion(args(i).Expression, p1, p2)
             If b = 2 Then Return False
             If b = 1 Then anyBetter = True
         Next
@@ -631,8 +632,25 @@ Partial Public Class CSharpProvider
             If m1.GenericDefinition Is Nothing AndAlso m2.GenericDefinition IsNot Nothing Then Return True
             If Not x1 AndAlso x2 Then Return True
             If x1 AndAlso x2 AndAlso m1.ParameterTypes.Length > m2.ParameterTypes.Length Then Return True
+            Dim flags As Integer = 0
+            For i As Integer = 0 To args.Count - 1
+                flags = flags Or MoreSpecific(ParameterType(If(m1.GenericDefinition, m1), i, x1), ParameterType(If(m2.GenericDefinition, m2), i, x2))
+            Next
+            If flags = 1 Then Return True
         End If
         Return False
+    End Function
+
+    ''' <summary>The tie-break of equal parameter types on the declared ones: 1 where <paramref name="t1"/> is more specific (a type parameter is less specific than any other type), 2 where <paramref name="t2"/> is, or'ed.</summary>
+    Private Shared Function MoreSpecific(ByVal t1 As Type, ByVal t2 As Type) As Integer
+        If t1.IsGenericParameter OrElse t2.IsGenericParameter Then Return If(t1.IsGenericParameter = t2.IsGenericParameter, 0, If(t1.IsGenericParameter, 2, 1))
+        Dim a1 As Type() = If(t1.HasElementType, New Type() {t1.GetElementType()}, If(t1.IsGenericType, t1.GetGenericArguments(), New Type() {}))
+        Dim a2 As Type() = If(t2.HasElementType, New Type() {t2.GetElementType()}, If(t2.IsGenericType, t2.GetGenericArguments(), New Type() {}))
+        Dim flags As Integer = 0
+        For k As Integer = 0 To Math.Min(a1.Length, a2.Length) - 1
+            flags = flags Or MoreSpecific(a1(k), a2(k))
+        Next
+        Return flags
     End Function
 
     ''' <summary>
