@@ -54,17 +54,18 @@ Partial Public Class LanguageCompiler
         Return True
     End Function
 
-    ''' <summary>Runs <paramref name="work"/> with errors suppressed: True when it succeeds without one.</summary>
+    ''' <summary>Runs <paramref name="work"/> with errors suppressed: True when it succeeds without one (the errors of a trial inside it are not its own).</summary>
     Private Function Trial(ByVal work As Func(Of Boolean)) As Boolean
         _suppressErrors += 1
         Dim before As Integer = _suppressedErrors
         Dim ok As Boolean
         Try
-            ok = work()
+            ok = work() AndAlso _suppressedErrors = before
         Finally
             _suppressErrors -= 1
+            _suppressedErrors = before
         End Try
-        Return ok AndAlso _suppressedErrors = before
+        Return ok
     End Function
 
     Private Shared Function What(ByVal e As ClosureExpression) As String
