@@ -13,7 +13,8 @@ Partial Public Class LanguageCompiler
         Dim result As New List(Of Type)
         If t.IsInterface Then
             result.Add(t)
-            result.AddRange(t.GetInterfaces())
+            ' Each interface before those it inherits (these have fewer interfaces), so its members hide theirs.
+            result.AddRange(t.GetInterfaces().OrderByDescending(Function(i) i.GetInterfaces().Length))
             result.Add(GetType(Object))
             Return result
         End If
