@@ -561,7 +561,7 @@ Partial Public Class LanguageCompiler
                 a.ResultType = Nothing
             End If
             If Not Coerce(a, t) Then Return False
-            e.Symbol = _info(a)
+            If _info.ContainsKey(a) Then e.Symbol = _info(a) ' the method of a method group; none for an anonymous function
             Return True
         End If
         If t.IsGenericParameter AndAlso Not t.IsValueType Then Return BindNewTypeParameter(e, t, args)
