@@ -20,8 +20,9 @@ Public Class CSharp30BackEndTests
             "  foreach (var s in from p in people let twice = p.Age * 2 where twice > 60 select p.Name + twice) Console.Write(s + "" "");" & vbLf &
             "  Console.WriteLine(string.Join("","", (from a in new[] { 1, 2, 3 } from b in new[] { 10, 20 } where a != 2 select a * b).Select(v => v.ToString()).ToArray()));" & vbLf &
             "  Console.Write(people.Max(p => p.Age) + "" "" + string.Join("","", (from p in people join o in orders on p.Name equals o.Who into os select os.Sum(o => o.Amount).ToString()).ToArray()) + "" "");" & vbLf &
-            "  foreach (var g in people.ToLookup(p => p.City)) Console.Write(g.Key + g.Count()); } }", "-3.0")
-        Assert.Equal("90 80 50 30 " & vbLf & "{ Name = Ann, Amount = 9.5 }" & vbLf & "{ Name = Cid, Amount = 3 }" & vbLf & "Oslo 2 Rome 1 Ann62 Cid80 10,20,30,60" & vbLf & "40 9.5,0,3 Oslo2Rome1exit 0", output)
+            "  foreach (var g in people.ToLookup(p => p.City)) Console.Write(g.Key + g.Count());" & vbLf &
+            "  Console.Write(nums.ToList().Reverse<int>().First() + "" "" + new object[] { 1, ""a"" }.OfType<string>().Count()); } }", "-3.0")
+        Assert.Equal("90 80 50 30 " & vbLf & "{ Name = Ann, Amount = 9.5 }" & vbLf & "{ Name = Cid, Amount = 3 }" & vbLf & "Oslo 2 Rome 1 Ann62 Cid80 10,20,30,60" & vbLf & "40 9.5,0,3 Oslo2Rome12 1exit 0", output)
     End Sub
 
     <Fact>

@@ -138,6 +138,8 @@ Partial Public Class LanguageCompiler
             Dim group As New MethodGroup(inner.Methods, inner.Instance)
             group.ImplicitThis = inner.ImplicitThis
             group.TypeArguments = args.ToArray()
+            If IsExtensionGroup(inner) Then _extensionGroups.Add(group) ' x.Cast<T>(): extension methods given type arguments
+            If _extensionFallbacks.ContainsKey(inner) Then _extensionFallbacks(group) = _extensionFallbacks(inner)
             x.Symbol = group
             Return True
         ElseIf TypeOf x Is InvocationExpression Then
