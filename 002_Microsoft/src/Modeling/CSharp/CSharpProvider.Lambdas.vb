@@ -34,6 +34,17 @@ Partial Public Class CSharpProvider
         Return BetterConversion(x, i1.ReturnType, i2.ReturnType)
     End Function
 
+    ''' <summary>The return type of the method of the group that arguments of <paramref name="types"/> call; Nothing when none.</summary>
+    Private Function MethodGroupReturnType(ByVal g As MethodGroup, ByVal types As Type(), ByVal modes As VariableProperty()) As Type
+        Dim args As New List(Of ArgumentInfo)
+        For k As Integer = 0 To types.Length - 1
+            args.Add(New ArgumentInfo(types(k), modes(k), Nothing))
+        Next
+        Dim expanded As Boolean, ambiguous As Boolean
+        Dim m As MethodSymbol = ResolveOverload(g.Methods, args, g.TypeArguments, expanded, ambiguous)
+        Return If(m Is Nothing, Nothing, m.ReturnType)
+    End Function
+
     ''' <summary>Does <paramref name="t"/> mention a type parameter of <paramref name="gps"/> not yet inferred?</summary>
     Private Shared Function Unfixed(ByVal t As Type, ByVal gps As Type(), ByVal result As Type()) As Boolean
         If t.IsGenericParameter Then
@@ -50,8 +61,9 @@ Partial Public Class CSharpProvider
     End Function
 
     ''' <summary>
-    ''' Hook of InferTypeArguments: for each anonymous function argument whose delegate parameter type
-    ''' has its parameter types inferred, the return type of the function (bound with them) infers
+    ''' Hook of InferTypeArguments: for each anonymous function or method group argument whose delegate
+    ''' parameter type has its parameter types inferred, the return type of the function (bound with them,
+    ''' or of the method the group's overload resolution picks with them) infers
     ''' the delegate's return type; repeated while something new is inferred. False on a conflict.
     ''' </summary>
     Private Function InferFromClosures(ByVal m As MethodSymbol, ByVal args As IList(Of ArgumentInfo), ByVal gps As Type(), ByVal result As Type()) As Boolean
@@ -61,7 +73,8 @@ Partial Public Class CSharpProvider
             progress = False
             For i As Integer = 0 To Math.Min(args.Count, m.ParameterTypes.Length) - 1
                 Dim e As ClosureExpression = TryCast(args(i).Expression, ClosureExpression)
-                If e Is Nothing OrElse e.ResultType IsNot Nothing OrElse done.Contains(i) Then Continue For
+                Dim g As MethodGroup = If(args(i).Type Is Nothing AndAlso args(i).Expression IsNot Nothing, TryCast(args(i).Expression.Symbol, MethodGroup), Nothing)
+                If (e Is Nothing OrElse e.ResultType IsNot Nothing) AndAlso g Is Nothing OrElse done.Contains(i) Then Continue For
                 Dim p As Type = m.ParameterTypes(i)
                 If Not IsDelegate(p) Then Continue For
                 Dim invoke As MethodSymbol = _compiler.FindInvoke(p)
@@ -77,7 +90,7 @@ Partial Public Class CSharpProvider
                 For k As Integer = 0 To types.Length - 1
                     types(k) = _compiler.Substitute(invoke.ParameterTypes(k), Nothing, result)
                 Next
-                Dim returned As Type = _compiler.InferClosureReturnType(e, types)
+                Dim returned As Type = If(g Is Nothing, _compiler.InferClosureReturnType(e, types), MethodGroupReturnType(g, types, invoke.ParameterModes))
                 If returned Is Nothing OrElse returned Is GetType(Void) Then Return False
                 If Not Infer(returned, invoke.ReturnType, gps, result) Then Return False
                 progress = True
