@@ -36,10 +36,7 @@ Partial Public Class CSharpProvider
 
     ''' <summary>The return type of the method of the group that arguments of <paramref name="types"/> call; Nothing when none.</summary>
     Private Function MethodGroupReturnType(ByVal g As MethodGroup, ByVal types As Type(), ByVal modes As VariableProperty()) As Type
-        Dim args As New List(Of ArgumentInfo)
-        For k As Integer = 0 To types.Length - 1
-            args.Add(New ArgumentInfo(types(k), modes(k), Nothing))
-        Next
+        Dim args As List(Of ArgumentInfo) = _compiler.GroupArguments(g, types, modes)
         Dim expanded As Boolean, ambiguous As Boolean
         Dim m As MethodSymbol = ResolveOverload(g.Methods, args, g.TypeArguments, expanded, ambiguous)
         Return If(m Is Nothing, Nothing, m.ReturnType)

@@ -203,11 +203,11 @@ Partial Public Class LanguageCompiler
     End Function
 
     ''' <summary>
-    ''' Hook of BindMemberAccess: "e.Name(...)" where e's type has no method Name is a call of the
-    ''' extension methods named Name in scope (a method group with e as its receiver).
+    ''' Hook of BindMemberAccess: "e.Name(...)" (or "e.Name" converted to a delegate type) where e's type
+    ''' has no method Name is the extension methods named Name in scope (a method group with e as its receiver).
     ''' </summary>
     Private Function BindExtensionGroup(ByVal e As MemberAccess, ByVal members As List(Of MemberSymbol), ByVal instance As IExpression) As Boolean
-        If instance Is Nothing OrElse e IsNot _invocationTarget Then Return False
+        If instance Is Nothing OrElse members.Count > 0 AndAlso e IsNot _invocationTarget Then Return False
         For Each m As MemberSymbol In members
             If TypeOf m Is MethodSymbol Then Return False
             If TypeOf m Is FieldSymbol AndAlso IsDelegateType(DirectCast(m, FieldSymbol).FieldType) Then Return False

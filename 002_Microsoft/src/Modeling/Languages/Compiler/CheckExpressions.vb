@@ -70,7 +70,7 @@ Partial Public Class LanguageCompiler
                 ReportError(x, "No overload for '" & g.Methods(0).Name & "' matches delegate '" & N(t) & "'")
                 Return False
             End If
-            If Not CheckStaticUse(x, m, g) Then Return False
+            If Not IsExtensionGroup(g) AndAlso Not CheckStaticUse(x, m, g) Then Return False
             _info(x) = m
             x.ConvertedType = t
             Return True

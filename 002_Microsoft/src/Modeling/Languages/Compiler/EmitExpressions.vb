@@ -166,7 +166,7 @@ Partial Public Class LanguageCompiler
     ''' <summary>A delegate for the method of the group: its target (or null) and the method's address.</summary>
     Private Sub EmitDelegate(ByVal g As MethodGroup, ByVal m As MethodSymbol, ByVal delegateType As Type)
         If m.IsStatic Then
-            _il.Emit(OpCodes.Ldnull)
+            If IsExtensionGroup(g) Then EmitExpr(g.Instance) Else _il.Emit(OpCodes.Ldnull) ' an extension method's delegate is closed over the receiver
             _il.Emit(OpCodes.Ldftn, ClrMethod(m))
         Else
             If g.Instance Is Nothing Then

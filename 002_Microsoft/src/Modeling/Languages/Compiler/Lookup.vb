@@ -140,19 +140,28 @@ Partial Public Class LanguageCompiler
         Return Nothing
     End Function
 
+    ''' <summary>The arguments a delegate with parameters of <paramref name="types"/> passes to the group's method: an extension method gets the receiver first.</summary>
+    Friend Function GroupArguments(ByVal group As MethodGroup, ByVal types As Type(), ByVal modes As VariableProperty()) As List(Of CSharp.ArgumentInfo)
+        Dim args As New List(Of CSharp.ArgumentInfo)
+        If IsExtensionGroup(group) Then args.Add(New CSharp.ArgumentInfo(ResultOf(group.Instance), VariableProperty.None, DirectCast(group.Instance, Expressions.Expression)))
+        For i As Integer = 0 To types.Length - 1
+            args.Add(New CSharp.ArgumentInfo(types(i), modes(i), Nothing))
+        Next
+        Return args
+    End Function
+
     ''' <summary>The method of the group a delegate of the type would call; Nothing when none matches its signature.</summary>
     Public Function ResolveMethodGroup(ByVal group As MethodGroup, ByVal delegateType As Type) As MethodSymbol
         Dim invoke As MethodSymbol = FindInvoke(delegateType)
         If invoke Is Nothing Then Return Nothing
-        Dim args As New List(Of CSharp.ArgumentInfo)
-        For i As Integer = 0 To invoke.ParameterTypes.Length - 1
-            args.Add(New CSharp.ArgumentInfo(invoke.ParameterTypes(i), invoke.ParameterModes(i), Nothing))
-        Next
+        Dim args As List(Of CSharp.ArgumentInfo) = GroupArguments(group, invoke.ParameterTypes, invoke.ParameterModes)
         Dim expanded As Boolean, ambiguous As Boolean
         Dim m As MethodSymbol = _provider.ResolveOverload(group.Methods, args, group.TypeArguments, expanded, ambiguous)
         If m Is Nothing OrElse expanded Then Return Nothing
         If m.ReturnType IsNot invoke.ReturnType AndAlso Not CSharpProvider.ImplicitReference(m.ReturnType, invoke.ReturnType) Then Return Nothing
-        For i As Integer = 0 To args.Count - 1
+        Dim first As Integer = args.Count - invoke.ParameterTypes.Length
+        If first = 1 AndAlso Not (CSharpProvider.IsReferenceType(m.ParameterTypes(0)) AndAlso (args(0).Type Is m.ParameterTypes(0) OrElse CSharpProvider.ImplicitReference(args(0).Type, m.ParameterTypes(0)))) Then Return Nothing
+        For i As Integer = first To args.Count - 1
             If m.ParameterTypes(i) IsNot args(i).Type AndAlso Not CSharpProvider.ImplicitReference(args(i).Type, m.ParameterTypes(i)) Then Return Nothing
         Next
         Return m
