@@ -54,30 +54,42 @@ Partial Public Class LanguageCompiler
     End Function
 #End Region
 
-    ''' <summary>Hook of BindArrayCreation: "new[] { ... }" is an array of the type all its elements convert to.</summary>
+    ''' <summary>Hook of BindArrayCreation: "new[] { ... }" ("new[,] { { ... } }" ...) is an array of the type all its elements convert to.</summary>
     Private Function BindImplicitArray(ByVal e As ArrayCreationExpression) As Boolean
         Dim types As New List(Of Type)
         If e.Initializer Is Nothing OrElse e.Initializer.Elements Is Nothing Then
             ReportError(e, "No best type found for implicitly-typed array")
             Return False
         End If
-        For Each el As IExpression In e.Initializer.Elements
-            If TypeOf el Is ArrayInitializer OrElse Not Check(el) Then Return False
-            If ResultOf(el) IsNot Nothing Then types.Add(ResultOf(el))
-        Next
+        Dim rank As Integer = If(e.RankSpecifiers Is Nothing OrElse e.RankSpecifiers.Count = 0 OrElse e.RankSpecifiers(0) Is Nothing, 1, e.RankSpecifiers(0).Count + 1)
+        If Not ImplicitArrayElementTypes(e.Initializer, rank, types) Then Return False
         Dim t As Type = If(types.Count = 0, Nothing, CommonType(types))
         If t Is Nothing OrElse t Is GetType(Void) Then
             ReportError(e, "No best type found for implicitly-typed array")
             Return False
         End If
-        Dim rank As Integer = If(e.RankSpecifiers Is Nothing OrElse e.RankSpecifiers.Count = 0 OrElse e.RankSpecifiers(0) Is Nothing, 1, e.RankSpecifiers(0).Count + 1)
-        If rank <> 1 Then
-            NotSupported(e, "implicitly-typed multi-dimensional arrays")
-            Return False
-        End If
-        t = MakeArrayType(t, 1)
+        t = MakeArrayType(t, rank)
         e.ResultType = t
         Return CheckArrayInitializer(e.Initializer, t, Nothing, 0)
+    End Function
+
+    ''' <summary>Checks the elements of an implicitly-typed array's initializer, nested <paramref name="depth"/> deep, adding their types.</summary>
+    Private Function ImplicitArrayElementTypes(ByVal init As ArrayInitializer, ByVal depth As Integer, ByVal types As List(Of Type)) As Boolean
+        If init.Elements Is Nothing Then Return True
+        For Each el As IExpression In init.Elements
+            If (depth > 1) <> TypeOf el Is ArrayInitializer Then
+                ReportError(el, If(depth > 1, "A nested array initializer is expected", "Array initializers can only be used in a variable or field initializer. Try using a new expression instead."))
+                Return False
+            End If
+            If depth > 1 Then
+                If Not ImplicitArrayElementTypes(DirectCast(el, ArrayInitializer), depth - 1, types) Then Return False
+            ElseIf Not Check(el) Then
+                Return False
+            ElseIf ResultOf(el) IsNot Nothing Then
+                types.Add(ResultOf(el))
+            End If
+        Next
+        Return True
     End Function
 
 #Region "Automatic properties"
