@@ -21,8 +21,8 @@ Public Class CSharp30BackEndTests
             "  Console.WriteLine(string.Join("","", (from a in new[] { 1, 2, 3 } from b in new[] { 10, 20 } where a != 2 select a * b).Select(v => v.ToString()).ToArray()));" & vbLf &
             "  Console.Write(people.Max(p => p.Age) + "" "" + string.Join("","", (from p in people join o in orders on p.Name equals o.Who into os select os.Sum(o => o.Amount).ToString()).ToArray()) + "" "");" & vbLf &
             "  foreach (var g in people.ToLookup(p => p.City)) Console.Write(g.Key + g.Count());" & vbLf &
-            "  Console.Write(nums.ToList().Reverse<int>().First() + "" "" + new object[] { 1, ""a"" }.OfType<string>().Count() + "" "" + new[] { ""4"", ""5"" }.Select(int.Parse).Sum()); } }", "-3.0")
-        Assert.Equal("90 80 50 30 " & vbLf & "{ Name = Ann, Amount = 9.5 }" & vbLf & "{ Name = Cid, Amount = 3 }" & vbLf & "Oslo 2 Rome 1 Ann62 Cid80 10,20,30,60" & vbLf & "40 9.5,0,3 Oslo2Rome12 1 9exit 0", output)
+            "  Console.Write(nums.ToList().Reverse<int>().First() + "" "" + new object[] { 1, ""a"" }.OfType<string>().Count() + "" "" + new[] { ""4"", ""5"" }.Select(int.Parse).Sum() + "" "" + string.Join("","", new List<int?> { 1, null }.Select(n => n.ToString()).ToArray())); } }", "-3.0")
+        Assert.Equal("90 80 50 30 " & vbLf & "{ Name = Ann, Amount = 9.5 }" & vbLf & "{ Name = Cid, Amount = 3 }" & vbLf & "Oslo 2 Rome 1 Ann62 Cid80 10,20,30,60" & vbLf & "40 9.5,0,3 Oslo2Rome12 1 9 1,exit 0", output)
     End Sub
 
     <Fact>

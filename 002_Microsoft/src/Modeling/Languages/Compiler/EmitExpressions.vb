@@ -219,7 +219,8 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>
     ''' Calls the method: its receiver (this, an instance, or the address of a value type whose own
-    ''' method is called; a value type calling an inherited method is boxed), the arguments, then
+    ''' method is called; a value type calling an inherited method is boxed, or constrained when it is
+    ''' virtual), the arguments, then
     ''' call or callvirt (call for static methods, base access and value types).
     ''' </summary>
     Private Sub EmitCall(ByVal m As MethodSymbol, ByVal instance As IExpression, ByVal args As List(Of IExpression), ByVal callNode As Object)
@@ -239,7 +240,8 @@ Partial Public Class LanguageCompiler
                 useCall = True
             Else
                 receiverType = FinalType(DirectCast(instance, Expression))
-                If receiverType.IsGenericParameter Then
+                ' A value type calling an inherited virtual method (n.ToString() on a null int? too) is constrained, not boxed.
+                If receiverType.IsGenericParameter OrElse receiverType.IsValueType AndAlso m.IsVirtual AndAlso m.DeclaringType IsNot receiverType Then
                     EmitAddress(DirectCast(instance, Expression))
                     EmitArguments(m, args, callNode)
                     _il.Emit(OpCodes.Constrained, ClrType(receiverType))
