@@ -64,6 +64,17 @@ Partial Public Class CSharpProvider
     ''' the delegate's return type; repeated while something new is inferred. False on a conflict.
     ''' </summary>
     Private Function InferFromClosures(ByVal m As MethodSymbol, ByVal args As IList(Of ArgumentInfo), ByVal gps As Type(), ByVal result As Type()) As Boolean
+        ' The declared parameter types of an explicitly typed anonymous function infer its delegate's first.
+        For i As Integer = 0 To Math.Min(args.Count, m.ParameterTypes.Length) - 1
+            Dim e As ClosureExpression = TryCast(args(i).Expression, ClosureExpression)
+            If e Is Nothing OrElse e.ResultType IsNot Nothing OrElse Not IsDelegate(m.ParameterTypes(i)) Then Continue For
+            Dim declared As Type() = _compiler.ExplicitClosureParameterTypes(e)
+            Dim invoke As MethodSymbol = _compiler.FindInvoke(m.ParameterTypes(i))
+            If declared Is Nothing OrElse invoke Is Nothing OrElse declared.Length <> invoke.ParameterTypes.Length Then Continue For
+            For k As Integer = 0 To declared.Length - 1
+                If Not Infer(declared(k), invoke.ParameterTypes(k), gps, result) Then Return False
+            Next
+        Next
         Dim done As New List(Of Integer)
         Dim progress As Boolean = True
         While progress

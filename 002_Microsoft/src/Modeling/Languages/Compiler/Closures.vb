@@ -308,6 +308,19 @@ Partial Public Class LanguageCompiler
         Return result
     End Function
 
+    ''' <summary>Called by type inference: the declared parameter types of an explicitly typed anonymous function; Nothing when it has none or one does not resolve.</summary>
+    Friend Function ExplicitClosureParameterTypes(ByVal e As ClosureExpression) As Type()
+        If e.Signature Is Nothing OrElse e.Signature.Parameters Is Nothing OrElse e.Signature.Parameters.Count = 0 OrElse IsVar(e.Signature.Parameters(0).Type) Then Return Nothing
+        Dim result As New List(Of Type)
+        If Not Trial(Function()
+                         For Each p As FixedParameter In e.Signature.Parameters
+                             result.Add(ResolveType(p.Type, _scope))
+                         Next
+                         Return Not result.Contains(Nothing)
+                     End Function) Then Return Nothing
+        Return result.ToArray()
+    End Function
+
     ''' <summary>The type all the returned types convert to (one of them); Void for none; Nothing when there is none.</summary>
     Private Function CommonType(ByVal types As List(Of Type)) As Type
         If types.Count = 0 Then Return GetType(Void)
