@@ -720,7 +720,8 @@ Partial Public Class CSharpProvider
         If p.IsGenericParameter Then
             Dim i As Integer = Array.IndexOf(gps, p)
             If i < 0 Then Return True
-            If result(i) IsNot Nothing AndAlso result(i) IsNot a Then Return False
+            ' C# 3.0 fixing: of two bounds, the one the other converts to implicitly (Max(3, 4.5): double).
+            If result(i) IsNot Nothing AndAlso result(i) IsNot a AndAlso Not ImplicitType(result(i), a) Then Return ImplicitType(a, result(i))
             result(i) = a
             Return True
         End If
