@@ -493,8 +493,11 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>The anonymous type of the shape (made once per names and types, in order).</summary>
     Private Function AnonymousType(ByVal names As List(Of String), ByVal types As List(Of Type)) As AnonymousTypeInfo
+        ' A member typed with a type parameter in view: the type takes those parameters as its own (as a closure's class does).
+        Dim ps As GenericParameter() = Nothing
+        If types.Exists(AddressOf MentionsTypeParameter) Then ps = If(_currentClosure IsNot Nothing, _currentClosure.TypeParameters, ContextTypeParameters(_type, _method))
         For Each a As AnonymousTypeInfo In _anonymousTypes
-            If a.Names.Count <> names.Count Then Continue For
+            If a.Names.Count <> names.Count OrElse (ps Is Nothing) <> (a.Type.GenericParameters Is Nothing) OrElse ps IsNot Nothing AndAlso Not ps.SequenceEqual(a.Type.GenericParameters) Then Continue For
             Dim same As Boolean = True
             For i As Integer = 0 To names.Count - 1
                 If a.Names(i) <> names(i) OrElse a.Types(i) IsNot types(i) Then same = False
@@ -505,6 +508,7 @@ Partial Public Class LanguageCompiler
         Dim t As New SourceType("<>f__AnonymousType" & _anonymousTypes.Count, "", Nothing, TypeKind.Class)
         t.SetBaseType(GetType(Object))
         t.Modifiers.Add(MemberModifierCode.Sealed)
+        t.GenericParameters = ps
         info.Type = t
         info.Names.AddRange(names)
         info.Types.AddRange(types)
@@ -527,6 +531,12 @@ Partial Public Class LanguageCompiler
         _anonymousTypes.Add(info)
         _generatedTypes.Add(t)
         Return info
+    End Function
+
+    Private Shared Function MentionsTypeParameter(ByVal t As Type) As Boolean
+        If t.IsGenericParameter OrElse TypeOf t Is SourceType AndAlso DirectCast(t, SourceType).GenericParameters IsNot Nothing Then Return True
+        If t.HasElementType Then Return MentionsTypeParameter(t.GetElementType())
+        Return t.IsGenericType AndAlso Array.Exists(t.GetGenericArguments(), AddressOf MentionsTypeParameter)
     End Function
 
     ''' <summary>Hook of EmitValue: the values in order, then the anonymous type's constructor.</summary>
@@ -554,7 +564,7 @@ Partial Public Class LanguageCompiler
         Dim loadField As Action(Of Integer, OpCode) = Sub(i As Integer, self As OpCode)
                                                            il.Emit(self)
                                                            il.Emit(OpCodes.Ldfld, fields(i))
-                                                           If info.Types(i).IsValueType Then il.Emit(OpCodes.Box, ClrType(info.Types(i)))
+                                                           If info.Types(i).IsValueType OrElse info.Types(i).IsGenericParameter Then il.Emit(OpCodes.Box, ClrType(info.Types(i)))
                                                        End Sub
         If m.IsConstructor Then
             il.Emit(OpCodes.Ldarg_0)
@@ -568,10 +578,10 @@ Partial Public Class LanguageCompiler
             il.Emit(OpCodes.Ldarg_0)
             il.Emit(OpCodes.Ldfld, fields(info.Names.IndexOf(m.Name.Substring(4))))
         ElseIf m.Name = "Equals" Then
-            Dim other As LocalBuilder = il.DeclareLocal(t.Builder)
+            Dim other As LocalBuilder = il.DeclareLocal(ClrType(t))
             Dim no As Label = il.DefineLabel()
             il.Emit(OpCodes.Ldarg_1)
-            il.Emit(OpCodes.Isinst, t.Builder)
+            il.Emit(OpCodes.Isinst, ClrType(t))
             il.Emit(OpCodes.Stloc, other)
             il.Emit(OpCodes.Ldloc, other)
             il.Emit(OpCodes.Brfalse, no)
@@ -579,7 +589,7 @@ Partial Public Class LanguageCompiler
                 loadField(i, OpCodes.Ldarg_0)
                 il.Emit(OpCodes.Ldloc, other)
                 il.Emit(OpCodes.Ldfld, fields(i))
-                If info.Types(i).IsValueType Then il.Emit(OpCodes.Box, ClrType(info.Types(i)))
+                If info.Types(i).IsValueType OrElse info.Types(i).IsGenericParameter Then il.Emit(OpCodes.Box, ClrType(info.Types(i)))
                 il.Emit(OpCodes.Call, GetType(Object).GetMethod("Equals", New Type() {GetType(Object), GetType(Object)}))
                 il.Emit(OpCodes.Brfalse, no)
             Next
