@@ -485,30 +485,29 @@ Partial Public Class LanguageCompiler
             Next
         End If
         If Not ok Then Return False
-        Dim a As AnonymousTypeInfo = AnonymousType(names, types)
-        e.ResultType = a.Type
-        e.Symbol = a.Constructor
+        Dim a As AnonymousTypeInfo = AnonymousType(names)
+        e.ResultType = If(types.Count = 0, a.Type, MakeGenericType(a.Type, types.ToArray()))
+        e.Symbol = If(types.Count = 0, a.Constructor, LookupConstructors(e.ResultType)(0))
         Return True
     End Function
 
-    ''' <summary>The anonymous type of the shape (made once per names and types, in order).</summary>
-    Private Function AnonymousType(ByVal names As List(Of String), ByVal types As List(Of Type)) As AnonymousTypeInfo
-        ' A member typed with a type parameter in view: the type takes those parameters as its own (as a closure's class does).
-        Dim ps As GenericParameter() = Nothing
-        If types.Exists(AddressOf MentionsTypeParameter) Then ps = If(_currentClosure IsNot Nothing, _currentClosure.TypeParameters, ContextTypeParameters(_type, _method))
+    ''' <summary>
+    ''' The anonymous type of the member names (in order), made once per names: a generic class with a
+    ''' type parameter per member, as other compilers make it, so that the same shape is one type.
+    ''' </summary>
+    Private Function AnonymousType(ByVal names As List(Of String)) As AnonymousTypeInfo
         For Each a As AnonymousTypeInfo In _anonymousTypes
-            If a.Names.Count <> names.Count OrElse (ps Is Nothing) <> (a.Type.GenericParameters Is Nothing) OrElse ps IsNot Nothing AndAlso Not ps.SequenceEqual(a.Type.GenericParameters) Then Continue For
-            Dim same As Boolean = True
-            For i As Integer = 0 To names.Count - 1
-                If a.Names(i) <> names(i) OrElse a.Types(i) IsNot types(i) Then same = False
-            Next
-            If same Then Return a
+            If a.Names.SequenceEqual(names) Then Return a
         Next
         Dim info As New AnonymousTypeInfo()
         Dim t As New SourceType("<>f__AnonymousType" & _anonymousTypes.Count, "", Nothing, TypeKind.Class)
         t.SetBaseType(GetType(Object))
         t.Modifiers.Add(MemberModifierCode.Sealed)
-        t.GenericParameters = ps
+        Dim types As New List(Of Type)
+        For i As Integer = 0 To names.Count - 1
+            types.Add(New GenericParameter("<" & names(i) & ">j__TPar", i, t))
+        Next
+        If types.Count > 0 Then t.GenericParameters = types.Cast(Of GenericParameter)().ToArray()
         info.Type = t
         info.Names.AddRange(names)
         info.Types.AddRange(types)
@@ -531,12 +530,6 @@ Partial Public Class LanguageCompiler
         _anonymousTypes.Add(info)
         _generatedTypes.Add(t)
         Return info
-    End Function
-
-    Private Shared Function MentionsTypeParameter(ByVal t As Type) As Boolean
-        If t.IsGenericParameter OrElse TypeOf t Is SourceType AndAlso DirectCast(t, SourceType).GenericParameters IsNot Nothing Then Return True
-        If t.HasElementType Then Return MentionsTypeParameter(t.GetElementType())
-        Return t.IsGenericType AndAlso Array.Exists(t.GetGenericArguments(), AddressOf MentionsTypeParameter)
     End Function
 
     ''' <summary>Hook of EmitValue: the values in order, then the anonymous type's constructor.</summary>
