@@ -54,30 +54,42 @@ Partial Public Class LanguageCompiler
     End Function
 #End Region
 
-    ''' <summary>Hook of BindArrayCreation: "new[] { ... }" is an array of the type all its elements convert to.</summary>
+    ''' <summary>Hook of BindArrayCreation: "new[] { ... }" ("new[,] { { ... } }" ...) is an array of the type all its elements convert to.</summary>
     Private Function BindImplicitArray(ByVal e As ArrayCreationExpression) As Boolean
         Dim types As New List(Of Type)
         If e.Initializer Is Nothing OrElse e.Initializer.Elements Is Nothing Then
             ReportError(e, "No best type found for implicitly-typed array")
             Return False
         End If
-        For Each el As IExpression In e.Initializer.Elements
-            If TypeOf el Is ArrayInitializer OrElse Not Check(el) Then Return False
-            If ResultOf(el) IsNot Nothing Then types.Add(ResultOf(el))
-        Next
+        Dim rank As Integer = If(e.RankSpecifiers Is Nothing OrElse e.RankSpecifiers.Count = 0 OrElse e.RankSpecifiers(0) Is Nothing, 1, e.RankSpecifiers(0).Count + 1)
+        If Not ImplicitArrayElementTypes(e.Initializer, rank, types) Then Return False
         Dim t As Type = If(types.Count = 0, Nothing, CommonType(types))
         If t Is Nothing OrElse t Is GetType(Void) Then
             ReportError(e, "No best type found for implicitly-typed array")
             Return False
         End If
-        Dim rank As Integer = If(e.RankSpecifiers Is Nothing OrElse e.RankSpecifiers.Count = 0 OrElse e.RankSpecifiers(0) Is Nothing, 1, e.RankSpecifiers(0).Count + 1)
-        If rank <> 1 Then
-            NotSupported(e, "implicitly-typed multi-dimensional arrays")
-            Return False
-        End If
-        t = MakeArrayType(t, 1)
+        t = MakeArrayType(t, rank)
         e.ResultType = t
         Return CheckArrayInitializer(e.Initializer, t, Nothing, 0)
+    End Function
+
+    ''' <summary>Checks the elements of an implicitly-typed array's initializer, nested <paramref name="depth"/> deep, adding their types.</summary>
+    Private Function ImplicitArrayElementTypes(ByVal init As ArrayInitializer, ByVal depth As Integer, ByVal types As List(Of Type)) As Boolean
+        If init.Elements Is Nothing Then Return True
+        For Each el As IExpression In init.Elements
+            If (depth > 1) <> TypeOf el Is ArrayInitializer Then
+                ReportError(el, If(depth > 1, "A nested array initializer is expected", "Array initializers can only be used in a variable or field initializer. Try using a new expression instead."))
+                Return False
+            End If
+            If depth > 1 Then
+                If Not ImplicitArrayElementTypes(DirectCast(el, ArrayInitializer), depth - 1, types) Then Return False
+            ElseIf Not Check(el) Then
+                Return False
+            ElseIf ResultOf(el) IsNot Nothing Then
+                types.Add(ResultOf(el))
+            End If
+        Next
+        Return True
     End Function
 
 #Region "Automatic properties"
@@ -203,11 +215,11 @@ Partial Public Class LanguageCompiler
     End Function
 
     ''' <summary>
-    ''' Hook of BindMemberAccess: "e.Name(...)" where e's type has no method Name is a call of the
-    ''' extension methods named Name in scope (a method group with e as its receiver).
+    ''' Hook of BindMemberAccess: "e.Name(...)" (or "e.Name" converted to a delegate type) where e's type
+    ''' has no method Name is the extension methods named Name in scope (a method group with e as its receiver).
     ''' </summary>
     Private Function BindExtensionGroup(ByVal e As MemberAccess, ByVal members As List(Of MemberSymbol), ByVal instance As IExpression) As Boolean
-        If instance Is Nothing OrElse e IsNot _invocationTarget Then Return False
+        If instance Is Nothing OrElse members.Count > 0 AndAlso e IsNot _invocationTarget Then Return False
         For Each m As MemberSymbol In members
             If TypeOf m Is MethodSymbol Then Return False
             If TypeOf m Is FieldSymbol AndAlso IsDelegateType(DirectCast(m, FieldSymbol).FieldType) Then Return False
@@ -473,26 +485,29 @@ Partial Public Class LanguageCompiler
             Next
         End If
         If Not ok Then Return False
-        Dim a As AnonymousTypeInfo = AnonymousType(names, types)
-        e.ResultType = a.Type
-        e.Symbol = a.Constructor
+        Dim a As AnonymousTypeInfo = AnonymousType(names)
+        e.ResultType = If(types.Count = 0, a.Type, MakeGenericType(a.Type, types.ToArray()))
+        e.Symbol = If(types.Count = 0, a.Constructor, LookupConstructors(e.ResultType)(0))
         Return True
     End Function
 
-    ''' <summary>The anonymous type of the shape (made once per names and types, in order).</summary>
-    Private Function AnonymousType(ByVal names As List(Of String), ByVal types As List(Of Type)) As AnonymousTypeInfo
+    ''' <summary>
+    ''' The anonymous type of the member names (in order), made once per names: a generic class with a
+    ''' type parameter per member, as other compilers make it, so that the same shape is one type.
+    ''' </summary>
+    Private Function AnonymousType(ByVal names As List(Of String)) As AnonymousTypeInfo
         For Each a As AnonymousTypeInfo In _anonymousTypes
-            If a.Names.Count <> names.Count Then Continue For
-            Dim same As Boolean = True
-            For i As Integer = 0 To names.Count - 1
-                If a.Names(i) <> names(i) OrElse a.Types(i) IsNot types(i) Then same = False
-            Next
-            If same Then Return a
+            If a.Names.SequenceEqual(names) Then Return a
         Next
         Dim info As New AnonymousTypeInfo()
         Dim t As New SourceType("<>f__AnonymousType" & _anonymousTypes.Count, "", Nothing, TypeKind.Class)
         t.SetBaseType(GetType(Object))
         t.Modifiers.Add(MemberModifierCode.Sealed)
+        Dim types As New List(Of Type)
+        For i As Integer = 0 To names.Count - 1
+            types.Add(New GenericParameter("<" & names(i) & ">j__TPar", i, t))
+        Next
+        If types.Count > 0 Then t.GenericParameters = types.Cast(Of GenericParameter)().ToArray()
         info.Type = t
         info.Names.AddRange(names)
         info.Types.AddRange(types)
@@ -542,7 +557,7 @@ Partial Public Class LanguageCompiler
         Dim loadField As Action(Of Integer, OpCode) = Sub(i As Integer, self As OpCode)
                                                            il.Emit(self)
                                                            il.Emit(OpCodes.Ldfld, fields(i))
-                                                           If info.Types(i).IsValueType Then il.Emit(OpCodes.Box, ClrType(info.Types(i)))
+                                                           If info.Types(i).IsValueType OrElse info.Types(i).IsGenericParameter Then il.Emit(OpCodes.Box, ClrType(info.Types(i)))
                                                        End Sub
         If m.IsConstructor Then
             il.Emit(OpCodes.Ldarg_0)
@@ -556,10 +571,10 @@ Partial Public Class LanguageCompiler
             il.Emit(OpCodes.Ldarg_0)
             il.Emit(OpCodes.Ldfld, fields(info.Names.IndexOf(m.Name.Substring(4))))
         ElseIf m.Name = "Equals" Then
-            Dim other As LocalBuilder = il.DeclareLocal(t.Builder)
+            Dim other As LocalBuilder = il.DeclareLocal(ClrType(t))
             Dim no As Label = il.DefineLabel()
             il.Emit(OpCodes.Ldarg_1)
-            il.Emit(OpCodes.Isinst, t.Builder)
+            il.Emit(OpCodes.Isinst, ClrType(t))
             il.Emit(OpCodes.Stloc, other)
             il.Emit(OpCodes.Ldloc, other)
             il.Emit(OpCodes.Brfalse, no)
@@ -567,7 +582,7 @@ Partial Public Class LanguageCompiler
                 loadField(i, OpCodes.Ldarg_0)
                 il.Emit(OpCodes.Ldloc, other)
                 il.Emit(OpCodes.Ldfld, fields(i))
-                If info.Types(i).IsValueType Then il.Emit(OpCodes.Box, ClrType(info.Types(i)))
+                If info.Types(i).IsValueType OrElse info.Types(i).IsGenericParameter Then il.Emit(OpCodes.Box, ClrType(info.Types(i)))
                 il.Emit(OpCodes.Call, GetType(Object).GetMethod("Equals", New Type() {GetType(Object), GetType(Object)}))
                 il.Emit(OpCodes.Brfalse, no)
             Next

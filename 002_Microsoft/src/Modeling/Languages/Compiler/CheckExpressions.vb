@@ -70,7 +70,7 @@ Partial Public Class LanguageCompiler
                 ReportError(x, "No overload for '" & g.Methods(0).Name & "' matches delegate '" & N(t) & "'")
                 Return False
             End If
-            If Not CheckStaticUse(x, m, g) Then Return False
+            If Not IsExtensionGroup(g) AndAlso Not CheckStaticUse(x, m, g) Then Return False
             _info(x) = m
             x.ConvertedType = t
             Return True
@@ -138,6 +138,8 @@ Partial Public Class LanguageCompiler
             Dim group As New MethodGroup(inner.Methods, inner.Instance)
             group.ImplicitThis = inner.ImplicitThis
             group.TypeArguments = args.ToArray()
+            If IsExtensionGroup(inner) Then _extensionGroups.Add(group) ' x.Cast<T>(): extension methods given type arguments
+            If _extensionFallbacks.ContainsKey(inner) Then _extensionFallbacks(group) = _extensionFallbacks(inner)
             x.Symbol = group
             Return True
         ElseIf TypeOf x Is InvocationExpression Then
@@ -561,7 +563,7 @@ Partial Public Class LanguageCompiler
                 a.ResultType = Nothing
             End If
             If Not Coerce(a, t) Then Return False
-            e.Symbol = _info(a)
+            If _info.ContainsKey(a) Then e.Symbol = _info(a) ' the method of a method group; none for an anonymous function
             Return True
         End If
         If t.IsGenericParameter AndAlso Not t.IsValueType Then Return BindNewTypeParameter(e, t, args)

@@ -54,17 +54,18 @@ Partial Public Class LanguageCompiler
         Return True
     End Function
 
-    ''' <summary>Runs <paramref name="work"/> with errors suppressed: True when it succeeds without one.</summary>
+    ''' <summary>Runs <paramref name="work"/> with errors suppressed: True when it succeeds without one (the errors of a trial inside it are not its own).</summary>
     Private Function Trial(ByVal work As Func(Of Boolean)) As Boolean
         _suppressErrors += 1
         Dim before As Integer = _suppressedErrors
         Dim ok As Boolean
         Try
-            ok = work()
+            ok = work() AndAlso _suppressedErrors = before
         Finally
             _suppressErrors -= 1
+            _suppressedErrors = before
         End Try
-        Return ok AndAlso _suppressedErrors = before
+        Return ok
     End Function
 
     Private Shared Function What(ByVal e As ClosureExpression) As String
@@ -305,6 +306,19 @@ Partial Public Class LanguageCompiler
                   Return result IsNot Nothing
               End Function)
         Return result
+    End Function
+
+    ''' <summary>Called by type inference: the declared parameter types of an explicitly typed anonymous function; Nothing when it has none or one does not resolve.</summary>
+    Friend Function ExplicitClosureParameterTypes(ByVal e As ClosureExpression) As Type()
+        If e.Signature Is Nothing OrElse e.Signature.Parameters Is Nothing OrElse e.Signature.Parameters.Count = 0 OrElse IsVar(e.Signature.Parameters(0).Type) Then Return Nothing
+        Dim result As New List(Of Type)
+        If Not Trial(Function()
+                         For Each p As FixedParameter In e.Signature.Parameters
+                             result.Add(ResolveType(p.Type, _scope))
+                         Next
+                         Return Not result.Contains(Nothing)
+                     End Function) Then Return Nothing
+        Return result.ToArray()
     End Function
 
     ''' <summary>The type all the returned types convert to (one of them); Void for none; Nothing when there is none.</summary>

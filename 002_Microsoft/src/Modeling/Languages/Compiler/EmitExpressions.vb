@@ -168,7 +168,7 @@ Partial Public Class LanguageCompiler
     ''' <summary>A delegate for the method of the group: its target (or null) and the method's address.</summary>
     Private Sub EmitDelegate(ByVal g As MethodGroup, ByVal m As MethodSymbol, ByVal delegateType As Type)
         If m.IsStatic Then
-            _il.Emit(OpCodes.Ldnull)
+            If IsExtensionGroup(g) Then EmitExpr(g.Instance) Else _il.Emit(OpCodes.Ldnull) ' an extension method's delegate is closed over the receiver
             _il.Emit(OpCodes.Ldftn, ClrMethod(m))
         Else
             If g.Instance Is Nothing OrElse TypeOf g.Instance Is BaseAccess Then
@@ -221,7 +221,8 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>
     ''' Calls the method: its receiver (this, an instance, or the address of a value type whose own
-    ''' method is called; a value type calling an inherited method is boxed), the arguments, then
+    ''' method is called; a value type calling an inherited method is boxed, or constrained when it is
+    ''' virtual), the arguments, then
     ''' call or callvirt (call for static methods, base access and value types).
     ''' </summary>
     Private Sub EmitCall(ByVal m As MethodSymbol, ByVal instance As IExpression, ByVal args As List(Of IExpression), ByVal callNode As Object)
@@ -242,7 +243,8 @@ Partial Public Class LanguageCompiler
                 m = BaseImplementation(m, _type.BaseType)
             Else
                 receiverType = FinalType(DirectCast(instance, Expression))
-                If receiverType.IsGenericParameter Then
+                ' A value type calling an inherited virtual method (n.ToString() on a null int? too) is constrained, not boxed.
+                If receiverType.IsGenericParameter OrElse receiverType.IsValueType AndAlso m.IsVirtual AndAlso m.DeclaringType IsNot receiverType Then
                     EmitAddress(DirectCast(instance, Expression))
                     EmitArguments(m, args, callNode)
                     _il.Emit(OpCodes.Constrained, ClrType(receiverType))
