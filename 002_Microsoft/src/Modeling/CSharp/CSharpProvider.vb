@@ -133,6 +133,11 @@ Partial Public Class CSharpProvider
         Return t
     End Function
 
+    ''' <summary>A class or struct that may declare a user-defined conversion to a numeric type.</summary>
+    Private Shared Function UserConvertible(ByVal t As Type) As Boolean
+        Return t IsNot Nothing AndAlso Not t.IsPrimitive AndAlso Not t.IsEnum AndAlso Not t.IsInterface AndAlso Not t.IsPointer AndAlso Not t.IsArray AndAlso Not t.IsGenericParameter AndAlso Not IsNullable(t) AndAlso t IsNot GetType(String) AndAlso t IsNot GetType(Object) AndAlso NumericCode(t) = TypeCode.Empty
+    End Function
+
     Private Shared Function IsDelegate(ByVal t As Type) As Boolean
         Return t IsNot Nothing AndAlso t.BaseType Is GetType(MulticastDelegate)
     End Function
@@ -268,6 +273,15 @@ Partial Public Class CSharpProvider
     End Function
 
     ''' <summary>The unary numeric promotion for +, - and ~; Nothing when the operator does not apply.</summary>
+    ''' <summary>The first predefined numeric type a class or struct converts to implicitly (user-defined); else the type itself.</summary>
+    Public Function UserNumeric(ByVal t As Type, ByVal e As Expression) As Type
+        If Not UserConvertible(t) Then Return t
+        For Each n As Type In New Type() {GetType(Integer), GetType(UInteger), GetType(Long), GetType(ULong), GetType(Single), GetType(Double), GetType(Decimal)}
+            If Implicit(t, e, n) Then Return n
+        Next
+        Return t
+    End Function
+
     Public Shared Function PromoteUnary(ByVal op As PrimitiveOperator, ByVal t As Type) As Type
         Dim c As TypeCode = NumericCode(t)
         If c = TypeCode.Empty Then Return Nothing
@@ -300,7 +314,7 @@ Partial Public Class CSharpProvider
                 End If
                 Return Nothing
             Case PrimitiveOperator.LeftShift, PrimitiveOperator.RightShift
-                Dim t As Type = PromoteUnary(PrimitiveOperator.Plus, l)
+                Dim t As Type = PromoteUnary(PrimitiveOperator.Plus, UserNumeric(l, left))
                 If t Is Nothing OrElse Not IsIntegral(t) OrElse Not Implicit(r, right, GetType(Integer)) Then Return Nothing
                 leftType = t : rightType = GetType(Integer)
                 Return t
@@ -315,9 +329,9 @@ Partial Public Class CSharpProvider
         If declared IsNot Nothing Then Return declared
         Dim isEquality As Boolean = op = PrimitiveOperator.Equals OrElse op = PrimitiveOperator.NotEquals
         Dim isRelational As Boolean = isEquality OrElse (op >= PrimitiveOperator.LessThan AndAlso op <= PrimitiveOperator.GreaterThanOrEquals)
-        ' numeric: the first of the predefined operand types both operands convert to
+        ' numeric: the first of the predefined operand types both operands convert to (user-defined implicit conversions included)
         Dim n As Type = Nothing
-        If NumericCode(l) <> TypeCode.Empty AndAlso NumericCode(r) <> TypeCode.Empty Then
+        If (NumericCode(l) <> TypeCode.Empty OrElse UserConvertible(l)) AndAlso (NumericCode(r) <> TypeCode.Empty OrElse UserConvertible(r)) AndAlso Not (isEquality AndAlso IsReferenceType(l) AndAlso IsReferenceType(r)) Then
             For Each t As Type In New Type() {GetType(Integer), GetType(UInteger), GetType(Long), GetType(ULong), GetType(Single), GetType(Double), GetType(Decimal)}
                 If Implicit(l, left, t) AndAlso Implicit(r, right, t) Then
                     n = t

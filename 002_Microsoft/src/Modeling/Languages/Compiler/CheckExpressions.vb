@@ -707,7 +707,7 @@ Partial Public Class LanguageCompiler
         ElseIf op = PrimitiveOperator.BitNot AndAlso x.ResultType IsNot Nothing AndAlso x.ResultType.IsEnum Then
             target = x.ResultType
         Else
-            target = CSharpProvider.PromoteUnary(op, x.ResultType)
+            target = CSharpProvider.PromoteUnary(op, _provider.UserNumeric(x.ResultType, x))
         End If
         If target Is Nothing Then
             ReportError(e, "Operator '" & OperatorText(op) & "' cannot be applied to operand of type '" & If(x.ResultType Is Nothing, "<null>", N(x.ResultType)) & "'")
