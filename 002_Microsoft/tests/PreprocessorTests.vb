@@ -27,6 +27,7 @@ Public Class PreprocessorTests
     Public Sub FalseIfBlockIsSkippedAndBlanked()
         Assert.Equal(New String() {"a", "", "", "", "else", "", "c", ""}, _
             Run("a" & vbLf & "#if X" & vbLf & "b" & vbLf & "#else" & vbLf & "else" & vbLf & "#endif" & vbLf & "c" & vbLf))
+        Assert.Equal(New String() {"", "a", "", ""}, Run("#pragma warning disable 168" & vbLf & "a" & vbLf & "  #line 200 ""x.cs""" & vbLf))
     End Sub
 
     <Theory>

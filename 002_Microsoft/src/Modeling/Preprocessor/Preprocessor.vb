@@ -94,6 +94,9 @@ Public Class Preprocessor
 
     ''' <summary>Parses the directive on a line and acts on it.</summary>
     Private Sub Directive(ByVal lineText As String, ByVal line As Integer, ByVal column As Integer)
+        ' #pragma and #line (not in the directive grammar) leave the text as it is: skipped
+        Dim name As String = lineText.Substring(column).TrimStart(Blanks).Split(Blanks)(0)
+        If name = "pragma" OrElse name = "line" Then Return
         Dim quiet As New ErrorReporter(TextWriter.Null)
         Dim d As Object = Nothing
         Try
