@@ -344,7 +344,14 @@ Partial Public Class LanguageCompiler
                 instance = c
             End If
         Else
-            container = ResolveType(DirectCast(e.Container, IScopeExpression), _scope)
+            Dim sc As ScopeExpression = TryCast(e.Container, ScopeExpression)
+            Dim r As Object = If(sc IsNot Nothing, BindScopeName(sc, _scope, True), ResolveType(DirectCast(e.Container, IScopeExpression), _scope))
+            If TypeOf r Is NamespaceSymbol Then ' global::System.Console
+                e.Symbol = LookupIn(r, e.MemberName, 0)
+                If e.Symbol Is Nothing Then ReportError(e, "The type or namespace name '" & e.MemberName & "' does not exist in the namespace '" & DirectCast(r, NamespaceSymbol).Name & "'")
+                Return e.Symbol IsNot Nothing
+            End If
+            container = DirectCast(r, Type)
             If container Is Nothing Then Return False
         End If
         Dim inaccessible As MemberSymbol = Nothing
