@@ -52,7 +52,21 @@ Public Class Preprocessor
             reader.Dispose()
         End Try
         _output = New StringReader(Process(text))
+        SyncLock _fileSymbols
+            _fileSymbols(fileName) = _symbols
+        End SyncLock
     End Sub
+
+    Private Shared ReadOnly _fileSymbols As New Dictionary(Of String, HashSet(Of String))
+
+    ''' <summary>The symbols defined in a file read last under that name (for [Conditional] methods); Nothing when none was read.</summary>
+    Public Shared Function SymbolsOf(ByVal fileName As String) As HashSet(Of String)
+        Dim result As HashSet(Of String) = Nothing
+        SyncLock _fileSymbols
+            If fileName IsNot Nothing Then _fileSymbols.TryGetValue(fileName, result)
+        End SyncLock
+        Return result
+    End Function
 
     Private ReadOnly Property Active() As Boolean
         Get

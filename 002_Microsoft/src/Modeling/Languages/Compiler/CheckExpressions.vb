@@ -504,7 +504,35 @@ Partial Public Class LanguageCompiler
         End If
         e.Symbol = m
         e.ResultType = m.ReturnType
+        If m.ReturnType Is GetType(Void) Then
+            ' a call of a [Conditional("X")] method is left out (arguments too) where no X is defined
+            Dim conditions As List(Of String) = ConditionalSymbols(m)
+            Dim defined As HashSet(Of String) = Preprocessor.Preprocessor.SymbolsOf(e.FileName)
+            If conditions.Count > 0 AndAlso Not conditions.Exists(Function(c) defined IsNot Nothing AndAlso defined.Contains(c)) Then _omittedCalls.Add(e)
+        End If
         Return True
+    End Function
+
+    Private _omittedCalls As New List(Of InvocationExpression)
+
+    ''' <summary>The symbols of the ConditionalAttributes of a method, imported or declared.</summary>
+    Private Shared Function ConditionalSymbols(ByVal m As MethodSymbol) As List(Of String)
+        Dim result As New List(Of String)
+        If TypeOf m.Info Is System.Reflection.MethodBase Then
+            For Each a As System.Reflection.CustomAttributeData In System.Reflection.CustomAttributeData.GetCustomAttributes(DirectCast(m.Info, System.Reflection.MethodBase))
+                If a.Constructor.DeclaringType.FullName = "System.Diagnostics.ConditionalAttribute" Then result.Add(CStr(a.ConstructorArguments(0).Value))
+            Next
+        ElseIf TypeOf m.Declaration Is TypeMembers.MethodDeclaration AndAlso DirectCast(m.Declaration, TypeMembers.MethodDeclaration).Header.Attributes IsNot Nothing Then
+            For Each section As AttributeSection In DirectCast(m.Declaration, TypeMembers.MethodDeclaration).Header.Attributes
+                For Each a As AttributeBase In section.Attributes
+                    Dim se As ScopeExpression = If(TypeOf a Is EAttribute, TryCast(DirectCast(a, EAttribute).Type, ScopeExpression), Nothing)
+                    If se Is Nothing OrElse (se.Name <> "Conditional" AndAlso se.Name <> "ConditionalAttribute") Then Continue For
+                    Dim args As List(Of KeyValuePair(Of String, IExpression)) = AttributeArguments(DirectCast(a, EAttribute))
+                    If args.Count > 0 AndAlso TypeOf args(0).Value Is Literal AndAlso TypeOf DirectCast(args(0).Value, Literal).Value Is String Then result.Add(CStr(DirectCast(args(0).Value, Literal).Value))
+                Next
+            Next
+        End If
+        Return result
     End Function
 
     Private Function BindElementAccess(ByVal e As ElementAccess) As Boolean
