@@ -27,6 +27,7 @@ Public Class TypeCheckTests
             "  int G() { if (x > 0) return 1; }" & vbLf &
             "  void J(int a, long b) { } void J(long a, int b) { }" & vbLf &
             "  void K() { Undefined u = null; int y = zz; string s = 5; J(1); J(1, 2); }" & vbLf &
+            "  void L() { { int w = 1; } int w = 2; }" & vbLf &
             "}")
         Dim r = Run(file)
         Assert.Equal(-1, r.Item1)
@@ -37,6 +38,7 @@ Public Class TypeCheckTests
                                         "(8,57): error: Cannot implicitly convert type 'int' to 'string'",
                                         "(8,60): error: No overload for method 'J' matches the arguments (int)",
                                         "(8,66): error: The call is ambiguous between the overloads of 'J' for the arguments (int, int)",
+                                        "(9,33): error: A local variable named 'w' cannot be declared in this scope because it would give a different meaning to 'w', which is used in a child scope",
                                         "(4,7): error: 'C' does not implement interface member 'I.M()'",
                                         "(4,7): error: 'C' does not implement inherited abstract member 'A.F()'"}
             Assert.Contains(file & expected, r.Item3)

@@ -201,6 +201,10 @@ Partial Public Class LanguageCompiler
     End Sub
 
     Private Sub PopScope()
+        If _scope.Locals IsNot Nothing AndAlso _scope.Parent IsNot Nothing AndAlso _scope.Parent.Locals IsNot Nothing Then
+            _scope.Parent.NestedNames.UnionWith(_scope.Locals.Keys)
+            _scope.Parent.NestedNames.UnionWith(_scope.NestedNames)
+        End If
         _scope = _scope.Parent
     End Sub
 
@@ -215,6 +219,7 @@ Partial Public Class LanguageCompiler
             End If
             s = s.Parent
         End While
+        If _scope.NestedNames.Contains(name) Then ReportError(at, "A local variable named '" & name & "' cannot be declared in this scope because it would give a different meaning to '" & name & "', which is used in a child scope")
         _scope.Locals(name) = local
         Return local
     End Function

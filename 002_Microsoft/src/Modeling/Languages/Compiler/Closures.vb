@@ -201,6 +201,10 @@ Partial Public Class LanguageCompiler
         Finally
             _method = DirectCast(saved(0), MethodSymbol) : _scope = DirectCast(saved(1), Scope) : _flow = DirectCast(saved(2), List(Of FlowTarget))
             _tryDepth = CInt(saved(3)) : _catchDepth = CInt(saved(4)) : _finallyDepth = CInt(saved(5)) : _currentClosure = DirectCast(saved(6), ClosureInfo)
+            If _scope.Locals IsNot Nothing Then
+                _scope.NestedNames.UnionWith(scope.Locals.Keys)
+                _scope.NestedNames.UnionWith(scope.NestedNames)
+            End If
         End Try
         If returnType IsNot Nothing AndAlso returnType IsNot GetType(Void) AndAlso reachable Then
             ReportError(e, "Not all code paths return a value in " & What(e) & " of type '" & N(delegateType) & "'")

@@ -1007,6 +1007,15 @@ Public Class Scope
             Return _locals
         End Get
     End Property
+
+    ''' <summary>The names of the locals declared in the blocks nested in this one (none of them may be declared here after).</summary>
+    Public ReadOnly Property NestedNames() As HashSet(Of String)
+        Get
+            If _nestedNames Is Nothing Then _nestedNames = New HashSet(Of String)
+            Return _nestedNames
+        End Get
+    End Property
+    Private _nestedNames As HashSet(Of String)
 End Class
 
 End Namespace
