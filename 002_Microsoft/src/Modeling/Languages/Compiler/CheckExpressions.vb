@@ -699,7 +699,10 @@ Partial Public Class LanguageCompiler
             End If
             If ok AndAlso Not f.IsStatic AndAlso TypeOf e Is MemberAccess AndAlso TypeOf DirectCast(e, MemberAccess).Container Is Expression Then
                 Dim c As Expression = DirectCast(DirectCast(e, MemberAccess).Container, Expression)
-                If c.ResultType IsNot Nothing AndAlso c.ResultType.IsValueType AndAlso Not (TypeOf c Is ThisAccess OrElse IsVariable(c, True)) Then ok = False
+                If c.ResultType IsNot Nothing AndAlso c.ResultType.IsValueType AndAlso Not (TypeOf c Is ThisAccess OrElse Trial(Function() IsVariable(c, True))) Then
+                    ReportError(e, "Cannot modify the return value of '" & If(TypeOf c.Symbol Is PropertySymbol, PropertyName(DirectCast(c.Symbol, PropertySymbol)), If(TypeOf c.Symbol Is MethodSymbol, DirectCast(c.Symbol, MethodSymbol).Signature(), N(c.ResultType))) & "' because it is not a variable")
+                    Return False
+                End If
             End If
         ElseIf (TypeOf e Is ElementAccess AndAlso s Is Nothing) OrElse TypeOf e Is DereferenceExpression Then
             ok = True
