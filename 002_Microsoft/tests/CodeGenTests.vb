@@ -147,11 +147,11 @@ Public Class CodeGenTests
             "    Dictionary<string, int> dict = new Dictionary<string, int>(); dict[""a""] = 1; dict[""b""] = 2; int sum = 0; foreach (KeyValuePair<string, int> kv in dict) sum += kv.Value;" & vbLf &
             "    List<int> li = new List<int>(new int[] { 3, 1, 2 }); li.Sort(); foreach (int x in li) Console.Write(x); Console.WriteLine("" "" + sum + Array.IndexOf(new int[] { 5, 7 }, 7));" & vbLf &
             "    try { using (Res r = new Res(""r"")) { throw new MyError(""boom""); } } catch (MyError e) { Console.Write(""caught "" + e.Message + "";""); } finally { Console.WriteLine(""finally""); }" & vbLf &
-            "    try { try { throw new InvalidOperationException(""inner""); } catch (Exception) { Console.Write(""rethrow;""); throw; } } catch (InvalidOperationException e) { Console.WriteLine(e.Message); }" & vbLf &
+            "    try { try { throw new InvalidOperationException(""inner""); } catch (Exception) { Console.Write(""rethrow"" + K.Z + "";""); throw; } } catch (InvalidOperationException e) { Console.WriteLine(e.Message); }" & vbLf &
             "    Op op = new Op(Add); Op op2 = new P().Mul; int h, c = 0; Half(17, out h, ref c); Console.WriteLine(op(2, 3) + op2(2, 3) + Max(3, 9, 4) + h + c);" & vbLf &
             "    Counter cn = new Counter(); cn.Changed += H1; cn.Changed += new EventHandler(H2); cn.Inc(); cn.Changed -= H1; cn.Inc(); Console.WriteLine();" & vbLf &
-            "    object o = 5; string nn = null; Console.WriteLine(((int)o + (o is int ? 1 : 0)) + (o as string) + (nn ?? ""dflt"") + typeof(List<int>).Name + default(int) + sizeof(long)); } }")
-        Assert.Equal("22 163" & vbLf & "123 31" & vbLf & "close r;caught boom;finally" & vbLf & "rethrow;inner" & vbLf & "83" & vbLf & "h1:1;h2;h2;" & vbLf & "6dfltList`108" & vbLf & "exit 0", output)
+            "    object o = 5; string nn = null; Console.WriteLine(((int)o + (o is int ? 1 : 0)) + (o as string) + (nn ?? ""dflt"") + typeof(List<int>).Name + default(int) + sizeof(long)); } } class K { public const int Z = Y; public const int Y = 0; }")
+        Assert.Equal("22 163" & vbLf & "123 31" & vbLf & "close r;caught boom;finally" & vbLf & "rethrow0;inner" & vbLf & "83" & vbLf & "h1:1;h2;h2;" & vbLf & "6dfltList`108" & vbLf & "exit 0", output)
     End Sub
 
     <Fact>

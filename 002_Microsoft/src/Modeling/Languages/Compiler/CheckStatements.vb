@@ -610,7 +610,8 @@ Partial Public Class LanguageCompiler
             Return
         End If
         f.State = 1
-        Dim saved As Object() = {_type, _method, _scope, _isStatic, _checked, New List(Of FlowTarget)(_flow)}
+        Dim saved As Object() = {_type, _method, _scope, _isStatic, _checked, New List(Of FlowTarget)(_flow), _tryDepth, _catchDepth, _finallyDepth, _uncheckedConstants}
+        _uncheckedConstants = False
         Dim owner As SourceType = DirectCast(f.DeclaringType, SourceType)
         Dim scope As Scope = Nothing
         If Not _memberScopes.TryGetValue(f, scope) Then scope = owner.Scopes(0)
@@ -640,6 +641,7 @@ Partial Public Class LanguageCompiler
         f.State = 2
         _type = DirectCast(saved(0), SourceType) : _method = DirectCast(saved(1), MethodSymbol) : _scope = DirectCast(saved(2), Scope)
         _isStatic = CBool(saved(3)) : _checked = CBool(saved(4)) : _flow = DirectCast(saved(5), List(Of FlowTarget))
+        _tryDepth = CInt(saved(6)) : _catchDepth = CInt(saved(7)) : _finallyDepth = CInt(saved(8)) : _uncheckedConstants = CBool(saved(9))
     End Sub
 
     ''' <summary>The value of a constant expression converted to <paramref name="t"/>.</summary>
