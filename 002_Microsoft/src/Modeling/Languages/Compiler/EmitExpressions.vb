@@ -68,6 +68,8 @@ Partial Public Class LanguageCompiler
         ElseIf TypeOf x Is ThisAccess Then
             _il.Emit(OpCodes.Ldarg_0)
             If _type.IsValueType Then _il.Emit(OpCodes.Ldobj, ClrType(_type))
+        ElseIf TypeOf x Is BaseAccess Then
+            _il.Emit(OpCodes.Ldarg_0) ' the receiver of base[i]
         ElseIf TypeOf x Is InvocationExpression AndAlso _omittedCalls.Contains(DirectCast(x, InvocationExpression)) Then
             ' a [Conditional] call left out
         ElseIf TypeOf x Is InvocationExpression Then

@@ -67,7 +67,7 @@ Partial Public Class LanguageCompiler
             For Each m As MemberSymbol In own
                 Dim ms As MethodSymbol = TryCast(m, MethodSymbol)
                 If ms Is Nothing Then
-                    others.Add(m)
+                    others.Add(If(TypeOf m Is PropertySymbol, CompleteOverride(DirectCast(m, PropertySymbol), level), m))
                 ElseIf Not IsOverride(ms) Then
                     Dim hidden As Boolean = False
                     For Each r As MemberSymbol In result
@@ -98,6 +98,25 @@ Partial Public Class LanguageCompiler
             Next
         Next
         Return m
+    End Function
+
+    ''' <summary>
+    ''' A declared override property or indexer with one accessor, as its uses see it: the other
+    ''' accessor is the overridden property's (base.P = x where the override only has a getter).
+    ''' </summary>
+    Private Function CompleteOverride(ByVal p As PropertySymbol, ByVal level As Type) As PropertySymbol
+        If (p.Getter IsNot Nothing AndAlso p.Setter IsNot Nothing) OrElse p.Info IsNot Nothing OrElse Not p.HasModifier(MemberModifierCode.Override) OrElse level.BaseType Is Nothing Then Return p
+        Dim overridden As PropertySymbol = Nothing
+        Dim candidates As New List(Of MemberSymbol)
+        If p.ParameterTypes.Length = 0 Then candidates.AddRange(LookupMembers(level.BaseType, p.Name)) Else candidates.AddRange(LookupIndexers(level.BaseType).ToArray())
+        For Each c As MemberSymbol In candidates
+            If TypeOf c Is PropertySymbol AndAlso SameTypes(DirectCast(c, PropertySymbol).ParameterTypes, p.ParameterTypes) AndAlso overridden Is Nothing Then overridden = DirectCast(c, PropertySymbol)
+        Next
+        If overridden Is Nothing Then Return p
+        Dim r As New PropertySymbol(p.Name, p.DeclaringType, p.PropertyType, p.ParameterTypes, p.IsStatic, DirectCast(p.Declaration, Ast), Nothing, p.Modifiers)
+        r.Getter = If(p.Getter, overridden.Getter)
+        r.Setter = If(p.Setter, overridden.Setter)
+        Return r
     End Function
 
     Private Shared Function IsOverride(ByVal m As MethodSymbol) As Boolean
@@ -139,11 +158,12 @@ Partial Public Class LanguageCompiler
                 If a Is Nothing Then Continue For
                 name = a.MemberName
             End If
+            ' the indexers of every level, but those an indexer with the same parameters overrides or hides
+            Dim found As Integer = result.Count
             For Each m As MemberSymbol In MembersAt(level, name)
                 Dim p As PropertySymbol = TryCast(m, PropertySymbol)
-                If p IsNot Nothing AndAlso p.ParameterTypes.Length > 0 Then result.Add(p)
+                If p IsNot Nothing AndAlso p.ParameterTypes.Length > 0 AndAlso Not result.GetRange(0, found).Exists(Function(q) SameTypes(q.ParameterTypes, p.ParameterTypes)) Then result.Add(CompleteOverride(p, level))
             Next
-            If result.Count > 0 Then Exit For
         Next
         Return result
     End Function
