@@ -111,6 +111,18 @@ Partial Public Class LanguageCompiler
         Return DirectCast(f.Info, FieldInfo)
     End Function
 
+    ''' <summary>Is <paramref name="target"/> <paramref name="t"/> or one of its type arguments or element types, at any depth?</summary>
+    Private Shared Function Mentions(ByVal t As Type, ByVal target As Type) As Boolean
+        If t Is target Then Return True
+        If t.HasElementType Then Return Mentions(t.GetElementType(), target)
+        If TypeOf t Is ConstructedType Then
+            For Each a As Type In t.GetGenericArguments()
+                If Mentions(a, target) Then Return True
+            Next
+        End If
+        Return False
+    End Function
+
     Private Sub DefineType(ByVal t As SourceType)
         If t.Builder IsNot Nothing Then Return
         Dim enclosing As SourceType = TryCast(t.DeclaringType, SourceType)
@@ -118,7 +130,9 @@ Partial Public Class LanguageCompiler
         If TypeOf t.BaseType Is SourceType Then DefineType(DirectCast(t.BaseType, SourceType))
         DefineTypesUsedBy(t)
         If t.Builder IsNot Nothing Then Return
-        Dim parent As Type = If(t.Kind = TypeKind.Interface OrElse t.GenericParameters IsNot Nothing, Nothing, ClrType(t.BaseType))
+        ' a base made of the type itself (class User : Entity<User>) is set once the builder exists
+        Dim selfBased As Boolean = t.GenericParameters Is Nothing AndAlso t.BaseType IsNot Nothing AndAlso Mentions(t.BaseType, t)
+        Dim parent As Type = If(t.Kind = TypeKind.Interface OrElse t.GenericParameters IsNot Nothing OrElse selfBased, Nothing, ClrType(t.BaseType))
         Dim attrs As TypeAttributes = t.Attributes
         If t.Kind = TypeKind.Struct Then attrs = attrs Or TypeAttributes.SequentialLayout
         If enclosing IsNot Nothing Then
@@ -127,6 +141,7 @@ Partial Public Class LanguageCompiler
             t.Builder = _module.DefineType(t.FullName, attrs, parent)
         End If
         DefineTypeParameters(t)
+        If selfBased Then t.Builder.SetParent(ClrType(t.BaseType))
         For Each i As Type In t.Interfaces
             If TypeOf i Is SourceType Then DefineType(DirectCast(i, SourceType))
             t.Builder.AddInterfaceImplementation(ClrType(i))
