@@ -19,6 +19,9 @@ Partial Public Class LanguageCompiler
         For Each t As SourceType In _context.Types
             DefineType(t)
         Next
+        For Each t As SourceType In _deferredParents
+            t.Builder.SetParent(ClrType(t.BaseType))
+        Next
         For Each t As SourceType In _context.Types
             _typeMap = TypeMapOf(t)
             DefineMembers(t)
@@ -111,28 +114,34 @@ Partial Public Class LanguageCompiler
         Return DirectCast(f.Info, FieldInfo)
     End Function
 
-    ''' <summary>Is <paramref name="target"/> <paramref name="t"/> or one of its type arguments or element types, at any depth?</summary>
-    Private Shared Function Mentions(ByVal t As Type, ByVal target As Type) As Boolean
-        If t Is target Then Return True
-        If t.HasElementType Then Return Mentions(t.GetElementType(), target)
+    Private _defining As New HashSet(Of SourceType)
+    Private _deferredParents As New List(Of SourceType)
+
+    ''' <summary>Is the type, or a type it is made of, a declared type not defined yet?</summary>
+    Private Shared Function Undefined(ByVal t As Type) As Boolean
+        If TypeOf t Is SourceType Then Return DirectCast(t, SourceType).Builder Is Nothing
+        If t.HasElementType Then Return Undefined(t.GetElementType())
         If TypeOf t Is ConstructedType Then
+            If Undefined(t.GetGenericTypeDefinition()) Then Return True
             For Each a As Type In t.GetGenericArguments()
-                If Mentions(a, target) Then Return True
+                If Undefined(a) Then Return True
             Next
         End If
         Return False
     End Function
 
     Private Sub DefineType(ByVal t As SourceType)
-        If t.Builder IsNot Nothing Then Return
+        If t.Builder IsNot Nothing OrElse _defining.Contains(t) Then Return
+        _defining.Add(t)
         Dim enclosing As SourceType = TryCast(t.DeclaringType, SourceType)
         If enclosing IsNot Nothing Then DefineType(enclosing)
         If TypeOf t.BaseType Is SourceType Then DefineType(DirectCast(t.BaseType, SourceType))
         DefineTypesUsedBy(t)
         If t.Builder IsNot Nothing Then Return
-        ' a base made of the type itself (class User : Entity<User>) is set once the builder exists
-        Dim selfBased As Boolean = t.GenericParameters Is Nothing AndAlso t.BaseType IsNot Nothing AndAlso Mentions(t.BaseType, t)
-        Dim parent As Type = If(t.Kind = TypeKind.Interface OrElse t.GenericParameters IsNot Nothing OrElse selfBased, Nothing, ClrType(t.BaseType))
+        ' a base made of types not defined yet (class User : Entity<User>) is set once all are defined
+        Dim deferred As Boolean = t.GenericParameters Is Nothing AndAlso t.Kind <> TypeKind.Interface AndAlso t.BaseType IsNot Nothing AndAlso Undefined(t.BaseType)
+        If deferred Then _deferredParents.Add(t)
+        Dim parent As Type = If(t.Kind = TypeKind.Interface OrElse t.GenericParameters IsNot Nothing OrElse deferred, Nothing, ClrType(t.BaseType))
         Dim attrs As TypeAttributes = t.Attributes
         If t.Kind = TypeKind.Struct Then attrs = attrs Or TypeAttributes.SequentialLayout
         If enclosing IsNot Nothing Then
@@ -141,7 +150,6 @@ Partial Public Class LanguageCompiler
             t.Builder = _module.DefineType(t.FullName, attrs, parent)
         End If
         DefineTypeParameters(t)
-        If selfBased Then t.Builder.SetParent(ClrType(t.BaseType))
         For Each i As Type In t.Interfaces
             If TypeOf i Is SourceType Then DefineType(DirectCast(i, SourceType))
             t.Builder.AddInterfaceImplementation(ClrType(i))

@@ -758,7 +758,11 @@ Partial Public Class LanguageCompiler
             If t.GenericParameters(i).DeclaringType Is t AndAlso t.GenericParameters(i).Method Is Nothing Then t.GenericParameters(i).Builder = builders(i) Else map(t.GenericParameters(i)) = builders(i)
         Next
         If map.Count > 0 Then _typeMaps(t) = map
-        If t.Kind <> TypeKind.Interface Then t.Builder.SetParent(ClrType(t.BaseType))
+        If t.Kind <> TypeKind.Interface AndAlso Undefined(t.BaseType) Then
+            _deferredParents.Add(t)
+        ElseIf t.Kind <> TypeKind.Interface Then
+            t.Builder.SetParent(ClrType(t.BaseType))
+        End If
     End Sub
 
     ''' <summary>The map of a type whose type parameters stand for others (Nothing for the rest).</summary>
