@@ -36,6 +36,8 @@ Partial Public Class LanguageCompiler
     Private _tryDepth As Integer
     Private _catchDepth As Integer
     Private _finallyDepth As Integer
+    ''' <summary>The statement being checked cannot be reached (an unreachable break does not make its loop's or switch's end reachable).</summary>
+    Private _unreachable As Boolean
     ''' <summary>What code generation needs beside the tree: locals of declarators, foreach/switch info, constructor initializers.</summary>
     Private _info As New Dictionary(Of Object, Object)
     ''' <summary>The arithmetic nodes that stand in a checked context.</summary>
@@ -66,6 +68,7 @@ Partial Public Class LanguageCompiler
         _checked = UnitChecked(scope)
         _flow.Clear()
         _tryDepth = 0 : _catchDepth = 0 : _finallyDepth = 0
+        _unreachable = False
     End Sub
 
     Private Sub CheckType(ByVal t As SourceType)
@@ -227,10 +230,13 @@ Partial Public Class LanguageCompiler
     Private Function CheckStatements(ByVal statements As IEnumerable) As Boolean
         Dim reachable As Boolean = True
         If statements Is Nothing Then Return True
+        Dim outer As Boolean = _unreachable
         For Each s As IStatement In statements
+            _unreachable = If(TypeOf s Is LabeledStatement, False, outer OrElse Not reachable)
             Dim r As Boolean = CheckStatement(s)
             reachable = If(TypeOf s Is LabeledStatement, r, reachable AndAlso r)
         Next
+        _unreachable = outer
         Return reachable
     End Function
 
@@ -318,7 +324,7 @@ Partial Public Class LanguageCompiler
         ElseIf TypeOf s Is BreakStatement OrElse TypeOf s Is ContinueStatement Then
             For i As Integer = _flow.Count - 1 To 0 Step -1
                 If _flow(i).IsLoop OrElse TypeOf s Is BreakStatement Then
-                    If TypeOf s Is BreakStatement Then _flow(i).HasBreak = True
+                    If TypeOf s Is BreakStatement AndAlso Not _unreachable Then _flow(i).HasBreak = True
                     _info(s) = _flow(i)
                     If _finallyDepth > 0 Then ReportError(s, "Control cannot leave the body of a finally clause")
                     Return False

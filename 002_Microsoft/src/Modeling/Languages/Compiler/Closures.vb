@@ -169,7 +169,7 @@ Partial Public Class LanguageCompiler
             s.FileName = r.FileName : s.StartLine = r.StartLine : s.StartColumn = r.StartColumn : s.EndLine = r.EndLine : s.EndColumn = r.EndColumn
             e.Body.Statements(0) = s
         End If
-        Dim saved As Object() = {_method, _scope, _flow, _tryDepth, _catchDepth, _finallyDepth, _currentClosure}
+        Dim saved As Object() = {_method, _scope, _flow, _tryDepth, _catchDepth, _finallyDepth, _currentClosure, _unreachable}
         Dim scope As New Scope(_scope)
         _closureScopes(scope) = ci
         Dim parameters As New List(Of ParameterSymbol)
@@ -193,14 +193,14 @@ Partial Public Class LanguageCompiler
         _method = ci.Method
         _scope = scope
         _flow = New List(Of FlowTarget)
-        _tryDepth = 0 : _catchDepth = 0 : _finallyDepth = 0
+        _tryDepth = 0 : _catchDepth = 0 : _finallyDepth = 0 : _unreachable = False
         _currentClosure = ci
         Dim reachable As Boolean
         Try
             reachable = CheckStatement(e.Body)
         Finally
             _method = DirectCast(saved(0), MethodSymbol) : _scope = DirectCast(saved(1), Scope) : _flow = DirectCast(saved(2), List(Of FlowTarget))
-            _tryDepth = CInt(saved(3)) : _catchDepth = CInt(saved(4)) : _finallyDepth = CInt(saved(5)) : _currentClosure = DirectCast(saved(6), ClosureInfo)
+            _tryDepth = CInt(saved(3)) : _catchDepth = CInt(saved(4)) : _finallyDepth = CInt(saved(5)) : _currentClosure = DirectCast(saved(6), ClosureInfo) : _unreachable = CBool(saved(7))
             If _scope.Locals IsNot Nothing Then
                 _scope.NestedNames.UnionWith(scope.Locals.Keys)
                 _scope.NestedNames.UnionWith(scope.NestedNames)
