@@ -389,6 +389,11 @@ Partial Public Class CSharpProvider
                 leftType = lt : rightType = rt
                 Return GetType(Boolean)
             End If
+            ' string equality through a user-defined implicit conversion to string
+            If (l Is GetType(String) OrElse r Is GetType(String)) AndAlso Implicit(l, left, GetType(String)) AndAlso Implicit(r, right, GetType(String)) Then
+                leftType = GetType(String) : rightType = GetType(String)
+                Return GetType(Boolean)
+            End If
             ' a value of a type parameter not known to be a value type compared with null: boxed (false for a value)
             If (IsNull(left) AndAlso r.IsGenericParameter AndAlso Not r.IsValueType) OrElse (IsNull(right) AndAlso l.IsGenericParameter AndAlso Not l.IsValueType) Then
                 leftType = GetType(Object) : rightType = GetType(Object)

@@ -499,6 +499,15 @@ Partial Public Class LanguageCompiler
     Private Function CheckSwitch(ByVal s As SwitchStatement) As Boolean
         If Not Check(s.Expression) Then Return True
         Dim t As Type = ResultOf(s.Expression)
+        If t IsNot Nothing AndAlso Not (CSharpProvider.IsIntegral(CSharpProvider.LiftedUnderlying(t)) OrElse CSharpProvider.LiftedUnderlying(t).IsEnum OrElse t Is GetType(String)) Then
+            ' the one user-defined implicit conversion of the value to an integral type or string
+            Dim found As New List(Of Type)
+            For Each g As Type In New Type() {GetType(SByte), GetType(Byte), GetType(Short), GetType(UShort), GetType(Integer), GetType(UInteger), GetType(Long), GetType(ULong), GetType(Char), GetType(String)}
+                Dim m As MethodSymbol = FindUserConversion(t, g, False)
+                If m IsNot Nothing AndAlso m.ReturnType Is g Then found.Add(g)
+            Next
+            If found.Count = 1 AndAlso Coerce(s.Expression, found(0)) Then t = found(0)
+        End If
         Dim nullable As Type = t
         t = CSharpProvider.LiftedUnderlying(t) ' a nullable value: case null, and the cases compared with its value
         If t Is Nothing OrElse Not (CSharpProvider.IsIntegral(t) OrElse t.IsEnum OrElse t Is GetType(String)) Then

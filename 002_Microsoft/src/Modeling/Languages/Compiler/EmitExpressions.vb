@@ -648,7 +648,7 @@ Partial Public Class LanguageCompiler
             Return
         End If
         Dim names As String() = {"", "op_Addition", "op_Subtraction", "op_Multiply", "op_Division", "op_Modulus", "", "", "op_LessThan", "op_GreaterThan", "op_LessThanOrEqual", "op_GreaterThanOrEqual", "op_Equality", "op_Inequality"}
-        If (lt Is GetType(Decimal) OrElse lt Is GetType(String)) AndAlso op < names.Length AndAlso names(op) <> "" Then
+        If (lt Is GetType(Decimal) OrElse (lt Is GetType(String) AndAlso rt Is GetType(String))) AndAlso op < names.Length AndAlso names(op) <> "" Then
             _il.Emit(OpCodes.Call, lt.GetMethod(names(op), New Type() {lt, lt}))
             Return
         End If

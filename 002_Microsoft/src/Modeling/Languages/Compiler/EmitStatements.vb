@@ -272,7 +272,7 @@ Partial Public Class LanguageCompiler
     Private _currentSwitch As Object
 
     Private Sub EmitSwitch(ByVal s As SwitchStatement)
-        Dim t As Type = ResultOf(s.Expression)
+        Dim t As Type = FinalType(DirectCast(s.Expression, Expression))
         Dim value As LocalBuilder = _il.DeclareLocal(ClrType(t))
         EmitExpr(s.Expression)
         _il.Emit(OpCodes.Stloc, value)
