@@ -336,8 +336,8 @@ Partial Public Class LanguageCompiler
                 container = DirectCast(c.Symbol, Type)
             Else
                 If Not IsValue(c) Then Return False
-                If c.ResultType Is Nothing Then
-                    ReportError(e, "Operator '.' cannot be applied to this operand")
+                If c.ResultType Is Nothing OrElse c.ResultType Is GetType(Void) Then
+                    ReportError(e, "Operator '.' cannot be applied to " & If(c.ResultType Is Nothing, "this operand", "operand of type 'void'"))
                     Return False
                 End If
                 container = If(c.ResultType.IsPointer, c.ResultType.GetElementType(), c.ResultType)
@@ -649,13 +649,19 @@ Partial Public Class LanguageCompiler
     End Function
 
     ''' <summary>Checks the elements of "{ ... }" against the array type, nested per dimension; constant sizes must match.</summary>
-    Private Function CheckArrayInitializer(ByVal init As ArrayInitializer, ByVal t As Type, ByVal sizes As List(Of IExpression), ByVal dimension As Integer) As Boolean
+    Private Function CheckArrayInitializer(ByVal init As ArrayInitializer, ByVal t As Type, ByVal sizes As List(Of IExpression), ByVal dimension As Integer, Optional ByVal lengths As Integer() = Nothing) As Boolean
         init.ResultType = t
         Dim ok As Boolean = True
         Dim rank As Integer = t.GetArrayRank()
         Dim count As Integer = If(init.Elements Is Nothing, 0, init.Elements.Count)
+        ' without sizes, the nested initializers of a dimension are as long as its first one
+        If lengths Is Nothing Then lengths = CType(Array.CreateInstance(GetType(Integer), rank), Integer())
+        If sizes Is Nothing AndAlso dimension > 0 AndAlso lengths(dimension) = 0 Then lengths(dimension) = count + 1
         If sizes IsNot Nothing AndAlso DirectCast(sizes(dimension), Expression).IsConstant AndAlso Convert.ToInt64(DirectCast(sizes(dimension), Expression).ConstantValue) <> count Then
             ReportError(init, "An array initializer of length '" & Convert.ToString(DirectCast(sizes(dimension), Expression).ConstantValue) & "' is expected")
+            ok = False
+        ElseIf sizes Is Nothing AndAlso dimension > 0 AndAlso lengths(dimension) <> count + 1 Then
+            ReportError(init, "An array initializer of length '" & (lengths(dimension) - 1) & "' is expected")
             ok = False
         End If
         If init.Elements Is Nothing Then Return ok
@@ -665,7 +671,7 @@ Partial Public Class LanguageCompiler
                     ReportError(el, "A nested array initializer is expected")
                     ok = False
                 Else
-                    ok = CheckArrayInitializer(DirectCast(el, ArrayInitializer), t, sizes, dimension + 1) AndAlso ok
+                    ok = CheckArrayInitializer(DirectCast(el, ArrayInitializer), t, sizes, dimension + 1, lengths) AndAlso ok
                 End If
             ElseIf TypeOf el Is ArrayInitializer Then
                 ReportError(el, "Array initializers can only be used in a variable or field initializer. Try using a new expression instead.")
