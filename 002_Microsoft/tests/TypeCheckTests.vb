@@ -29,6 +29,7 @@ Public Class TypeCheckTests
             "  void J(int a, long b) { } void J(long a, int b) { }" & vbLf &
             "  void K() { Undefined u = null; int y = zz; string s = 5; J(1); J(1, 2); }" & vbLf &
             "  void L() { { int w = 1; } int w = 2; }" & vbLf &
+            "  C(int q) : this(q) { }" & vbLf &
             "  void R() { int[,] g = { { 1 }, { 1, 2 } }; J(1, 2L).ToString(); }" & vbLf &
             "  struct V { public int X; } V Pv { get { return new V(); } } void Q() { Pv.X = 1; }" & vbLf &
             "}")
@@ -42,9 +43,10 @@ Public Class TypeCheckTests
                                         "(8,60): error: No overload for method 'J' matches the arguments (int)",
                                         "(8,66): error: The call is ambiguous between the overloads of 'J' for the arguments (int, int)",
                                         "(9,33): error: A local variable named 'w' cannot be declared in this scope because it would give a different meaning to 'w', which is used in a child scope",
-                                        "(10,34): error: An array initializer of length '1' is expected",
-                                        "(10,46): error: Operator '.' cannot be applied to operand of type 'void'",
-                                        "(11,74): error: Cannot modify the return value of 'C.Pv' because it is not a variable",
+                                        "(10,12): error: Constructor 'C(int)' cannot call itself",
+                                        "(11,34): error: An array initializer of length '1' is expected",
+                                        "(11,46): error: Operator '.' cannot be applied to operand of type 'void'",
+                                        "(12,74): error: Cannot modify the return value of 'C.Pv' because it is not a variable",
                                         "(4,7): error: 'C' does not implement interface member 'I.M()'",
                                         "(4,7): error: 'C' does not implement inherited abstract member 'A.F()'"}
             Assert.Contains(file & expected, r.Item3)

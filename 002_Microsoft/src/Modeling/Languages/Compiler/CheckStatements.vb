@@ -196,6 +196,7 @@ Partial Public Class LanguageCompiler
         Dim hidden As List(Of MethodSymbol) = Nothing
         Dim ctor As MethodSymbol = ResolveCall(AccessibleConstructors(target, hidden), Nothing, args, at, MemberSymbol.TypeName(target), Nothing, hidden)
         _isStatic = False
+        If ctor Is m Then ReportError(at, "Constructor '" & m.Signature() & "' cannot call itself")
         If ctor IsNot Nothing Then _info(m) = ctor
     End Sub
 
