@@ -122,6 +122,11 @@ Partial Public Class CSharpProvider
         End If
         Dim ln As Boolean = IsNullable(l), rn As Boolean = IsNullable(r)
         If Not (ln OrElse rn) OrElse op = PrimitiveOperator.LogicAnd OrElse op = PrimitiveOperator.LogicOr Then Return Nothing
+        If (op = PrimitiveOperator.Equals OrElse op = PrimitiveOperator.NotEquals) AndAlso ((ln AndAlso IsNull(right)) OrElse (rn AndAlso IsNull(left))) Then
+            ' any nullable compared with null (T? of a type parameter, a struct without ==)
+            leftType = If(ln, l, r) : rightType = leftType
+            Return GetType(Boolean)
+        End If
         Dim lu As Type = If(ln, NullableUnderlying(l), l)
         Dim ru As Type = If(rn, NullableUnderlying(r), r)
         If IsNull(left) Then lu = ru

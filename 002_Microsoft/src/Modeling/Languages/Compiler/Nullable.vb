@@ -82,7 +82,14 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>The operator on the two values: predefined, or a call of the user-defined operator.</summary>
     Private Sub EmitLiftedCore(ByVal op As PrimitiveOperator, ByVal lu As Type, ByVal ru As Type, ByVal result As Type, ByVal checked As Boolean, ByVal user As MethodSymbol)
-        If user IsNot Nothing Then _il.Emit(OpCodes.Call, ClrMethod(user)) Else EmitOperator(op, lu, ru, result, checked)
+        If user IsNot Nothing Then
+            _il.Emit(OpCodes.Call, ClrMethod(user))
+        ElseIf (op = PrimitiveOperator.Equals OrElse op = PrimitiveOperator.NotEquals) AndAlso CSharpProvider.NumericCode(CSharpProvider.Underlying(lu)) = TypeCode.Empty AndAlso lu IsNot GetType(Boolean) AndAlso Not lu.IsEnum Then
+            ' a comparison with null of a type without ==: its values are never compared
+            _il.Emit(OpCodes.Pop) : _il.Emit(OpCodes.Pop) : _il.Emit(OpCodes.Ldc_I4_0)
+        Else
+            EmitOperator(op, lu, ru, result, checked)
+        End If
     End Sub
 
     ''' <summary>A method of a nullable type (HasValue, GetValueOrDefault, Value) as the IL calls it.</summary>
