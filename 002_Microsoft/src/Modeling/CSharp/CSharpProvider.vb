@@ -315,6 +315,7 @@ Partial Public Class CSharpProvider
                 Return Nothing
             Case PrimitiveOperator.LeftShift, PrimitiveOperator.RightShift
                 Dim t As Type = PromoteUnary(PrimitiveOperator.Plus, UserNumeric(l, left))
+                If (t Is Nothing OrElse Not IsIntegral(t) OrElse Not Implicit(r, right, GetType(Integer))) AndAlso (IsNullable(l) OrElse IsNullable(r)) Then Return DeclaredBinaryOperator(op, left, right, leftType, rightType)
                 If t Is Nothing OrElse Not IsIntegral(t) OrElse Not Implicit(r, right, GetType(Integer)) Then Return Nothing
                 leftType = t : rightType = GetType(Integer)
                 Return t
