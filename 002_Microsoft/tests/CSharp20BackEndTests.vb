@@ -39,9 +39,9 @@ Public Class CSharp20BackEndTests
             "  static string W(int? x) { switch (x) { case 0: return ""z""; case null: return ""n""; default: return ""d""; } }" & vbLf &
             "  static void Main() { Complex a = new Complex(1, 2); Complex b = 3.5; Complex c = a + b; c += 1; Console.WriteLine(c + "" "" + (c == new Complex(5.5, 2)) + "" "" + (a != c) + "" "" + -a + (double)c);" & vbLf &
             "    Complex? cn = a, cz = null; int? x = 5, y = null; long? l = x; x++; Console.WriteLine(S(x + y) + "" "" + S(x * 2) + "" "" + (y ?? -1) + "" "" + (x ?? 0) + "" "" + (l + 1) + "" "" + S(-y));" & vbLf &
-            "    Console.WriteLine((x > 3) + "" "" + (y > 3) + "" "" + (y == null) + "" "" + (x != null) + "" "" + (x == 6) + "" "" + (int)x + (object)y + (y == x) + S((object)x as int?) + S((object)""s"" as int?) + (cn + cn) + (cn == cz) + (cz + cn) + (-cn) + (x << 2) + (y >> 1));" & vbLf &
+            "    Console.WriteLine((x > 3) + "" "" + (y > 3) + "" "" + (y == null) + "" "" + (x != null) + "" "" + (x == 6) + "" "" + (int)x + (object)y + (y == x) + S((object)x as int?) + S((object)""s"" as int?) + (cn + cn) + (cn == cz) + (cz + cn) + (-cn) + (x << 2) + (y >> 1) + (y ?? 2.5) + (x ?? 0.5));" & vbLf &
             "    Clock k = new Clock(); k.Tick += OnTick; k.Fire(); k.Tick -= OnTick; k.Fire(); Console.WriteLine(new DateTime(2020, 1, 2) - new DateTime(2020, 1, 1) + W(null) + W(0) + W(7)); } }")
-        Assert.Equal("(5.5, 2) True True (-1, -2)5.5" & vbLf & "null 12 -1 6 6 null" & vbLf & "True False True True True 6False6null(2, 4)False(-1, -2)24" & vbLf & "add;tick;1.00:00:00nzd" & vbLf & "exit 0", output)
+        Assert.Equal("(5.5, 2) True True (-1, -2)5.5" & vbLf & "null 12 -1 6 6 null" & vbLf & "True False True True True 6False6null(2, 4)False(-1, -2)242.56" & vbLf & "add;tick;1.00:00:00nzd" & vbLf & "exit 0", output)
     End Sub
 
     <Fact>

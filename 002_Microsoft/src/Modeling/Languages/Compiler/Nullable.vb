@@ -20,6 +20,11 @@ Partial Public Class LanguageCompiler
         If _provider.Implicit(r.ResultType, r, u) Then
             Coerce(r, u)
             c.ResultType = u
+        ElseIf _provider.Implicit(r.ResultType, r, l) Then
+            Coerce(r, l)
+            c.ResultType = l
+        ElseIf r.ResultType IsNot Nothing AndAlso CSharpProvider.ImplicitType(u, r.ResultType) Then
+            c.ResultType = r.ResultType ' int? ?? double: the value converted to double
         ElseIf Coerce(r, l) Then
             c.ResultType = l
         Else
@@ -222,7 +227,12 @@ Partial Public Class LanguageCompiler
         _il.Emit(OpCodes.Stloc, tmp)
         EmitNullableCall(tmp, l, "get_HasValue")
         _il.Emit(OpCodes.Brfalse, useRight)
-        If c.ResultType Is l Then _il.Emit(OpCodes.Ldloc, tmp) Else EmitNullableCall(tmp, l, "GetValueOrDefault")
+        If c.ResultType Is l Then
+            _il.Emit(OpCodes.Ldloc, tmp)
+        Else
+            EmitNullableCall(tmp, l, "GetValueOrDefault")
+            EmitConvert(CSharpProvider.NullableUnderlying(l), c.ResultType, False)
+        End If
         _il.Emit(OpCodes.Br, done)
         _il.MarkLabel(useRight)
         EmitExpr(c.Right)
