@@ -79,7 +79,11 @@ Partial Public Class LanguageCompiler
             Dim scope As Scope = Nothing
             If Not _memberScopes.TryGetValue(m, scope) Then scope = t.Scopes(0)
             Dim md As ModifiedDeclaration = TryCast(m.Declaration, ModifiedDeclaration)
+            If TypeOf m.Declaration Is MethodDeclaration Then md = DirectCast(m.Declaration, MethodDeclaration).Header ' a method's attributes are its header's
             If md IsNot Nothing Then CheckAttributes(md.Attributes, scope)
+            For Each a As List(Of AttributeSection) In ParameterAttributeSections(m.Declaration)
+                CheckAttributes(a, scope)
+            Next
             If TypeOf m Is FieldSymbol Then
                 Dim f As FieldSymbol = DirectCast(m, FieldSymbol)
                 If f.IsConstant Then
@@ -682,6 +686,20 @@ Partial Public Class LanguageCompiler
     End Function
 
     ''' <summary>Binds the attributes of a declaration: the attribute class, its constructor and constant arguments.</summary>
+    ''' <summary>The attributes of each parameter of a method declaration, in order (none for other declarations).</summary>
+    Friend Shared Function ParameterAttributeSections(ByVal declaration As Object) As List(Of List(Of AttributeSection))
+        Dim result As New List(Of List(Of AttributeSection))
+        Dim d As MethodDeclaration = TryCast(declaration, MethodDeclaration)
+        If d Is Nothing OrElse d.Header.Parameters Is Nothing Then Return result
+        If d.Header.Parameters.Parameters IsNot Nothing Then
+            For Each p As FixedParameter In d.Header.Parameters.Parameters
+                result.Add(p.Attributes)
+            Next
+        End If
+        If d.Header.Parameters.ParameterArray IsNot Nothing Then result.Add(d.Header.Parameters.ParameterArray.Attributes)
+        Return result
+    End Function
+
     Private Sub CheckAttributes(ByVal sections As List(Of AttributeSection), ByVal scope As Scope)
         If sections Is Nothing Then Return
         For Each section As AttributeSection In sections

@@ -22,16 +22,23 @@ Partial Public Class LanguageCompiler
         For Each t As SourceType In _deferredParents
             t.Builder.SetParent(ClrType(t.BaseType))
         Next
-        For Each t As SourceType In _context.Types
+        ' Mono encodes an attribute argument of a declared enum type only once the enum is created: the
+        ' members of top-level enums and attribute classes first, then those enums (with their attributes) are created
+        Dim early As List(Of SourceType) = _context.Types.FindAll(Function(e) e.Kind = TypeKind.Enum AndAlso e.DeclaringType Is Nothing)
+        Dim first As List(Of SourceType) = _context.Types.FindAll(Function(e) early.Contains(e) OrElse CSharpProvider.DerivesFrom(e, GetType(Attribute)))
+        For Each t As SourceType In first.Concat(_context.Types.FindAll(Function(e) Not first.Contains(e)))
             _typeMap = TypeMapOf(t)
             DefineMembers(t)
+            If first.Count = 0 OrElse t Is first(first.Count - 1) Then
+                For Each en As SourceType In early
+                    ApplyTypeAttributes(en)
+                    CreateType(en)
+                Next
+            End If
         Next
         _typeMap = Nothing
         For Each t As SourceType In _context.Types
-            If t.Declarations.Count = 0 Then Continue For
-            For Each b As CustomAttributeBuilder In AttributeBuilders(t.Declarations(0).Attributes)
-                t.Builder.SetCustomAttribute(b)
-            Next
+            If Not early.Contains(t) Then ApplyTypeAttributes(t)
         Next
         For Each t As SourceType In _context.Types
             ListType(t)
@@ -156,6 +163,26 @@ Partial Public Class LanguageCompiler
         Next
     End Sub
 
+    ''' <summary>The value of an array argument of an attribute (new int[] { 1, 2 }): its constant elements.</summary>
+    Private Function AttributeArray(ByVal e As ArrayCreationExpression) As Array
+        Dim el As Type = e.ResultType.GetElementType()
+        Dim items As List(Of IExpression) = If(e.Initializer.Elements, New List(Of IExpression))
+        Dim result As Array = Array.CreateInstance(ClrType(el), items.Count)
+        For i As Integer = 0 To items.Count - 1
+            Dim x As Expression = DirectCast(items(i), Expression)
+            Dim v As Object = If(TypeOf x Is TypeofExpression, ClrType(DirectCast(x.Symbol, Type)), CSharpProvider.ConvertConstant(x.ConstantValue, el, False, True))
+            result.SetValue(If(el.IsEnum AndAlso v IsNot Nothing, [Enum].ToObject(ClrType(el), v), v), i)
+        Next
+        Return result
+    End Function
+
+    Private Sub ApplyTypeAttributes(ByVal t As SourceType)
+        If t.Declarations.Count = 0 Then Return
+        For Each b As CustomAttributeBuilder In AttributeBuilders(t.Declarations(0).Attributes)
+            t.Builder.SetCustomAttribute(b)
+        Next
+    End Sub
+
     Private Sub CreateType(ByVal t As SourceType)
         If _created.Contains(t) Then Return
         _created.Add(t)
@@ -267,6 +294,12 @@ Partial Public Class LanguageCompiler
         For i As Integer = 0 To m.ParameterNames.Length - 1
             Dim pb As ParameterBuilder = mb.DefineParameter(i + 1, If(m.ParameterModes(i) = VariableProperty.Out, ParameterAttributes.Out, ParameterAttributes.None), m.ParameterNames(i))
             If m.HasParamArray AndAlso i = m.ParameterNames.Length - 1 Then pb.SetCustomAttribute(New CustomAttributeBuilder(GetType(ParamArrayAttribute).GetConstructor(Type.EmptyTypes), New Object() {}))
+            Dim own As List(Of List(Of AttributeSection)) = ParameterAttributeSections(m.Declaration)
+            If i < own.Count Then
+                For Each b As CustomAttributeBuilder In AttributeBuilders(own(i))
+                    pb.SetCustomAttribute(b)
+                Next
+            End If
         Next
         Dim d As MethodDeclaration = TryCast(m.Declaration, MethodDeclaration)
         If d IsNot Nothing Then
@@ -299,6 +332,7 @@ Partial Public Class LanguageCompiler
                         Dim target As Type = If(x.ConvertedType, x.ResultType)
                         If x.IsConstant Then v = CSharpProvider.ConvertConstant(v, target, False, True)
                         If x.IsConstant AndAlso target IsNot Nothing AndAlso target.IsEnum AndAlso Not TypeOf target Is SourceType Then v = [Enum].ToObject(target, v)
+                        If TypeOf x Is ArrayCreationExpression AndAlso DirectCast(x, ArrayCreationExpression).Initializer IsNot Nothing Then v = AttributeArray(DirectCast(x, ArrayCreationExpression))
                         If arg.Key Is Nothing Then
                             positional.Add(v)
                         Else
