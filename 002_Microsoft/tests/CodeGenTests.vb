@@ -100,7 +100,7 @@ Public Class CodeGenTests
             "  public override string ToString() { return Name + ""("" + Area() + "")""; } public static int Count { get { return count; } } }" & vbLf &
             "class Circle : Shape { double r; public Circle(double r) : base() { this.r = r; } public override double Area() { return 3 * r * r; } public override string Name { get { return ""circle""; } } }" & vbLf &
             "sealed class Rect : Shape { double w, h; public Rect(double w, double h) { this.w = w; this.h = h; } public Rect(double s) : this(s, s) { } public override double Area() { return w * h; } }" & vbLf &
-            "struct Point { public int X, Y; public Point(int x, int y) { X = x; Y = y; } public void Move(int d) { X += d; } public override string ToString() { return X + "","" + Y; } }" & vbLf &
+            "struct Point { public int X, Y; public Point(int x, int y) { X = x; Y = y; } public Point(int v) : this(v, v + 1) { } public Point(string s) : this() { Y = s.Length; } public void Move(int d) { X += d; } public override string ToString() { return X + "","" + Y; } }" & vbLf &
             "enum Color { Red, Green = 5, Blue }" & vbLf &
             "class VBag { string[] d = new string[2]; public virtual string this[int i] { get { return d[i]; } set { d[i] = value; } } public string this[string k] { get { return k; } } public virtual int N { get { return 1; } set { } } }" & vbLf &
             "class VBag2 : VBag { public override string this[int i] { get { return ""<"" + base[i] + "">""; } } public override int N { get { return base.N + 1; } } }" & vbLf &
@@ -111,8 +111,8 @@ Public Class CodeGenTests
             "    foreach (IShape s in all) Console.WriteLine(s.Name + "" "" + s);" & vbLf &
             "    Console.WriteLine(Shape.Count); Point p = new Point(1, 2); p.Move(5); p.X++; Point[] ps = new Point[2]; ps[1].Move(8);" & vbLf &
             "    Bag b = new Bag(); b[2] = 42; b[2] += 1; Console.WriteLine(p + "" "" + ps[1] + "" "" + b[2]);" & vbLf &
-            "    Console.WriteLine(D(Color.Red) + D(Color.Green) + D(Color.Blue) + Color.Blue + args.Length); global::System.Console.WriteLine(new Ring()); VBag2 vb = new VBag2(); vb[0] = ""v""; vb.N = 5; Console.WriteLine(vb[0] + vb[""k""] + vb.N); return 3; } } }")
-        Assert.Equal("circle circle(12)" & vbLf & "shape shape(16)" & vbLf & "102" & vbLf & "7,2 8,0 43" & vbLf & "redgreenother6Blue0" & vbLf & "ring circle(3)circle(3)" & vbLf & "<v>k2" & vbLf & "exit 3", output)
+            "    Console.WriteLine(D(Color.Red) + D(Color.Green) + D(Color.Blue) + Color.Blue + args.Length); global::System.Console.WriteLine(new Ring()); VBag2 vb = new VBag2(); vb[0] = ""v""; vb.N = 5; Console.WriteLine(vb[0] + vb[""k""] + vb.N + new Point(4) + new Point(""abc"")); return 3; } } }")
+        Assert.Equal("circle circle(12)" & vbLf & "shape shape(16)" & vbLf & "102" & vbLf & "7,2 8,0 43" & vbLf & "redgreenother6Blue0" & vbLf & "ring circle(3)circle(3)" & vbLf & "<v>k24,50,3" & vbLf & "exit 3", output)
     End Sub
 
     <Fact>

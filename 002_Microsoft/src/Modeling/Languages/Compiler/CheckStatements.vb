@@ -150,7 +150,7 @@ Partial Public Class LanguageCompiler
             _scope.Locals(p.Name) = p
         Next
         m.Parameters = ps
-        If m.IsConstructor AndAlso Not m.IsStatic AndAlso t.Kind = TypeKind.Class Then CheckConstructorInitializer(t, m)
+        If m.IsConstructor AndAlso Not m.IsStatic AndAlso (t.Kind = TypeKind.Class OrElse StructThisArguments(m) > 0) Then CheckConstructorInitializer(t, m)
         If m.Body Is Nothing Then Return
         BeginIterator(m)
         Dim reachable As Boolean = CheckStatement(m.Body)
@@ -186,6 +186,13 @@ Partial Public Class LanguageCompiler
             Next
         End If
         Return False
+    End Function
+
+    ''' <summary>The number of arguments of a constructor's ": this(...)" (-1 when it has none).</summary>
+    Friend Shared Function StructThisArguments(ByVal m As MethodSymbol) As Integer
+        Dim decl As ConstructorDeclaration = TryCast(m.Declaration, ConstructorDeclaration)
+        If decl Is Nothing OrElse decl.Declarator.Initializer Is Nothing OrElse decl.Declarator.Initializer.Kind <> "this" Then Return -1
+        Return If(decl.Declarator.Initializer.Arguments Is Nothing, 0, decl.Declarator.Initializer.Arguments.Count)
     End Function
 
     ''' <summary>": base(...)" or ": this(...)", or the implicit base(): the constructor called, kept for code generation.</summary>

@@ -413,6 +413,10 @@ Partial Public Class LanguageCompiler
                 _il.Emit(OpCodes.Ldarg_0)
                 EmitArguments(ctor, If(init Is Nothing OrElse init.Arguments Is Nothing, New List(Of IExpression), init.Arguments), If(init, CType(m.Declaration, Object)))
                 _il.Emit(OpCodes.Call, ClrMethod(ctor))
+            ElseIf t.Kind = TypeKind.Struct AndAlso StructThisArguments(m) = 0 Then
+                ' a struct's ": this()": all fields zero
+                _il.Emit(OpCodes.Ldarg_0)
+                _il.Emit(OpCodes.Initobj, ClrType(t))
             End If
         End If
         If m.Body IsNot Nothing Then

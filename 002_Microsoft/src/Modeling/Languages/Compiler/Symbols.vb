@@ -185,6 +185,7 @@ Partial Public Class SourceType
                 If Not _members.Exists(Function(m) m.IsStatic AndAlso TypeOf m Is MethodSymbol AndAlso DirectCast(m, MethodSymbol).IsConstructor) Then a = a Or TypeAttributes.BeforeFieldInit
             Case Else
                 a = a Or TypeAttributes.Sealed
+                If _kind = TypeKind.Struct AndAlso Not _members.Exists(Function(m) m.IsStatic AndAlso TypeOf m Is MethodSymbol AndAlso DirectCast(m, MethodSymbol).IsConstructor) Then a = a Or TypeAttributes.BeforeFieldInit
         End Select
         Return a
     End Function
