@@ -111,8 +111,8 @@ Public Class CodeGenTests
             "    foreach (IShape s in all) Console.WriteLine(s.Name + "" "" + s);" & vbLf &
             "    Console.WriteLine(Shape.Count); Point p = new Point(1, 2); p.Move(5); p.X++; Point[] ps = new Point[2]; ps[1].Move(8);" & vbLf &
             "    Bag b = new Bag(); b[2] = 42; b[2] += 1; Console.WriteLine(p + "" "" + ps[1] + "" "" + b[2]);" & vbLf &
-            "    Console.WriteLine(D(Color.Red) + D(Color.Green) + D(Color.Blue) + Color.Blue + args.Length); global::System.Console.WriteLine(new Ring()); VBag2 vb = new VBag2(); vb[0] = ""v""; vb.N = 5; Console.WriteLine(vb[0] + vb[""k""] + vb.N + new Point(4) + new Point(""abc"")); return 3; } } }")
-        Assert.Equal("circle circle(12)" & vbLf & "shape shape(16)" & vbLf & "102" & vbLf & "7,2 8,0 43" & vbLf & "redgreenother6Blue0" & vbLf & "ring circle(3)circle(3)" & vbLf & "<v>k24,50,3" & vbLf & "exit 3", output)
+            "    Console.WriteLine(D(Color.Red) + D(Color.Green) + D(Color.Blue) + Color.Blue + args.Length); global::System.Console.WriteLine(new Ring()); VBag2 vb = new VBag2(); vb[0] = ""v""; vb.N = 5; Point[,] pg = new Point[2, 2]; pg[1, 1].Move(3); Console.WriteLine(vb[0] + vb[""k""] + vb.N + new Point(4) + new Point(""abc"") + pg[1, 1]); return 3; } } }")
+        Assert.Equal("circle circle(12)" & vbLf & "shape shape(16)" & vbLf & "102" & vbLf & "7,2 8,0 43" & vbLf & "redgreenother6Blue0" & vbLf & "ring circle(3)circle(3)" & vbLf & "<v>k24,50,33,0" & vbLf & "exit 3", output)
     End Sub
 
     <Fact>

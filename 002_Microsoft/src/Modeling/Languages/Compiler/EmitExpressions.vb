@@ -293,6 +293,14 @@ Partial Public Class LanguageCompiler
             EmitExpr(a.Target)
             EmitExpr(a.Indexes(0))
             _il.Emit(OpCodes.Ldelema, ClrType(x.ResultType))
+        ElseIf TypeOf x Is ElementAccess AndAlso s Is Nothing AndAlso ResultOf(DirectCast(x, ElementAccess).Target).IsArray Then
+            ' an element of a multi-dimensional array: its address from the array's Address method
+            Dim a As ElementAccess = DirectCast(x, ElementAccess)
+            EmitExpr(a.Target)
+            For Each i As IExpression In a.Indexes
+                EmitExpr(i)
+            Next
+            _il.Emit(OpCodes.Call, ArrayMethod(ResultOf(a.Target), "Address"))
         Else
             Dim t As Type = FinalType(x)
             Dim tmp As LocalBuilder = _il.DeclareLocal(ClrType(t))
