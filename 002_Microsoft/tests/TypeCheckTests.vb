@@ -30,7 +30,7 @@ Public Class TypeCheckTests
             "  void K() { Undefined u = null; int y = zz; string s = 5; J(1); J(1, 2); }" & vbLf &
             "  void L() { { int w = 1; } int w = 2; }" & vbLf &
             "  C(int q) : this(q) { }" & vbLf &
-            "  void R() { int[,] g = { { 1 }, { 1, 2 } }; J(1, 2L).ToString(); }" & vbLf &
+            "  void R() { int[,] g = { { 1 }, { 1, 2 } }; J(1, 2L).ToString(); using (System.IO.StringReader rd = null) { rd = null; } }" & vbLf &
             "  struct V { public int X; } V Pv { get { return new V(); } } void Q() { Pv.X = 1; }" & vbLf &
             "}")
         Dim r = Run(file)
@@ -46,6 +46,7 @@ Public Class TypeCheckTests
                                         "(10,12): error: Constructor 'C(int)' cannot call itself",
                                         "(11,34): error: An array initializer of length '1' is expected",
                                         "(11,46): error: Operator '.' cannot be applied to operand of type 'void'",
+                                        "(11,110): error: The left-hand side of an assignment must be a variable, property or indexer",
                                         "(12,74): error: Cannot modify the return value of 'C.Pv' because it is not a variable",
                                         "(4,7): error: 'C' does not implement interface member 'I.M()'",
                                         "(4,7): error: 'C' does not implement inherited abstract member 'A.F()'"}

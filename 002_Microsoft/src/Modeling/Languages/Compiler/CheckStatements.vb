@@ -613,6 +613,7 @@ Partial Public Class LanguageCompiler
             CheckLocalDeclaration(d)
             For Each v As LocalVariableDeclarator In d.Declarators
                 Dim l As LocalSymbol = DirectCast(_info(v), LocalSymbol)
+                _readOnlyLocals.Add(l) ' a using variable is read-only
                 If v.Initializer Is Nothing Then ReportError(v, "You must provide an initializer in a fixed or using statement declaration")
                 If Not CSharpProvider.ImplicitType(l.Type, GetType(IDisposable)) Then ReportError(d.Type, "'" & MemberSymbol.TypeName(l.Type) & "': type used in a using statement must be implicitly convertible to 'System.IDisposable'")
             Next
