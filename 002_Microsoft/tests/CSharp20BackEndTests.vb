@@ -50,7 +50,7 @@ Public Class CSharp20BackEndTests
             "#define ON" & vbLf & "using System; using System.Collections.Generic;" & vbLf &
             "struct Pt { public int X, Y; }" & vbLf &
             "class C { [System.Diagnostics.Conditional(""ON"")] public static void On(string s) { Console.Write(s); } [System.Diagnostics.Conditional(""OFF"")] public static void Off(string s) { Console.Write(s); } }" & vbLf &
-            "enum Lv { Lo, Hi } class InfoAttribute : Attribute { public Lv L; public int[] N; public InfoAttribute(Lv l) { L = l; } } class At { [Info(Lv.Hi, N = new int[] { 1, 2 })] public void M([Info(Lv.Lo)] int x) { } }" & vbLf &
+            "enum Lv { Lo, Hi } class Nest { public enum Kd { K1, K2 } } class InfoAttribute : Attribute { public Lv L; public int[] N; public Nest.Kd K; public InfoAttribute(Lv l) { L = l; } } class At { [Info(Lv.Hi, N = new int[] { 1, 2 }, K = Nest.Kd.K2)] public void M([Info(Lv.Lo)] int x) { } }" & vbLf &
             "class P { static unsafe int Sum(int[] a) { int s = 0; fixed (int* p = a) { for (int* q = p; q < p + a.Length; q++) s += *q; p[0] = 100; } return s; }" & vbLf &
             "  static int Loop(int n) { int i = 0, sum = 0; top: if (i >= n) goto done; sum += i; i++; goto top; done: return sum; }" & vbLf &
             "  static string Sw(int k) { switch (k) { case 1: goto case 2; case 2: return ""low""; default: return ""high""; } }" & vbLf &
@@ -59,8 +59,8 @@ Public Class CSharp20BackEndTests
             "    Pt pt; pt.X = 1; pt.Y = 2; Pt* pp = &pt; pp->X = 7; pp->Y += pp->X; int n = 5; int* pn = &n; *pn += 1; (*pn)++;" & vbLf &
             "    Console.WriteLine(pt.X + "","" + pt.Y + "" "" + n + "" "" + sizeof(Pt) + "" "" + (pn != null) + "" "" + Loop(5) + Sw(1) + Sw(3));" & vbLf &
             "    List<int> l = new List<int>(); l.Add(1); l.Add(2); int t = 0; interleave (int x in l) { t += x * 10; } interleave { t += 1; t *= 2; } shared { t--; } System.Reflection.MethodInfo mi = typeof(At).GetMethod(""M""); InfoAttribute ia = (InfoAttribute)mi.GetCustomAttributes(false)[0];" & vbLf &
-            "    Console.Write(ia.L + """" + ia.N.Length + ((InfoAttribute)mi.GetParameters()[0].GetCustomAttributes(false)[0]).L + "";""); C.On(""on;""); C.Off(""off;""); System.Diagnostics.Trace.Assert(t++ < 0); Log(""t="" + t + "" "" + Twice(21)); } }")
-        Assert.Equal("10 100" & vbLf & "7,9 7 8 True 10lowhigh" & vbLf & "Hi2Lo;on;t=61 42" & vbLf & "exit 0", output)
+            "    Console.Write(ia.L + """" + ia.N.Length + ((InfoAttribute)mi.GetParameters()[0].GetCustomAttributes(false)[0]).L + ia.K + "";""); C.On(""on;""); C.Off(""off;""); System.Diagnostics.Trace.Assert(t++ < 0); Log(""t="" + t + "" "" + Twice(21)); } }")
+        Assert.Equal("10 100" & vbLf & "7,9 7 8 True 10lowhigh" & vbLf & "Hi2LoK2;on;t=61 42" & vbLf & "exit 0", output)
     End Sub
 
     <Fact>

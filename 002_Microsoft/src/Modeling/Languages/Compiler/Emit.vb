@@ -23,8 +23,8 @@ Partial Public Class LanguageCompiler
             t.Builder.SetParent(ClrType(t.BaseType))
         Next
         ' Mono encodes an attribute argument of a declared enum type only once the enum is created: the
-        ' members of top-level enums and attribute classes first, then those enums (with their attributes) are created
-        Dim early As List(Of SourceType) = _context.Types.FindAll(Function(e) e.Kind = TypeKind.Enum AndAlso e.DeclaringType Is Nothing)
+        ' members of enums and attribute classes first, then those enums (with their attributes) are created
+        Dim early As List(Of SourceType) = _context.Types.FindAll(Function(e) e.Kind = TypeKind.Enum AndAlso e.GenericParameters Is Nothing)
         Dim first As List(Of SourceType) = _context.Types.FindAll(Function(e) early.Contains(e) OrElse CSharpProvider.DerivesFrom(e, GetType(Attribute)))
         For Each t As SourceType In first.Concat(_context.Types.FindAll(Function(e) Not first.Contains(e)))
             _typeMap = TypeMapOf(t)
@@ -32,7 +32,8 @@ Partial Public Class LanguageCompiler
             If first.Count = 0 OrElse t Is first(first.Count - 1) Then
                 For Each en As SourceType In early
                     ApplyTypeAttributes(en)
-                    CreateType(en)
+                    _created.Add(en) ' a nested enum before its enclosing type (Mono allows it)
+                    en.Builder.CreateType()
                 Next
             End If
         Next
