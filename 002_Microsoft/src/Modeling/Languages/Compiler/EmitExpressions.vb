@@ -316,8 +316,8 @@ Partial Public Class LanguageCompiler
         If TypeOf x Is MemberAccess Then container = TryCast(DirectCast(x, MemberAccess).Container, Expression)
         If container Is Nothing OrElse TypeOf container Is ThisAccess OrElse TypeOf container Is BaseAccess Then
             _il.Emit(OpCodes.Ldarg_0)
-        ElseIf container.ResultType.IsValueType Then
-            EmitAddress(container)
+        ElseIf container.ResultType.IsValueType OrElse (container.ResultType.IsGenericParameter AndAlso TypeOf x.Symbol Is PropertySymbol) Then
+            EmitAddress(container) ' a type parameter: the address, for a constrained call of the accessor
         Else
             EmitExpr(container)
         End If
@@ -345,8 +345,8 @@ Partial Public Class LanguageCompiler
             If TypeOf x Is ElementAccess Then
                 Dim a As ElementAccess = DirectCast(x, ElementAccess)
                 Dim t As Type = ResultOf(a.Target)
-                If t.IsValueType Then EmitAddress(DirectCast(a.Target, Expression)) Else EmitExpr(a.Target)
-                lv.Prefix.Add(If(t.IsValueType, ClrType(t).MakeByRefType(), ClrType(t)))
+                If t.IsValueType OrElse t.IsGenericParameter Then EmitAddress(DirectCast(a.Target, Expression)) Else EmitExpr(a.Target)
+                lv.Prefix.Add(If(t.IsValueType OrElse t.IsGenericParameter, ClrType(t).MakeByRefType(), ClrType(t)))
                 For Each i As IExpression In a.Indexes
                     EmitExpr(i)
                     lv.Prefix.Add(ClrType(FinalType(DirectCast(i, Expression))))
@@ -382,7 +382,7 @@ Partial Public Class LanguageCompiler
         Dim container As Expression = Nothing
         If TypeOf x Is MemberAccess Then container = TryCast(DirectCast(x, MemberAccess).Container, Expression)
         Dim t As Type = If(container Is Nothing OrElse TypeOf container Is BaseAccess, _type, container.ResultType)
-        Return If(t.IsValueType, ClrType(t).MakeByRefType(), ClrType(t))
+        Return If(t.IsValueType OrElse (t.IsGenericParameter AndAlso TypeOf x.Symbol Is PropertySymbol), ClrType(t).MakeByRefType(), ClrType(t))
     End Function
 
     Private Sub PushPrefix(ByVal lv As LValue)
@@ -453,6 +453,11 @@ Partial Public Class LanguageCompiler
         If TypeOf x Is MemberAccess Then container = DirectCast(x, MemberAccess).Container
         If TypeOf x Is ElementAccess Then container = DirectCast(x, ElementAccess).Target
         Dim receiver As Type = If(TypeOf container Is Expression, DirectCast(container, Expression).ResultType, _type)
+        If Not m.IsStatic AndAlso receiver IsNot Nothing AndAlso receiver.IsGenericParameter Then
+            _il.Emit(OpCodes.Constrained, ClrType(receiver))
+            _il.Emit(OpCodes.Callvirt, ClrMethod(m))
+            Return
+        End If
         Dim useCall As Boolean = m.IsStatic OrElse TypeOf container Is BaseAccess OrElse receiver.IsValueType
         _il.Emit(If(useCall, OpCodes.Call, OpCodes.Callvirt), ClrMethod(m))
     End Sub
