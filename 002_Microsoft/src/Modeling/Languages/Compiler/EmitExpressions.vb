@@ -316,7 +316,7 @@ Partial Public Class LanguageCompiler
         If TypeOf x Is MemberAccess Then container = TryCast(DirectCast(x, MemberAccess).Container, Expression)
         If container Is Nothing OrElse TypeOf container Is ThisAccess OrElse TypeOf container Is BaseAccess Then
             _il.Emit(OpCodes.Ldarg_0)
-        ElseIf container.ResultType.IsValueType OrElse (container.ResultType.IsGenericParameter AndAlso TypeOf x.Symbol Is PropertySymbol) Then
+        ElseIf container.ResultType.IsValueType OrElse (container.ResultType.IsGenericParameter AndAlso (TypeOf x.Symbol Is PropertySymbol OrElse TypeOf x.Symbol Is EventSymbol)) Then
             EmitAddress(container) ' a type parameter: the address, for a constrained call of the accessor
         Else
             EmitExpr(container)
@@ -536,6 +536,8 @@ Partial Public Class LanguageCompiler
             If Not ev.IsStatic Then EmitReceiver(target, ev.DeclaringType)
             EmitExpr(a.Value)
             Dim m As MethodSymbol = If(a.Operator = PrimitiveOperator.Plus, ev.Adder, ev.Remover)
+            Dim receiver As Expression = If(TypeOf target Is MemberAccess, TryCast(DirectCast(target, MemberAccess).Container, Expression), Nothing)
+            If Not ev.IsStatic AndAlso receiver IsNot Nothing AndAlso receiver.ResultType IsNot Nothing AndAlso receiver.ResultType.IsGenericParameter Then _il.Emit(OpCodes.Constrained, ClrType(receiver.ResultType))
             _il.Emit(If(ev.IsStatic, OpCodes.Call, OpCodes.Callvirt), ClrMethod(m))
             Return
         End If
