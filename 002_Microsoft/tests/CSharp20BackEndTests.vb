@@ -20,11 +20,12 @@ Public Class CSharp20BackEndTests
             "  static U Apply<T, U>(T x, Fn<T, U> f) { return f(x); } static string Show(int i) { return ""#"" + i; } static bool NoVal<T>(T? x) where T : struct { return x == null; }" & vbLf &
             "  interface ICnt { int N { get; set; } } struct Cn : ICnt { int n; public int N { get { return n; } set { n = value; } } } static T Inc<T>(T x) where T : ICnt { x.N += 2; return x; }" & vbLf &
             "  interface IEv { event EventHandler E; } struct Se : IEv { public int K; public event EventHandler E { add { K++; } remove { } } } static T Sub<T>(T x) where T : IEv { x.E += null; return x; }" & vbLf &
+            "  struct Dz : IDisposable { public void Dispose() { Console.Write(""dz;""); } } static int Dsp<T>(T x) where T : IDisposable { using (x) { } return 1; }" & vbLf &
             "  static void Main() { Stack<int> s = new Stack<int>(); s.Push(1); s.Push(2); Console.WriteLine(s.Pop() + "" "" + s.Count + "" "" + s + "" "" + Max(3, 7) + Max<string>(""x"", ""b""));" & vbLf &
             "    Pair<int, string> p = new Pair<int, string>(1, ""one""); IBox<string> box = p.Swap(); int i = 1, j = 2; Swap(ref i, ref j); Console.WriteLine(box.Get() + i + j + Apply<int, string>(5, Show));" & vbLf &
             "    Bag<string> bag = new Bag<string>(); bag.Add(""a""); bag.Add(""b""); foreach (string x in bag) Console.Write(x); IGreeter g = new G(); Console.Write(""x;""); Reg<int>.N++;" & vbLf &
-            "    Console.WriteLine("" "" + bag.Any() + "" "" + g.Greet(""bob"") + g.Level + new Make<List<int>>().New().Count + new Make<int>().New() + typeof(Dictionary<,>).Name + typeof(Fn<,>).IsGenericTypeDefinition + Usr.Make().GetType().Name + new Ma().O() + NoVal<int>(null) + NoVal<Pair<int, string>>(p) + Inc(new Cn()).N + Sub(new Se()).K); } }")
-        Assert.Equal("2 1 Stack(1) 7x" & vbLf & "one21#5" & vbLf & "abx;init; a hi bob300Dictionary`2TrueUsrMbTrueFalse21" & vbLf & "exit 0", output)
+            "    Console.WriteLine("" "" + bag.Any() + "" "" + g.Greet(""bob"") + g.Level + new Make<List<int>>().New().Count + new Make<int>().New() + typeof(Dictionary<,>).Name + typeof(Fn<,>).IsGenericTypeDefinition + Usr.Make().GetType().Name + new Ma().O() + NoVal<int>(null) + NoVal<Pair<int, string>>(p) + Inc(new Cn()).N + Sub(new Se()).K + Dsp(new Dz())); } }")
+        Assert.Equal("2 1 Stack(1) 7x" & vbLf & "one21#5" & vbLf & "abx;init;dz; a hi bob300Dictionary`2TrueUsrMbTrueFalse211" & vbLf & "exit 0", output)
     End Sub
 
     <Fact>

@@ -261,10 +261,17 @@ Partial Public Class LanguageCompiler
         End If
         Dim skip As Label = _il.DefineLabel()
         _il.Emit(OpCodes.Ldloc, local)
+        If t.IsGenericParameter Then _il.Emit(OpCodes.Box, ClrType(t)) ' may be a value: tested boxed, disposed by a constrained call
         If test Then _il.Emit(OpCodes.Isinst, GetType(IDisposable))
         _il.Emit(OpCodes.Brfalse, skip)
-        _il.Emit(OpCodes.Ldloc, local)
-        If test Then _il.Emit(OpCodes.Isinst, GetType(IDisposable))
+        If t.IsGenericParameter AndAlso Not test Then
+            _il.Emit(OpCodes.Ldloca, local)
+            _il.Emit(OpCodes.Constrained, ClrType(t))
+        Else
+            _il.Emit(OpCodes.Ldloc, local)
+            If t.IsGenericParameter Then _il.Emit(OpCodes.Box, ClrType(t))
+            If test Then _il.Emit(OpCodes.Isinst, GetType(IDisposable))
+        End If
         _il.Emit(OpCodes.Callvirt, disposeMethod)
         _il.MarkLabel(skip)
     End Sub
