@@ -107,5 +107,6 @@ Public Class SourceOutputTests
         Dim expectedOutput As String = "20 6 2 -7 -4 7" & vbLf & "8 -3.5 7314True" & vbLf & "exit 0"
         Assert.Equal(expectedOutput, CompileAndRun(IO.File.ReadAllText(file)))
         Assert.Equal(expectedOutput, CompileAndRun(text))
+        Assert.Contains("pp->X = 1;", Regenerated("struct Q { public int X; } class U { static unsafe void Main() { Q q; Q* pp = &q; pp->X = 1; } }"))
     End Sub
 End Class

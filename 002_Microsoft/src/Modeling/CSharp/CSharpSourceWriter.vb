@@ -745,7 +745,9 @@ Public Class CSharpSourceWriter
             Else
                 container = TypeText(DirectCast(m.Container, IScopeExpression), True, False)
             End If
-            Return container & "." & Name(m.MemberName)
+            ' p->x parses as a member access of the pointer p: the checked type tells the arrow back
+            Dim pointer As Boolean = TypeOf m.Container Is Expression AndAlso DirectCast(m.Container, Expression).ResultType IsNot Nothing AndAlso DirectCast(m.Container, Expression).ResultType.IsPointer
+            Return container & If(pointer, "->", ".") & Name(m.MemberName)
         ElseIf TypeOf e Is BinaryExpression Then
             Dim b As BinaryExpression = DirectCast(e, BinaryExpression)
             Dim p As Integer = _binaryPrecedence(b.Operator)
