@@ -158,15 +158,7 @@ Public Class GenericParameter
     End Property
 
     Public Overrides Function GetInterfaces() As Type()
-        Dim all As New List(Of Type)
-        If _classConstraint IsNot Nothing Then all.AddRange(_classConstraint.GetInterfaces())
-        For Each i As Type In _interfaceConstraints
-            If Not all.Contains(i) Then all.Add(i)
-            For Each j As Type In i.GetInterfaces()
-                If Not all.Contains(j) Then all.Add(j)
-            Next
-        Next
-        Return all.ToArray()
+        Return SourceType.AllInterfaces(_classConstraint, _interfaceConstraints)
     End Function
 
     ''' <summary>A type parameter has no members of its own: lookup goes through its constraints.</summary>

@@ -151,9 +151,14 @@ Partial Public Class SourceType
 
     ''' <summary>Every interface the type implements, those of its base types and base interfaces included.</summary>
     Public Overrides Function GetInterfaces() As Type()
+        Return AllInterfaces(_baseType, _interfaces)
+    End Function
+
+    ''' <summary>The interfaces of the base type, then each interface given with its own base interfaces, once each.</summary>
+    Friend Shared Function AllInterfaces(ByVal baseType As Type, ByVal interfaces As IEnumerable(Of Type)) As Type()
         Dim all As New List(Of Type)
-        If _baseType IsNot Nothing Then all.AddRange(_baseType.GetInterfaces())
-        For Each i As Type In _interfaces
+        If baseType IsNot Nothing Then all.AddRange(baseType.GetInterfaces())
+        For Each i As Type In interfaces
             If Not all.Contains(i) Then all.Add(i)
             For Each j As Type In i.GetInterfaces()
                 If Not all.Contains(j) Then all.Add(j)
