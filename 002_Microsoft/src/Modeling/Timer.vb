@@ -8,7 +8,6 @@ Namespace Modeling
 ''' </summary>
 Public Class Timer
     Private _entries As New Stack(Of KeyValuePair(Of String, Stopwatch))
-    Private _writer As IO.TextWriter = Console.Out
 
     Public Sub Enter(ByVal name As String)
         SyncLock _entries
@@ -21,7 +20,7 @@ Public Class Timer
             Dim entry As KeyValuePair(Of String, Stopwatch) = _entries.Pop()
             entry.Value.Stop()
             If print Then
-                _writer.WriteLine("{0}{1}: {2} ms", New String(" "c, _entries.Count * 2), entry.Key, entry.Value.ElapsedMilliseconds)
+                Console.WriteLine("{0}{1}: {2} ms", New String(" "c, _entries.Count * 2), entry.Key, entry.Value.ElapsedMilliseconds)
             End If
         End SyncLock
     End Sub
