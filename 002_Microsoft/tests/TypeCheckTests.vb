@@ -6,15 +6,17 @@ Public Class TypeCheckTests
     <Fact>
     Public Sub OverloadResolutionPicksTheBetterConversion()
         Dim output As String = CompileAndRun(
-            "class P { static void F(int x) { System.Console.Write(""int ""); } static void F(long x) { System.Console.Write(""long ""); }" & vbLf &
+            "enum Color { Red, Green } class P { static void F(int x) { System.Console.Write(""int ""); } static void F(long x) { System.Console.Write(""long ""); }" & vbLf &
             "  static void F(object x) { System.Console.Write(""object ""); } static void G(uint x) { System.Console.Write(""uint ""); } static void G(int x) { System.Console.Write(""int ""); }" & vbLf &
             "  static void H(params object[] xs) { System.Console.Write(""params"" + xs.Length + "" ""); } static void H(string s, int i) { System.Console.Write(""fixed ""); }" & vbLf &
             "  static void R(ref int x) { x++; } static void R(int x) { } struct Pt { public int X, Y; } static void O(out Pt p) { p.X = 4; p.Y = 5; }" & vbLf &
             "  struct Cnt { public int N; public static implicit operator int(Cnt c) { return c.N; } } static int Sw(int x) { switch (x) { case 0: return 0; break; default: while (true) { return 1; break; } } }" & vbLf &
             "  static string Sk(Cnt c) { switch (c) { case 7: return ""seven""; default: return ""?""; } } class Tok { public static implicit operator string(Tok t) { return ""tk""; } }" & vbLf &
+            "  Color Color { get { return Color.Green; } } static bool IsRed(Color Color) { return Color == Color.Red; }" & vbLf &
             "  static void Main() { short s = 1; long l = 2; byte b = 3; F(s); F(l); F(null); F(""str""); F(2.5); G(b); H(); H(""a"", 1); H(""a"", 1L); H(null, 1, 2);" & vbLf &
-            "    int n = 1; R(ref n); R(n); System.Console.Write(n); System.Console.Write(System.Math.Max(b, s)); Pt pt; O(out pt); System.Console.Write(pt.X + pt.Y); Cnt k; k.N = 7; System.Console.Write((k + k) + "" "" + (-k) + (k << 1) + Sw(5)); string ab = ""ab""; object ab2 = string.Concat(""a"", ""b""); System.Console.Write(Sk(k) + (new Tok() == ""tk"") + (ab == ab2)); } }")
-        Assert.Equal("int long object object object int params0 fixed params2 params3 23914 -7141sevenTrueFalseexit 0", output)
+            "    int n = 1; R(ref n); R(n); System.Console.Write(n); System.Console.Write(System.Math.Max(b, s)); Pt pt; O(out pt); System.Console.Write(pt.X + pt.Y); Cnt k; k.N = 7; System.Console.Write((k + k) + "" "" + (-k) + (k << 1) + Sw(5)); string ab = ""ab""; object ab2 = string.Concat(""a"", ""b""); System.Console.Write(Sk(k) + (new Tok() == ""tk"") + (ab == ab2));" & vbLf &
+            "    System.Console.Write("" "" + new P().Color + IsRed(Color.Red) + string.Concat(""a"", 1, 'b', 2.5)); unchecked { short us = (short)70000; System.Console.Write(us); } } }")
+        Assert.Equal("int long object object object int params0 fixed params2 params3 23914 -7141sevenTrueFalse GreenTruea1b2.54464exit 0", output)
     End Sub
 
     <Fact>

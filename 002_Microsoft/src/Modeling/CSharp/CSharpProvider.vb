@@ -685,6 +685,8 @@ Partial Public Class CSharpProvider
         Dim forms As New List(Of Boolean)
         ambiguous = False
         For Each m As MethodSymbol In candidates
+            Dim info As System.Reflection.MethodBase = TryCast(m.Info, System.Reflection.MethodBase)
+            If info IsNot Nothing AndAlso (info.CallingConvention And System.Reflection.CallingConventions.VarArgs) <> 0 Then Continue For ' an __arglist method takes no ordinary call
             If m.IsGenericDefinition Then
                 Dim targs As Type() = typeArguments
                 If targs Is Nothing Then targs = InferTypeArguments(m, args)

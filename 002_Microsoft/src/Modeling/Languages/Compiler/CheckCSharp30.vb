@@ -400,7 +400,7 @@ Partial Public Class LanguageCompiler
     Private Sub EmitInitializedAlloc(ByVal e As AllocExpression)
         EmitValue(DirectCast(_info(e), Expression), True)
         Dim t As Type = e.ResultType
-        If t.IsValueType Then
+        If t.IsValueType OrElse t.IsGenericParameter Then
             Dim tmp As LocalBuilder = _il.DeclareLocal(ClrType(t))
             _il.Emit(OpCodes.Stloc, tmp)
             EmitAllocInitializer(e.Initializer, t, Sub() _il.Emit(OpCodes.Ldloca, tmp))
@@ -412,7 +412,10 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>Applies the initializer to the object that <paramref name="load"/> pushes (a reference, or a value type's address).</summary>
     Private Sub EmitAllocInitializer(ByVal init As AllocInitializer, ByVal t As Type, ByVal load As Action)
-        Dim useCall As Boolean = t.IsValueType
+        Dim callOn As Action(Of MethodSymbol) = Sub(m As MethodSymbol)
+                                                    If t.IsGenericParameter Then _il.Emit(OpCodes.Constrained, ClrType(t)) ' on the address of the T
+                                                    _il.Emit(If(t.IsValueType AndAlso Not t.IsGenericParameter, OpCodes.Call, OpCodes.Callvirt), ClrMethod(m))
+                                                End Sub
         If init.MemberInitializers IsNot Nothing Then
             For Each mi As MemberInitializer In init.MemberInitializers
                 Dim member As MemberSymbol = DirectCast(_info(mi), MemberSymbol)
@@ -422,7 +425,7 @@ Partial Public Class LanguageCompiler
                     If TypeOf member Is FieldSymbol Then
                         _il.Emit(OpCodes.Stfld, ClrField(DirectCast(member, FieldSymbol)))
                     Else
-                        _il.Emit(If(useCall, OpCodes.Call, OpCodes.Callvirt), ClrMethod(DirectCast(member, PropertySymbol).Setter))
+                        callOn(DirectCast(member, PropertySymbol).Setter)
                     End If
                 Else
                     Dim mt As Type
@@ -431,7 +434,7 @@ Partial Public Class LanguageCompiler
                         _il.Emit(OpCodes.Ldfld, ClrField(DirectCast(member, FieldSymbol)))
                     Else
                         mt = DirectCast(member, PropertySymbol).PropertyType
-                        _il.Emit(If(useCall, OpCodes.Call, OpCodes.Callvirt), ClrMethod(DirectCast(member, PropertySymbol).Getter))
+                        callOn(DirectCast(member, PropertySymbol).Getter)
                     End If
                     Dim tmp As LocalBuilder = _il.DeclareLocal(ClrType(mt))
                     _il.Emit(OpCodes.Stloc, tmp)
@@ -443,7 +446,7 @@ Partial Public Class LanguageCompiler
                 Dim m As MethodSymbol = DirectCast(_info(el), MethodSymbol)
                 load()
                 EmitArguments(m, el.Arguments, el)
-                _il.Emit(If(useCall, OpCodes.Call, OpCodes.Callvirt), ClrMethod(m))
+                callOn(m)
                 If m.ReturnType IsNot GetType(Void) Then _il.Emit(OpCodes.Pop)
             Next
         End If

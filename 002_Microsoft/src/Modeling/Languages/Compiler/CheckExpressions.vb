@@ -277,34 +277,39 @@ Partial Public Class LanguageCompiler
     End Function
 
 #Region "Names"
-    Private Function BindSimpleName(ByVal e As SimpleName) As Boolean
-        Dim s As Scope = _scope
-        Dim inaccessible As MemberSymbol = Nothing
+    ''' <summary>What a simple name names as a value through the scopes: a local or parameter (found in the scope <paramref name="s"/>), or the accessible members of the innermost type that has any; Nothing when none.</summary>
+    Private Function LookupValueName(ByVal name As String, ByRef s As Scope, ByRef inaccessible As MemberSymbol) As Object
+        s = _scope
         While s IsNot Nothing
             If s.Locals IsNot Nothing Then
                 Dim v As Object = Nothing
-                If s.Locals.TryGetValue(e.Name, v) Then
-                    NoteCapture(v, s, e)
-                    e.Symbol = v
-                    If TypeOf v Is LocalSymbol Then
-                        Dim l As LocalSymbol = DirectCast(v, LocalSymbol)
-                        e.ResultType = l.Type
-                        If l.IsConstant Then
-                            e.IsConstant = True
-                            e.ConstantValue = l.ConstantValue
-                        End If
-                    Else
-                        e.ResultType = DirectCast(v, ParameterSymbol).Type
-                    End If
-                    Return True
-                End If
+                If s.Locals.TryGetValue(name, v) Then Return v
             ElseIf s.Type IsNot Nothing Then
-                Dim members As List(Of MemberSymbol) = AccessibleMembers(LookupMembers(s.Type, e.Name), inaccessible)
-                If members.Count > 0 Then NoteMembersCapture(members, e)
-                If members.Count > 0 Then Return BindMember(e, members, Nothing, True)
+                Dim members As List(Of MemberSymbol) = AccessibleMembers(LookupMembers(s.Type, name), inaccessible)
+                If members.Count > 0 Then Return members
             End If
             s = s.Parent
         End While
+        Return Nothing
+    End Function
+
+    Private Function BindSimpleName(ByVal e As SimpleName) As Boolean
+        Dim s As Scope = Nothing
+        Dim inaccessible As MemberSymbol = Nothing
+        Dim v As Object = LookupValueName(e.Name, s, inaccessible)
+        If TypeOf v Is List(Of MemberSymbol) Then
+            NoteMembersCapture(DirectCast(v, List(Of MemberSymbol)), e)
+            Return BindMember(e, DirectCast(v, List(Of MemberSymbol)), Nothing, True)
+        ElseIf v IsNot Nothing Then
+            NoteCapture(v, s, e)
+            e.Symbol = v
+            e.ResultType = VariableType(v)
+            If TypeOf v Is LocalSymbol AndAlso DirectCast(v, LocalSymbol).IsConstant Then
+                e.IsConstant = True
+                e.ConstantValue = DirectCast(v, LocalSymbol).ConstantValue
+            End If
+            Return True
+        End If
         Dim r As Object = LookupTypeOrNamespace(e.Name, 0, _scope, e)
         If r Is Nothing AndAlso inaccessible IsNot Nothing Then
             ReportInaccessible(e, inaccessible)
@@ -323,7 +328,7 @@ Partial Public Class LanguageCompiler
         Dim instance As IExpression = Nothing
         If TypeOf e.Container Is IExpression Then
             Dim c As Expression = DirectCast(e.Container, Expression)
-            If Not Bind(c) Then Return False
+            If Not BindColorColor(c, e.MemberName) AndAlso Not Bind(c) Then Return False
             If TypeOf c.Symbol Is NamespaceSymbol Then
                 Dim r As Object = LookupIn(c.Symbol, e.MemberName, 0)
                 If r Is Nothing Then
@@ -375,6 +380,27 @@ Partial Public Class LanguageCompiler
         End If
         If Not BindMember(e, members, instance, False) Then Return False
         NoteExtensionFallback(e, instance)
+        Return True
+    End Function
+
+    ''' <summary>E.I where the simple name E is a field, property, local or parameter whose type is also named E (C# 2.0 14.5.4.1): E is bound as that type when I is a static member, a constant or a nested type of it.</summary>
+    Private Function BindColorColor(ByVal c As Expression, ByVal memberName As String) As Boolean
+        Dim n As SimpleName = TryCast(c, SimpleName)
+        If n Is Nothing Then Return False
+        Dim v As Object = LookupValueName(n.Name, Nothing, Nothing)
+        Dim members As List(Of MemberSymbol) = TryCast(v, List(Of MemberSymbol))
+        Dim t As Type = Nothing
+        If members Is Nothing AndAlso v IsNot Nothing Then
+            t = VariableType(v)
+        ElseIf members IsNot Nothing AndAlso TypeOf members(0) Is FieldSymbol Then
+            t = DirectCast(members(0), FieldSymbol).FieldType
+        ElseIf members IsNot Nothing AndAlso TypeOf members(0) Is PropertySymbol Then
+            t = DirectCast(members(0), PropertySymbol).PropertyType
+        End If
+        If t Is Nothing OrElse t.Name <> n.Name OrElse LookupTypeOrNamespace(n.Name, 0, _scope, n) IsNot t Then Return False
+        Dim inType As List(Of MemberSymbol) = LookupMembers(t, memberName)
+        If inType.Count = 0 AndAlso LookupNestedType(t, memberName, 0) Is Nothing OrElse Not inType.TrueForAll(Function(m) m.IsStatic) Then Return False
+        c.Symbol = t
         Return True
     End Function
 

@@ -369,10 +369,12 @@ Partial Public Class LanguageCompiler
         ElseIf TypeOf s Is TryStatement Then
             Return CheckTry(DirectCast(s, TryStatement))
         ElseIf TypeOf s Is OverflowControlStatement Then
-            Dim saved As Boolean = _checked
+            Dim saved As Boolean = _checked, savedConstants As Boolean = _uncheckedConstants
             _checked = DirectCast(s, OverflowControlStatement).IsChecked
+            _uncheckedConstants = Not _checked
             Dim r As Boolean = CheckStatement(DirectCast(s, OverflowControlStatement).Body)
             _checked = saved
+            _uncheckedConstants = savedConstants
             Return r
         ElseIf TypeOf s Is LockStatement Then
             Dim l As LockStatement = DirectCast(s, LockStatement)

@@ -50,7 +50,7 @@ Partial Public Class LanguageCompiler
             If Not needValue Then _il.Emit(OpCodes.Pop)
         ElseIf TypeOf x Is CoalesceExpression AndAlso CSharpProvider.IsNullable(ResultOf(DirectCast(x, CoalesceExpression).Left)) Then
             EmitNullableCoalesce(DirectCast(x, CoalesceExpression))
-        ElseIf TypeOf x Is AllocExpression AndAlso x.ResultType IsNot Nothing AndAlso x.ResultType.IsGenericParameter AndAlso Not x.ResultType.IsValueType Then
+        ElseIf TypeOf x Is AllocExpression AndAlso x.ResultType IsNot Nothing AndAlso x.ResultType.IsGenericParameter AndAlso Not x.ResultType.IsValueType AndAlso DirectCast(x, AllocExpression).Initializer Is Nothing Then
             EmitNewTypeParameter(x.ResultType)
         ElseIf TypeOf x Is SizeofExpression Then
             EmitSizeOf(DirectCast(x.Symbol, Type))
