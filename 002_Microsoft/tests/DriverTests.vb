@@ -52,10 +52,11 @@ Public Class DriverTests
 
     <Fact>
     Public Sub SeeTreePrintsTheTreeAndItsClone()
-        Dim file As String = WriteFile("t.cs", "class A { int x = 1 + 2; }")
+        Dim file As String = WriteFile("t.cs", "class A { int x = 1 + 2; void M(int y) { switch (y) { case 1: default: break; } } }")
         Dim tree As String = Run("-seetree", file).Item2
         Assert.Contains("ClassDeclaration", tree)
         Assert.Contains("Operator: Plus", tree)
+        Assert.Matches("Labels:\s+\[0\]:\s+Literal(.|\n)*\[1\]: Nothing", tree)
         Assert.Equal(tree, Run("-seetree", "-cloneast", file).Item2)
     End Sub
 

@@ -28,6 +28,9 @@ Public Class PreprocessorTests
         Assert.Equal(New String() {"a", "", "", "", "else", "", "c", ""}, _
             Run("a" & vbLf & "#if X" & vbLf & "b" & vbLf & "#else" & vbLf & "else" & vbLf & "#endif" & vbLf & "c" & vbLf))
         Assert.Equal(New String() {"", "a", "", ""}, Run("#pragma warning disable 168" & vbLf & "a" & vbLf & "  #line 200 ""x.cs""" & vbLf))
+        ' A # line inside a delimited comment or a verbatim string is text; a "/*" in a string or after // starts nothing.
+        Assert.Equal(New String() {"/* x", "#if N", "*/ v = @""", "#endif", """; c = '""'; t = ""/*""; // /*", "", "", ""}, _
+            Run("/* x" & vbLf & "#if N" & vbLf & "*/ v = @""" & vbLf & "#endif" & vbLf & """; c = '""'; t = ""/*""; // /*" & vbLf & "#if N" & vbLf & "gone" & vbLf & "#endif"))
     End Sub
 
     <Theory>

@@ -9,7 +9,8 @@ Namespace Modeling.Preprocessor
 ''' The source as the C# parser must see it: each line whose first non-blank character is # is a
 ''' directive, parsed with the preprocessor parser; #define/#undef keep the defined symbols;
 ''' #if/#elif/#else/#endif choose the active lines. Directive lines and skipped lines are passed on
-''' empty (their line ends kept), so every line and column stays that of the file. The whole
+''' empty (their line ends kept), so every line and column stays that of the file. A line that
+''' starts inside a delimited comment or a verbatim string is no directive. The whole
 ''' source is read, and its directives reported, when the reader is made.
 ''' </summary>
 Public Class Preprocessor
@@ -36,6 +37,8 @@ Public Class Preprocessor
     Private _symbols As HashSet(Of String)
     Private _conditionals As New Stack(Of Conditional)
     Private _output As StringReader
+    ''' <summary>Where the next line starts: inside a delimited comment ("*"c), a verbatim string ("@"c) or neither (Nothing).</summary>
+    Private _inside As Char
 
     ''' <param name="parser">The preprocessor parser, as LexerParser: CSharpPreprocessorParser's own
     ''' Parse(fileName) hides Parse(Of T).</param>
@@ -91,10 +94,11 @@ Public Class Preprocessor
             End If
             Dim lineText As String = text.Substring(start, lineEnd - start)
             Dim column As Integer = lineText.Length - lineText.TrimStart(Blanks).Length
-            If column < lineText.Length AndAlso lineText(column) = "#"c Then
+            If _inside = Nothing AndAlso column < lineText.Length AndAlso lineText(column) = "#"c Then
                 Directive(lineText, line, column + 1)
             ElseIf Active Then
                 result.Append(lineText)
+                _inside = Continues(lineText, _inside)
             End If
             result.Append(text, lineEnd, nextStart - lineEnd)
             start = nextStart
@@ -104,6 +108,41 @@ Public Class Preprocessor
             ReportError(open.Line, 1, "#endif expected for this #if")
         Next
         Return result.ToString()
+    End Function
+
+    ''' <summary>
+    ''' Where the text after an active line goes on, from where the line starts: inside a delimited
+    ''' comment ("*"c), a verbatim string ("@"c) or neither (Nothing). Regular strings, character
+    ''' literals and // comments end with their line.
+    ''' </summary>
+    Private Shared Function Continues(ByVal lineText As String, ByVal inside As Char) As Char
+        Dim i As Integer = 0
+        While i < lineText.Length
+            Dim c As Char = lineText(i)
+            Dim nextC As Char = If(i + 1 < lineText.Length, lineText(i + 1), Nothing)
+            If inside = "*"c Then
+                If c = "*"c AndAlso nextC = "/"c Then inside = Nothing : i += 1
+            ElseIf inside = "@"c Then
+                If c = """"c AndAlso nextC = """"c Then
+                    i += 1
+                ElseIf c = """"c Then
+                    inside = Nothing
+                End If
+            ElseIf c = "/"c AndAlso nextC = "/"c Then
+                Return Nothing
+            ElseIf (c = "/"c AndAlso nextC = "*"c) OrElse (c = "@"c AndAlso nextC = """"c) Then
+                inside = If(c = "/"c, "*"c, "@"c)
+                i += 1
+            ElseIf c = """"c OrElse c = "'"c Then
+                i += 1
+                While i < lineText.Length AndAlso lineText(i) <> c
+                    If lineText(i) = "\"c Then i += 1
+                    i += 1
+                End While
+            End If
+            i += 1
+        End While
+        Return inside
     End Function
 
     ''' <summary>Parses the directive on a line and acts on it.</summary>

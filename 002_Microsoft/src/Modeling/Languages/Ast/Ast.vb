@@ -99,7 +99,7 @@ Public MustInherit Class Ast
 
     ''' <summary>
     ''' Prints the node's class name, then each of its own values one level deeper: a node or a list
-    ''' of nodes as a subtree, anything else as "Name: value". Empty values and False are left out.
+    ''' of nodes as a subtree (a Nothing item as "[i]: Nothing"), anything else as "Name: value". Empty values and False are left out.
     ''' </summary>
     Public Overridable Sub Print(ByVal writer As TextWriter, ByVal indent As Integer) Implements IAst.Print
         writer.WriteLine(New String(" "c, indent * 2) & Me.GetType().Name & If(_isError, " (error)", ""))
@@ -120,6 +120,7 @@ Public MustInherit Class Ast
             If list.Count = 0 Then Return
             writer.WriteLine(pad & name & ":")
             For i As Integer = 0 To list.Count - 1
+                If list(i) Is Nothing Then writer.WriteLine(pad & "  [" & i & "]: Nothing")
                 PrintValue(writer, indent + 1, "[" & i & "]", list(i))
             Next
         ElseIf TypeOf value Is String Then

@@ -557,7 +557,8 @@ Friend NotInheritable Class ParseRun
 
     ''' <summary>
     ''' The derivation of a node to evaluate. Between two, a lower precedence at the top wins (the
-    ''' tighter-binding production is the one inside), then the disambiguator, then the lower
+    ''' tighter-binding production is the one inside), then the one that is not left-associative
+    ''' with a right operand nested in its own rule, then the disambiguator, then the lower
     ''' production number.
     ''' </summary>
     Private Function Choose(ByVal node As ForestNode) As ForestFamily
@@ -569,6 +570,8 @@ Friend NotInheritable Class ParseRun
             Dim pick As ForestFamily = Nothing
             If a.HasPrecedence AndAlso b.HasPrecedence AndAlso a.Precedence <> b.Precedence Then
                 pick = If(a.Precedence < b.Precedence, best, other)
+            ElseIf NestsRight(best, node) <> NestsRight(other, node) Then
+                pick = If(NestsRight(best, node), other, best)
             ElseIf _disambiguator IsNot Nothing Then
                 Dim d As Derivation = _disambiguator.Choose(New Derivation(Me, node, best), New Derivation(Me, node, other))
                 If d IsNot Nothing Then pick = d.Family
@@ -579,6 +582,13 @@ Friend NotInheritable Class ParseRun
         Next
         node.Chosen = best
         Return best
+    End Function
+
+    ''' <summary>Whether a left-associative production takes another binary production of its own rule as its right operand (a &lt;&lt; (b &gt;&gt; c)).</summary>
+    Private Function NestsRight(ByVal f As ForestFamily, ByVal node As ForestNode) As Boolean
+        If f.Production.Associativity <> Grammars.TermModifier.LeftAssociative Then Return False
+        Dim r As ForestNode = f.Children(f.Children.Length - 1)
+        Return r.Symbol Is node.Symbol AndAlso r.Families IsNot Nothing AndAlso Choose(r).Production.Rhs.Length > 1
     End Function
 End Class
 
