@@ -33,15 +33,15 @@ Public Class CSharp30BackEndTests
             "class Box { public List<int> Items = new List<int>(); public string Label { get { return label; } set { label = value; } } string label; }" & vbLf &
             "interface IHas { int Id { get; set; } } struct Sv : IHas { int id; public int Id { get { return id; } set { id = value; } } }" & vbLf &
             "class P { static T Apply<T>(Func<T, T> f, T x) { return f(f(x)); } static IEnumerable<object> Wrap<T>(T x) { yield return new { W = x }; }" & vbLf &
-            "  static T Make<T>() where T : Box, new() { return new T { Label = ""g"" }; } static T MakeS<T>() where T : struct, IHas { return new T { Id = 8 }; }" & vbLf &
+            "  static T Make<T>() where T : Box, new() { return new T { Label = ""g"", Items = { 5 } }; } static T MakeS<T>() where T : struct, IHas { return new T { Id = 8 }; }" & vbLf &
             "  static void Main() { var list = new List<int> { 4, 7, 10, 13 }; int limit = 5;" & vbLf &
             "    List<int> big = list.FindAll(x => x > limit); limit = 11; Console.WriteLine(big.Count + "" "" + list.FindAll(x => { return x > limit; }).Count);" & vbLf &
             "    Console.WriteLine(Apply(x => x * 3, 2) + "" "" + Apply((int x) => x - limit, 0) + "" "" + ""hi"".Shout(3));" & vbLf &
-            "    Func<int, Func<int, int>> add = a => b => a + b; Action<string> say = s => Console.Write(s + "";""); say(""add"" + add(2)(5) + new Func<int, int>(x => x * 3)(3)); Func<int, string> sh = ""yo"".Shout; say(sh(1)); var grid = new[,] { { 1, 2 }, { 3, 4 } }; say(grid[1, 0] + """" + grid.Rank); say(Apply((long v) => v * 2, 3).GetType().Name); foreach (var w in Wrap(""s"")) say(w + """" + w.Equals(new { W = ""s"" })); say(Make<Box>().Label + MakeS<Sv>().Id);" & vbLf &
+            "    Func<int, Func<int, int>> add = a => b => a + b; Action<string> say = s => Console.Write(s + "";""); say(""add"" + add(2)(5) + new Func<int, int>(x => x * 3)(3)); Func<int, string> sh = ""yo"".Shout; say(sh(1)); var grid = new[,] { { 1, 2 }, { 3, 4 } }; say(grid[1, 0] + """" + grid.Rank); say(Apply((long v) => v * 2, 3).GetType().Name); foreach (var w in Wrap(""s"")) say(w + """" + w.Equals(new { W = ""s"" })); say(Make<Box>().Label + Make<Box>().Items[0] + MakeS<Sv>().Id);" & vbLf &
             "    var box = new Box { Label = ""b"", Items = { 1, 2 } }; var d = new Dictionary<string, int> { { ""one"", 1 }, { ""two"", 2 } };" & vbLf &
             "    var o = new { A = 1, B = box.Label }; var same = new { A = 1, B = ""b"" };" & vbLf &
             "    Console.WriteLine(box.Items.Count + box.Label + d[""two""] + "" "" + o + "" "" + o.Equals(same) + (o.GetHashCode() == same.GetHashCode()) + o.Equals(new { A = 2, B = ""b"" })); } }", "-3.0")
-        Assert.Equal("3 1" & vbLf & "18 -22 HI!!!" & vbLf & "add79;YO!;32;Int64;{ W = s }True;g8;2b2 { A = 1, B = b } TrueTrueFalse" & vbLf & "exit 0", output)
+        Assert.Equal("3 1" & vbLf & "18 -22 HI!!!" & vbLf & "add79;YO!;32;Int64;{ W = s }True;g58;2b2 { A = 1, B = b } TrueTrueFalse" & vbLf & "exit 0", output)
     End Sub
 
     <Fact>

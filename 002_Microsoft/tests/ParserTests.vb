@@ -52,14 +52,15 @@ Public Class ParserTests
     ''' <summary>
     ''' The C# parser (its numbering checked when it is made) builds the tree the C# rules give:
     ''' a shift from "&gt; &gt;", * binding tighter than +, generic calls, a cast, "(a) - b" as a
-    ''' subtraction, the else of the inner if, a &lt;&lt; b &gt;&gt; c grouped left; positions are 1-based.
+    ''' subtraction, the else of the inner if, a &lt;&lt; b &gt;&gt; c grouped left, (d) - (a) * b no cast;
+    ''' positions are 1-based.
     ''' </summary>
     <Fact>
     Public Sub CSharpParsesIntoTheExpectedTree()
         Dim reporter As New ErrorReporter(New StringWriter())
         Dim unit As CompilationUnit = ParseCSharp(
             "class A {" & vbLf & " void M() {" & vbLf & "  x = a >> b;" & vbLf & "  y = a + b * c;" & vbLf &
-            "  F<int>(a < b, c > d);" & vbLf & "  z = (T)w;" & vbLf & "  z = (a) - b;" & vbLf & "  F(a < b, c > (d));" & vbLf & "  if (a) if (b) x = 1; else x = 2;" & vbLf & "  x = a << b >> c;" & vbLf & " }" & vbLf & "}", reporter)
+            "  F<int>(a < b, c > d);" & vbLf & "  z = (T)w;" & vbLf & "  z = (a) - b;" & vbLf & "  F(a < b, c > (d));" & vbLf & "  if (a) if (b) x = 1; else x = 2;" & vbLf & "  x = a << b >> c;" & vbLf & "  z = (d) - (a) * b;" & vbLf & " }" & vbLf & "}", reporter)
         Assert.Equal(0, reporter.ErrorCount)
         Dim statements As List(Of IStatement) = Body(unit, 0)
         Assert.Equal(PrimitiveOperator.RightShift, DirectCast(Value(statements(0)), BinaryExpression).Operator)
@@ -79,6 +80,8 @@ Public Class ParserTests
         Assert.Null(outer.ElseStatement)
         Assert.NotNull(DirectCast(outer.ThenStatement, IfStatement).ElseStatement)
         Assert.Equal(PrimitiveOperator.LeftShift, DirectCast(DirectCast(Value(statements(7)), BinaryExpression).Left, BinaryExpression).Operator)
+        Dim difference As BinaryExpression = DirectCast(Value(statements(8)), BinaryExpression)
+        Assert.Equal(PrimitiveOperator.Multiply, DirectCast(difference.Right, BinaryExpression).Operator)
     End Sub
 
     Private Shared Function Kinds(ByVal items As IEnumerable) As String

@@ -92,7 +92,7 @@ Public Class SourceOutputTests
 
     ''' <summary>
     ''' Through qc with Target = Source: the parentheses the tree needs are printed, only those, and
-    ''' the source compiles again to a program that prints the same.
+    ''' the source compiles again to a program that prints the same; -generateSource[:dir] writes it.
     ''' </summary>
     <Fact>
     Public Sub PrecedenceSurvivesTheRoundTrip()
@@ -107,6 +107,9 @@ Public Class SourceOutputTests
         Dim expectedOutput As String = "20 6 2 -7 -4 7" & vbLf & "8 -3.5 7314True" & vbLf & "exit 0"
         Assert.Equal(expectedOutput, CompileAndRun(IO.File.ReadAllText(file)))
         Assert.Equal(expectedOutput, CompileAndRun(text))
+        Assert.Equal(0, Run("-generateSource:gen", file).Item1 + Run("-generateSource", file).Item1)
+        Assert.Equal(text, IO.File.ReadAllText(Path.Combine("gen", file)))
+        Assert.Equal(text, IO.File.ReadAllText(Path.Combine("output", file)))
         Assert.Contains("pp->X = 1;", Regenerated("struct Q { public int X; } class U { static unsafe void Main() { Q q; Q* pp = &q; pp->X = 1; } }"))
     End Sub
 End Class

@@ -13,10 +13,11 @@ Public Class TypeCheckTests
             "  struct Cnt { public int N; public static implicit operator int(Cnt c) { return c.N; } } static int Sw(int x) { switch (x) { case 0: return 0; break; default: while (true) { return 1; break; } } }" & vbLf &
             "  static string Sk(Cnt c) { switch (c) { case 7: return ""seven""; default: return ""?""; } } class Tok { public static implicit operator string(Tok t) { return ""tk""; } }" & vbLf &
             "  Color Color { get { return Color.Green; } } static bool IsRed(Color Color) { return Color == Color.Red; }" & vbLf &
+            "  class Nm { public static string Name() { return ""s""; } public string Name(int x) { return ""i"" + x; } } static string K(params object[] a) { return ""obj""; } static string K(string s, params object[] a) { return ""str""; }" & vbLf &
             "  static void Main() { short s = 1; long l = 2; byte b = 3; F(s); F(l); F(null); F(""str""); F(2.5); G(b); H(); H(""a"", 1); H(""a"", 1L); H(null, 1, 2);" & vbLf &
             "    int n = 1; R(ref n); R(n); System.Console.Write(n); System.Console.Write(System.Math.Max(b, s)); Pt pt; O(out pt); System.Console.Write(pt.X + pt.Y); Cnt k; k.N = 7; System.Console.Write((k + k) + "" "" + (-k) + (k << 1) + Sw(5)); string ab = ""ab""; object ab2 = string.Concat(""a"", ""b""); System.Console.Write(Sk(k) + (new Tok() == ""tk"") + (ab == ab2));" & vbLf &
-            "    System.Console.Write("" "" + new P().Color + IsRed(Color.Red) + string.Concat(""a"", 1, 'b', 2.5)); unchecked { short us = (short)70000; System.Console.Write(us); } } }")
-        Assert.Equal("int long object object object int params0 fixed params2 params3 23914 -7141sevenTrueFalse GreenTruea1b2.54464exit 0", output)
+            "    System.Console.Write("" "" + new P().Color + IsRed(Color.Red) + string.Concat(""a"", 1, 'b', 2.5)); Nm Nm = new Nm(); bool t = true; System.Console.Write(Nm.Name() + Nm.Name(1) + (t ? s : 2) + (null ?? ""lit"") + K(null)); unchecked { short us = (short)70000; System.Console.Write(us); } } }")
+        Assert.Equal("int long object object object int params0 fixed params2 params3 23914 -7141sevenTrueFalse GreenTruea1b2.5si11litobj4464exit 0", output)
     End Sub
 
     <Fact>

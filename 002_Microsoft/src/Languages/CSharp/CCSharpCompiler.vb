@@ -451,6 +451,8 @@ Namespace Languages.CSharp
             Me._keylog = True
           Case "cloneast"
             Me._cloneAst = True
+          Case "generatesource"
+            Me._target = CCSharpCompiler.TargetType.Source
           Case Else
             Return True
         End Select
@@ -472,6 +474,9 @@ Namespace Languages.CSharp
             Me._versionFile = arg
           Case "keyfile"
             Me._keyfile = arg
+          Case "generatesource"
+            Me._target = CCSharpCompiler.TargetType.Source
+            Me._generatedSourceDir = arg
           Case "optionfile", "opt"
             Dim reader As TextReader = New StreamReader(arg)
             Dim lines As String = reader.ReadToEnd

@@ -648,10 +648,9 @@ Partial Public Class CSharpProvider
             If b = 2 Then Return False
             If b = 1 Then anyBetter = True
         Next
-        If anyBetter Then Return True
+        If anyBetter OrElse Not x1 AndAlso x2 Then Return True ' neither conversion better: the normal form beats the expanded one
         If same Then
             If m1.GenericDefinition Is Nothing AndAlso m2.GenericDefinition IsNot Nothing Then Return True
-            If Not x1 AndAlso x2 Then Return True
             If x1 AndAlso x2 AndAlso m1.ParameterTypes.Length > m2.ParameterTypes.Length Then Return True
             Dim flags As Integer = 0
             For i As Integer = 0 To args.Count - 1

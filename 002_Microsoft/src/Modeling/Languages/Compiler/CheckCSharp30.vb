@@ -420,6 +420,10 @@ Partial Public Class LanguageCompiler
             For Each mi As MemberInitializer In init.MemberInitializers
                 Dim member As MemberSymbol = DirectCast(_info(mi), MemberSymbol)
                 load()
+                If t.IsGenericParameter AndAlso TypeOf member Is FieldSymbol Then ' a field of the class constraint: on the boxed T
+                    _il.Emit(OpCodes.Ldobj, ClrType(t))
+                    _il.Emit(OpCodes.Box, ClrType(t))
+                End If
                 If mi.Value IsNot Nothing Then
                     EmitExpr(mi.Value)
                     If TypeOf member Is FieldSymbol Then

@@ -90,7 +90,7 @@ Partial Public Class LanguageCompiler
 
     ''' <summary>A static method through an instance, or an instance method without one, is an error.</summary>
     Private Function CheckStaticUse(ByVal at As IAst, ByVal m As MemberSymbol, ByVal g As MethodGroup) As Boolean
-        If g.Instance IsNot Nothing AndAlso m.IsStatic Then
+        If g.Instance IsNot Nothing AndAlso m.IsStatic AndAlso Not g.TypeOrValue Then
             ReportError(at, "Member '" & m.ToString() & "' cannot be accessed with an instance reference; qualify it with a type name instead")
             Return False
         End If
@@ -194,7 +194,7 @@ Partial Public Class LanguageCompiler
             If Not Check(c.Left) Or Not Check(c.Right) Then Return False
             If CSharpProvider.IsNullable(ResultOf(c.Left)) Then Return BindNullableCoalesce(c)
             Dim l As Type = ResultOf(c.Left)
-            If Not CSharpProvider.IsReferenceType(l) Then
+            If Not CSharpProvider.IsReferenceType(l) AndAlso Not IsNullLiteral(DirectCast(c.Left, Expression)) Then ' null ?? b has b's type
                 If l IsNot Nothing Then ReportError(c, "Operator '??' cannot be applied to operands of type '" & N(l) & "'")
                 Return False
             End If
@@ -379,14 +379,25 @@ Partial Public Class LanguageCompiler
             Return False
         End If
         If Not BindMember(e, members, instance, False) Then Return False
+        If instance IsNot Nothing AndAlso TypeOf e.Symbol Is MethodGroup Then DirectCast(e.Symbol, MethodGroup).TypeOrValue = ColorColorType(DirectCast(instance, Expression)) IsNot Nothing
         NoteExtensionFallback(e, instance)
         Return True
     End Function
 
     ''' <summary>E.I where the simple name E is a field, property, local or parameter whose type is also named E (C# 2.0 14.5.4.1): E is bound as that type when I is a static member, a constant or a nested type of it.</summary>
     Private Function BindColorColor(ByVal c As Expression, ByVal memberName As String) As Boolean
+        Dim t As Type = ColorColorType(c)
+        If t Is Nothing Then Return False
+        Dim inType As List(Of MemberSymbol) = LookupMembers(t, memberName)
+        If inType.Count = 0 AndAlso LookupNestedType(t, memberName, 0) Is Nothing OrElse Not inType.TrueForAll(Function(m) m.IsStatic) Then Return False
+        c.Symbol = t
+        Return True
+    End Function
+
+    ''' <summary>The type of the simple name E where E is a value whose type is also named E; Nothing otherwise.</summary>
+    Private Function ColorColorType(ByVal c As Expression) As Type
         Dim n As SimpleName = TryCast(c, SimpleName)
-        If n Is Nothing Then Return False
+        If n Is Nothing Then Return Nothing
         Dim v As Object = LookupValueName(n.Name, Nothing, Nothing)
         Dim members As List(Of MemberSymbol) = TryCast(v, List(Of MemberSymbol))
         Dim t As Type = Nothing
@@ -397,11 +408,8 @@ Partial Public Class LanguageCompiler
         ElseIf members IsNot Nothing AndAlso TypeOf members(0) Is PropertySymbol Then
             t = DirectCast(members(0), PropertySymbol).PropertyType
         End If
-        If t Is Nothing OrElse t.Name <> n.Name OrElse LookupTypeOrNamespace(n.Name, 0, _scope, n) IsNot t Then Return False
-        Dim inType As List(Of MemberSymbol) = LookupMembers(t, memberName)
-        If inType.Count = 0 AndAlso LookupNestedType(t, memberName, 0) Is Nothing OrElse Not inType.TrueForAll(Function(m) m.IsStatic) Then Return False
-        c.Symbol = t
-        Return True
+        If t Is Nothing OrElse t.Name <> n.Name OrElse LookupTypeOrNamespace(n.Name, 0, _scope, n) IsNot t Then Return Nothing
+        Return t
     End Function
 
     ''' <summary>Binds a name to the members lookup found: a method group, or a field, property or event.</summary>
@@ -886,8 +894,12 @@ Partial Public Class LanguageCompiler
         If a.ResultType Is b.ResultType AndAlso a.ResultType IsNot Nothing Then
             t = a.ResultType
         Else
-            Dim ab As Boolean = a.ResultType IsNot Nothing AndAlso _provider.Implicit(b.ResultType, b, a.ResultType)
-            Dim ba As Boolean = b.ResultType IsNot Nothing AndAlso _provider.Implicit(a.ResultType, a, b.ResultType)
+            Dim ab As Boolean = a.ResultType IsNot Nothing AndAlso _provider.Implicit(b.ResultType, Nothing, a.ResultType)
+            Dim ba As Boolean = b.ResultType IsNot Nothing AndAlso _provider.Implicit(a.ResultType, Nothing, b.ResultType)
+            If ab = ba Then ' the types decide; where they don't, a constant, null or a lambda converts by its value
+                ab = a.ResultType IsNot Nothing AndAlso _provider.Implicit(b.ResultType, b, a.ResultType)
+                ba = b.ResultType IsNot Nothing AndAlso _provider.Implicit(a.ResultType, a, b.ResultType)
+            End If
             If ab AndAlso Not ba Then
                 t = a.ResultType
             ElseIf ba AndAlso Not ab Then

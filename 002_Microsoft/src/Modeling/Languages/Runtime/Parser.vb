@@ -558,7 +558,7 @@ Friend NotInheritable Class ParseRun
     ''' <summary>
     ''' The derivation of a node to evaluate. Between two, a lower precedence at the top wins (the
     ''' tighter-binding production is the one inside), then the one that is not left-associative
-    ''' with a right operand nested in its own rule, then the disambiguator, then the lower
+    ''' with a right operand of its own rule and level, then the disambiguator, then the lower
     ''' production number.
     ''' </summary>
     Private Function Choose(ByVal node As ForestNode) As ForestFamily
@@ -584,11 +584,13 @@ Friend NotInheritable Class ParseRun
         Return best
     End Function
 
-    ''' <summary>Whether a left-associative production takes another binary production of its own rule as its right operand (a &lt;&lt; (b &gt;&gt; c)).</summary>
+    ''' <summary>Whether a left-associative production takes another binary production of its own rule and operator level as its right operand (a &lt;&lt; (b &gt;&gt; c)).</summary>
     Private Function NestsRight(ByVal f As ForestFamily, ByVal node As ForestNode) As Boolean
         If f.Production.Associativity <> Grammars.TermModifier.LeftAssociative Then Return False
         Dim r As ForestNode = f.Children(f.Children.Length - 1)
-        Return r.Symbol Is node.Symbol AndAlso r.Families IsNot Nothing AndAlso Choose(r).Production.Rhs.Length > 1
+        If r.Symbol IsNot node.Symbol OrElse r.Families Is Nothing Then Return False
+        Dim inner As GrammarProduction = Choose(r).Production
+        Return inner.Rhs.Length > 1 AndAlso Not (inner.HasPrecedence AndAlso inner.Precedence <> f.Production.Precedence)
     End Function
 End Class
 
