@@ -88,9 +88,9 @@ Partial Public Class LanguageCompiler
         Return False
     End Function
 
-    ''' <summary>A static method through an instance, or an instance method without one, is an error.</summary>
+    ''' <summary>A static method through an instance (not a value whose type has its name: Color Color), or an instance method without one, is an error.</summary>
     Private Function CheckStaticUse(ByVal at As IAst, ByVal m As MemberSymbol, ByVal g As MethodGroup) As Boolean
-        If g.Instance IsNot Nothing AndAlso m.IsStatic AndAlso Not g.TypeOrValue Then
+        If g.Instance IsNot Nothing AndAlso m.IsStatic AndAlso ColorColorType(TryCast(g.Instance, Expression)) Is Nothing Then
             ReportError(at, "Member '" & m.ToString() & "' cannot be accessed with an instance reference; qualify it with a type name instead")
             Return False
         End If
@@ -379,7 +379,6 @@ Partial Public Class LanguageCompiler
             Return False
         End If
         If Not BindMember(e, members, instance, False) Then Return False
-        If instance IsNot Nothing AndAlso TypeOf e.Symbol Is MethodGroup Then DirectCast(e.Symbol, MethodGroup).TypeOrValue = ColorColorType(DirectCast(instance, Expression)) IsNot Nothing
         NoteExtensionFallback(e, instance)
         Return True
     End Function

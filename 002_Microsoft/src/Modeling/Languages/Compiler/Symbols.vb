@@ -915,7 +915,6 @@ Public Class MethodGroup
     Private _instance As IExpression
     Private _typeArguments As Type()
     Private _implicitThis As Boolean
-    Private _typeOrValue As Boolean
 
     Public Sub New(ByVal methods As List(Of MethodSymbol), ByVal instance As IExpression)
         _methods = methods
@@ -952,16 +951,6 @@ Public Class MethodGroup
         End Get
         Set(ByVal value As Boolean)
             _implicitThis = value
-        End Set
-    End Property
-
-    ''' <summary>Found by E.I where E is a value whose type is also named E (Color Color): a static method is called on the type.</summary>
-    Public Property TypeOrValue() As Boolean
-        Get
-            Return _typeOrValue
-        End Get
-        Set(ByVal value As Boolean)
-            _typeOrValue = value
         End Set
     End Property
 
