@@ -65,6 +65,8 @@ Public Class DriverTests
         Dim expr As String = Run("-parsedef:Expression", WriteFile("e.txt", "a + b * c")).Item2
         Assert.Matches("BinaryExpression(.|\n)*Plus(.|\n)*BinaryExpression(.|\n)*Multiply", expr)
         Assert.Contains("ReturnStatement", Run("-parsedef:Statement", WriteFile("s.txt", "return x;")).Item2)
+        ' Several files on several threads still take the definition's path.
+        Assert.Contains("BreakStatement", Run("-threads:2", "-parsedef:Statement", WriteFile("s.txt", "return x;"), WriteFile("b.txt", "break;")).Item2)
     End Sub
 
     <Fact>
@@ -88,6 +90,9 @@ Public Class DriverTests
         Dim r = Run("-optionfile:" & options)
         Assert.Equal(0, r.Item1)
         Assert.Matches("Parse: \d+ ms", r.Item2)
+        ' A file that fails to parse leaves its Parse section, so the next file's is not nested in it.
+        Dim individual As String = Run("-timer", "-individual", WriteFile("bad.cs", "}}}"), file).Item2
+        Assert.DoesNotContain(" Parse:", individual)
     End Sub
 
     <Fact>

@@ -308,7 +308,7 @@ Namespace Languages.CSharp
       Dim units As List(Of CompilationUnit) = New List(Of CompilationUnit)
       ' Concurrent parsing needs both more than one thread and more than one file. Otherwise the
       ' sequential path below runs.
-      If (Me._threadsPerPass > 1) AndAlso (files.Count > 1) Then
+      If (Me._threadsPerPass > 1) AndAlso (files.Count > 1) AndAlso (Me._parseDef Is Nothing) AndAlso (Not Me._parseVerbose) Then
         ' parse the files concurrently
         If _useCSharp30 Then
           Dim driver = New ConcurrentParserDriver(Of CCSharp30Parser)(Me._threadsPerPass, reporter)
@@ -318,6 +318,9 @@ Namespace Languages.CSharp
           units = driver.Parse(files)
         End If
         If units Is Nothing Then
+          If Me._showTimes Then
+            Me.timer.[Exit](True)
+          End If
           Return Nothing
         End If
       Else
@@ -332,7 +335,7 @@ Namespace Languages.CSharp
           units = New List(Of CompilationUnit)
           If Me._parseVerbose Then
             parser.Parser.Verbose = True
-            Debug.Listeners.Remove(New System.Diagnostics.DefaultTraceListener())
+            Debug.Listeners.Remove("Default")
             Debug.Listeners.Add(New System.Diagnostics.ConsoleTraceListener())
           End If
           For Each item As String In files
@@ -343,6 +346,9 @@ Namespace Languages.CSharp
             ' In parse-only mode a file that fails to parse is skipped, so the remaining files are
             ' still parsed and reported.
             If (Not Me._parseOnly) AndAlso unit Is Nothing Then
+              If Me._showTimes Then
+                Me.timer.[Exit](True)
+              End If
               Return Nothing
             End If
             If Not unit Is Nothing Then
@@ -357,6 +363,7 @@ Namespace Languages.CSharp
           For Each item As String In files
             Dim s As StreamReader = New StreamReader(item)
             Dim res As Object = parser.ParseDefinition(item, s, reporter, Me._parseDef, True)
+            s.Close()
             If Not (res Is Nothing) Then
 
               Dim a As Ast = TryCast(res, Ast)
@@ -480,6 +487,7 @@ Namespace Languages.CSharp
           Case "optionfile", "opt"
             Dim reader As TextReader = New StreamReader(arg)
             Dim lines As String = reader.ReadToEnd
+            reader.Close()
             ' Line breaks become spaces, so each space-separated token becomes one pending item.
             ' It may be an option or a file name, because Load treats both kinds.
             lines = lines.Replace(Chr(13), " "c)
