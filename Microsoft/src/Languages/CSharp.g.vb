@@ -6,7 +6,7 @@ Partial Public Class CSharpModule
     Partial Public Class ArithmeticExpression
         Public Class __Production1
             <Term(0, "l")> Friend Shared __Term0 As ArithmeticExpression
-            <Term(1, CType(1, TermModifier), 10)> Friend Shared __Term1 As Asterisk
+            <Term(1, TermModifier.LeftAssociative, 10)> Friend Shared __Term1 As Asterisk
             <Term(2, "r")> Friend Shared __Term2 As ArithmeticExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.Multiply, r)
@@ -15,7 +15,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production2
             <Term(0, "l")> Friend Shared __Term0 As ArithmeticExpression
-            <Term(1, CType(1, TermModifier), 10)> Friend Shared __Term1 As FwdSlash
+            <Term(1, TermModifier.LeftAssociative, 10)> Friend Shared __Term1 As FwdSlash
             <Term(2, "r")> Friend Shared __Term2 As ArithmeticExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.Divide, r)
@@ -24,7 +24,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production3
             <Term(0, "l")> Friend Shared __Term0 As ArithmeticExpression
-            <Term(1, CType(1, TermModifier), 10)> Friend Shared __Term1 As Percent
+            <Term(1, TermModifier.LeftAssociative, 10)> Friend Shared __Term1 As Percent
             <Term(2, "r")> Friend Shared __Term2 As ArithmeticExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.Mod, r)
@@ -33,7 +33,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production4
             <Term(0, "l")> Friend Shared __Term0 As ArithmeticExpression
-            <Term(1, CType(1, TermModifier), 9)> Friend Shared __Term1 As Plus
+            <Term(1, TermModifier.LeftAssociative, 9)> Friend Shared __Term1 As Plus
             <Term(2, "r")> Friend Shared __Term2 As ArithmeticExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.Plus, r)
@@ -42,7 +42,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production5
             <Term(0, "l")> Friend Shared __Term0 As ArithmeticExpression
-            <Term(1, CType(1, TermModifier), 9)> Friend Shared __Term1 As Minus
+            <Term(1, TermModifier.LeftAssociative, 9)> Friend Shared __Term1 As Minus
             <Term(2, "r")> Friend Shared __Term2 As ArithmeticExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.Minus, r)
@@ -60,7 +60,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production1
             <Term(0, "l")> Friend Shared __Term0 As ShiftExpression
-            <Term(1, CType(1, TermModifier), 0)> Friend Shared __Term1 As DoubleOAngle
+            <Term(1, TermModifier.LeftAssociative, 0)> Friend Shared __Term1 As DoubleOAngle
             <Term(2, "r")> Friend Shared __Term2 As ShiftExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.LeftShift, r)
@@ -88,7 +88,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production1
             <Term(0, "l")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(1, TermModifier), 10)> Friend Shared __Term1 As OAngle
+            <Term(1, TermModifier.LeftAssociative, 10)> Friend Shared __Term1 As OAngle
             <Term(2, "r")> Friend Shared __Term2 As RelationalExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, PrimitiveOperator.LessThan, r)
@@ -97,7 +97,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production2
             <Term(0, "l")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(1, TermModifier), 10)> Friend Shared __Term1 As CAngle
+            <Term(1, TermModifier.LeftAssociative, 10)> Friend Shared __Term1 As CAngle
             <Term(2, "r")> Friend Shared __Term2 As RelationalExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, PrimitiveOperator.GreaterThan, r)
@@ -106,7 +106,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production3
             <Term(0, "l")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(1, TermModifier), 10)> Friend Shared __Term1 As LTEQ
+            <Term(1, TermModifier.LeftAssociative, 10)> Friend Shared __Term1 As LTEQ
             <Term(2, "r")> Friend Shared __Term2 As RelationalExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.LessThanOrEquals, r)
@@ -115,7 +115,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production4
             <Term(0, "l")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(1, TermModifier), 10)> Friend Shared __Term1 As GTEQ
+            <Term(1, TermModifier.LeftAssociative, 10)> Friend Shared __Term1 As GTEQ
             <Term(2, "r")> Friend Shared __Term2 As RelationalExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.GreaterThanOrEquals, r)
@@ -124,7 +124,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production5
             <Term(0, "l")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(1, TermModifier), 9)> Friend Shared __Term1 As IsKeyword
+            <Term(1, TermModifier.LeftAssociative, 9)> Friend Shared __Term1 As IsKeyword
             <Term(2, "r")> Friend Shared __Term2 As Type
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IScopeExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryTypeExpression(l, PrimitiveOperator.Is, r)
@@ -133,7 +133,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production6
             <Term(0, "l")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(1, TermModifier), 9)> Friend Shared __Term1 As AsKeyword
+            <Term(1, TermModifier.LeftAssociative, 9)> Friend Shared __Term1 As AsKeyword
             <Term(2, "r")> Friend Shared __Term2 As Type
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IScopeExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryTypeExpression(l, PrimitiveOperator.As, r)
@@ -142,7 +142,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production7
             <Term(0, "l")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(1, TermModifier), 8)> Friend Shared __Term1 As EQ
+            <Term(1, TermModifier.LeftAssociative, 8)> Friend Shared __Term1 As EQ
             <Term(2, "r")> Friend Shared __Term2 As RelationalExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.Equals, r)
@@ -151,7 +151,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production8
             <Term(0, "l")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(1, TermModifier), 8)> Friend Shared __Term1 As NEQ
+            <Term(1, TermModifier.LeftAssociative, 8)> Friend Shared __Term1 As NEQ
             <Term(2, "r")> Friend Shared __Term2 As RelationalExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.NotEquals, r)
@@ -160,7 +160,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production9
             <Term(0, "l")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(1, TermModifier), 7)> Friend Shared __Term1 As Ampersand
+            <Term(1, TermModifier.LeftAssociative, 7)> Friend Shared __Term1 As Ampersand
             <Term(2, "r")> Friend Shared __Term2 As RelationalExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.BitAnd, r)
@@ -169,7 +169,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production10
             <Term(0, "l")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(1, TermModifier), 6)> Friend Shared __Term1 As Caret
+            <Term(1, TermModifier.LeftAssociative, 6)> Friend Shared __Term1 As Caret
             <Term(2, "r")> Friend Shared __Term2 As RelationalExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.BitXor, r)
@@ -178,7 +178,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production11
             <Term(0, "l")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(1, TermModifier), 5)> Friend Shared __Term1 As Stick
+            <Term(1, TermModifier.LeftAssociative, 5)> Friend Shared __Term1 As Stick
             <Term(2, "r")> Friend Shared __Term2 As RelationalExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.BitOr, r)
@@ -187,7 +187,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production12
             <Term(0, "l")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(1, TermModifier), 4)> Friend Shared __Term1 As DoubleAmpersand
+            <Term(1, TermModifier.LeftAssociative, 4)> Friend Shared __Term1 As DoubleAmpersand
             <Term(2, "r")> Friend Shared __Term2 As RelationalExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.LogicAnd, r)
@@ -196,7 +196,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production13
             <Term(0, "l")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(1, TermModifier), 3)> Friend Shared __Term1 As DoubleStick
+            <Term(1, TermModifier.LeftAssociative, 3)> Friend Shared __Term1 As DoubleStick
             <Term(2, "r")> Friend Shared __Term2 As RelationalExpression
             Public Shared Function __Action(ByVal l As IExpression, ByVal r As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateBinaryExpression(l, Microsoft.Modeling.Languages.PrimitiveOperator.LogicOr, r)
@@ -225,7 +225,7 @@ Partial Public Class CSharpModule
         End Class
         Public Class __Production2
             <Term(0, "exprl")> Friend Shared __Term0 As RelationalExpression
-            <Term(1, CType(2, TermModifier), 0)> Friend Shared __Term1 As Coalesce
+            <Term(1, TermModifier.RightAssociative, 0)> Friend Shared __Term1 As Coalesce
             <Term(2, "exprr")> Friend Shared __Term2 As ConditionalExpression
             Public Shared Function __Action(ByVal exprl As IExpression, ByVal exprr As IExpression) As IExpression
                 Dim __Result__ As IExpression = Expressions.CreateCoalesceExpression(exprl, exprr)
@@ -386,7 +386,7 @@ Partial Public Class CSharpModule
             <Term(0)> Friend Shared __Term0 As Expression
         End Class
     End Class
-    <Syntax(CType(4, SyntaxModifiers))> _
+    <Syntax(SyntaxModifiers.Global)> _
     Partial Public Class Statement
         Public Shared __ReturnType As IStatement
         Public Sub New()

@@ -14,7 +14,7 @@ Partial Public Class CSharpModule
     ''' puts the token in the keyword classification. Every class passes the same modifier value, so
     ''' a new keyword should copy it rather than choose another.
     ''' </summary>
-    <Keyword, Token(CType(1, TokenModifiers), "TypeofKeyword", "typeof")> _
+    <Keyword, Token(TokenModifiers.Final, "TypeofKeyword", "typeof")> _
     Friend Class TypeofKeyword
         ''' <summary>
         ''' Every keyword class declares this shared field with the same name and type. Keep the
@@ -42,7 +42,7 @@ Partial Public Class CSharpModule
     ''' Two-letter keywords such as this one, "as", "if", "do" and "in" begin longer words and
     ''' identifiers. They stay distinct only when the whole word is matched, not a prefix.
     ''' </summary>
-    <Keyword, Token(CType(1, TokenModifiers), "IsKeyword", "is")> _
+    <Keyword, Token(TokenModifiers.Final, "IsKeyword", "is")> _
     Friend Class IsKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -53,7 +53,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "AsKeyword", "as")> _
+    <Keyword, Token(TokenModifiers.Final, "AsKeyword", "as")> _
     Friend Class AsKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -68,7 +68,7 @@ Partial Public Class CSharpModule
     ''' From here on some classes list Token before Keyword. Order inside an attribute list carries
     ''' no meaning, so both forms declare the same thing.
     ''' </summary>
-    <Token(CType(1, TokenModifiers), "ConstKeyword", "const"), Keyword> _
+    <Token(TokenModifiers.Final, "ConstKeyword", "const"), Keyword> _
     Friend Class ConstKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -79,7 +79,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "LockKeyword", "lock"), Keyword> _
+    <Token(TokenModifiers.Final, "LockKeyword", "lock"), Keyword> _
     Friend Class LockKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -90,7 +90,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "IfKeyword", "if"), Keyword> _
+    <Token(TokenModifiers.Final, "IfKeyword", "if"), Keyword> _
     Friend Class IfKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -101,7 +101,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "ImplicitKeyword", "implicit"), Keyword> _
+    <Token(TokenModifiers.Final, "ImplicitKeyword", "implicit"), Keyword> _
     Friend Class ImplicitKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -112,7 +112,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "ElseKeyword", "else"), Keyword> _
+    <Token(TokenModifiers.Final, "ElseKeyword", "else"), Keyword> _
     Friend Class ElseKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -123,7 +123,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "ExplicitKeyword", "explicit")> _
+    <Keyword, Token(TokenModifiers.Final, "ExplicitKeyword", "explicit")> _
     Friend Class ExplicitKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -134,7 +134,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "OperatorKeyword", "operator")> _
+    <Keyword, Token(TokenModifiers.Final, "OperatorKeyword", "operator")> _
     Friend Class OperatorKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -145,7 +145,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "SwitchKeyword", "switch")> _
+    <Keyword, Token(TokenModifiers.Final, "SwitchKeyword", "switch")> _
     Friend Class SwitchKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -156,7 +156,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "CaseKeyword", "case")> _
+    <Keyword, Token(TokenModifiers.Final, "CaseKeyword", "case")> _
     Friend Class CaseKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -167,7 +167,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "DefaultKeyword", "default")> _
+    <Keyword, Token(TokenModifiers.Final, "DefaultKeyword", "default")> _
     Friend Class DefaultKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -178,7 +178,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "WhileKeyword", "while")> _
+    <Keyword, Token(TokenModifiers.Final, "WhileKeyword", "while")> _
     Friend Class WhileKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -189,7 +189,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "DoKeyword", "do")> _
+    <Keyword, Token(TokenModifiers.Final, "DoKeyword", "do")> _
     Friend Class DoKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -200,7 +200,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "ForKeyword", "for")> _
+    <Keyword, Token(TokenModifiers.Final, "ForKeyword", "for")> _
     Friend Class ForKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -215,7 +215,7 @@ Partial Public Class CSharpModule
     ''' The text "for" is a prefix of "foreach". The two tokens are told apart only by matching the
     ''' whole word.
     ''' </summary>
-    <Token(CType(1, TokenModifiers), "ForeachKeyword", "foreach"), Keyword> _
+    <Token(TokenModifiers.Final, "ForeachKeyword", "foreach"), Keyword> _
     Friend Class ForeachKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -229,7 +229,7 @@ Partial Public Class CSharpModule
     ''' <summary>
     ''' "in" is also a prefix of "internal", which is declared further down as its own token.
     ''' </summary>
-    <Token(CType(1, TokenModifiers), "InKeyword", "in"), Keyword> _
+    <Token(TokenModifiers.Final, "InKeyword", "in"), Keyword> _
     Friend Class InKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -240,7 +240,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "BreakKeyword", "break"), Keyword> _
+    <Token(TokenModifiers.Final, "BreakKeyword", "break"), Keyword> _
     Friend Class BreakKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -251,7 +251,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "ContinueKeyword", "continue")> _
+    <Keyword, Token(TokenModifiers.Final, "ContinueKeyword", "continue")> _
     Friend Class ContinueKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -262,7 +262,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "GotoKeyword", "goto"), Keyword> _
+    <Token(TokenModifiers.Final, "GotoKeyword", "goto"), Keyword> _
     Friend Class GotoKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -273,7 +273,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "ReturnKeyword", "return"), Keyword> _
+    <Token(TokenModifiers.Final, "ReturnKeyword", "return"), Keyword> _
     Friend Class ReturnKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -284,7 +284,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "ThrowKeyword", "throw")> _
+    <Keyword, Token(TokenModifiers.Final, "ThrowKeyword", "throw")> _
     Friend Class ThrowKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -295,7 +295,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "TryKeyword", "try")> _
+    <Keyword, Token(TokenModifiers.Final, "TryKeyword", "try")> _
     Friend Class TryKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -310,7 +310,7 @@ Partial Public Class CSharpModule
     ''' In C#, "yield" is a contextual keyword. This grammar gives it the same attributes as the
     ''' reserved words, so it is classified as a keyword wherever the token is matched.
     ''' </summary>
-    <Token(CType(1, TokenModifiers), "YieldKeyword", "yield"), Keyword> _
+    <Token(TokenModifiers.Final, "YieldKeyword", "yield"), Keyword> _
     Friend Class YieldKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -321,7 +321,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "CheckedKeyword", "checked")> _
+    <Keyword, Token(TokenModifiers.Final, "CheckedKeyword", "checked")> _
     Friend Class CheckedKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -336,7 +336,7 @@ Partial Public Class CSharpModule
     ''' "checked" appears inside "unchecked", so each needs its own token. Neither can be matched as
     ''' part of the other.
     ''' </summary>
-    <Token(CType(1, TokenModifiers), "UncheckedKeyword", "unchecked"), Keyword> _
+    <Token(TokenModifiers.Final, "UncheckedKeyword", "unchecked"), Keyword> _
     Friend Class UncheckedKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -347,7 +347,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "CatchKeyword", "catch"), Keyword> _
+    <Token(TokenModifiers.Final, "CatchKeyword", "catch"), Keyword> _
     Friend Class CatchKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -358,7 +358,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "FinallyKeyword", "finally")> _
+    <Keyword, Token(TokenModifiers.Final, "FinallyKeyword", "finally")> _
     Friend Class FinallyKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -369,7 +369,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "UsingKeyword", "using")> _
+    <Keyword, Token(TokenModifiers.Final, "UsingKeyword", "using")> _
     Friend Class UsingKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -380,7 +380,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "ClassKeyword", "class")> _
+    <Keyword, Token(TokenModifiers.Final, "ClassKeyword", "class")> _
     Friend Class ClassKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -395,7 +395,7 @@ Partial Public Class CSharpModule
     ''' "model" is not a reserved word of standard C#. This grammar adds it with the same attributes
     ''' as the standard keywords.
     ''' </summary>
-    <Keyword, Token(CType(1, TokenModifiers), "ModelKeyword", "model")> _
+    <Keyword, Token(TokenModifiers.Final, "ModelKeyword", "model")> _
     Friend Class ModelKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -409,7 +409,7 @@ Partial Public Class CSharpModule
     ''' <summary>
     ''' "partial" is contextual in C# but is declared here exactly like the reserved words.
     ''' </summary>
-    <Token(CType(1, TokenModifiers), "PartialKeyword", "partial"), Keyword> _
+    <Token(TokenModifiers.Final, "PartialKeyword", "partial"), Keyword> _
     Friend Class PartialKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -424,7 +424,7 @@ Partial Public Class CSharpModule
     ''' "where" is contextual in C#, used for generic constraints. It is declared here with the same
     ''' attributes as the reserved words.
     ''' </summary>
-    <Token(CType(1, TokenModifiers), "WhereKeyword", "where"), Keyword> _
+    <Token(TokenModifiers.Final, "WhereKeyword", "where"), Keyword> _
     Friend Class WhereKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -435,7 +435,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "AbstractKeyword", "abstract"), Keyword> _
+    <Token(TokenModifiers.Final, "AbstractKeyword", "abstract"), Keyword> _
     Friend Class AbstractKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -446,7 +446,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "ExternKeyword", "extern")> _
+    <Keyword, Token(TokenModifiers.Final, "ExternKeyword", "extern")> _
     Friend Class ExternKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -457,7 +457,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "FixedKeyword", "fixed"), Keyword> _
+    <Token(TokenModifiers.Final, "FixedKeyword", "fixed"), Keyword> _
     Friend Class FixedKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -468,7 +468,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "InternalKeyword", "internal")> _
+    <Keyword, Token(TokenModifiers.Final, "InternalKeyword", "internal")> _
     Friend Class InternalKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -479,7 +479,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "OverrideKeyword", "override"), Keyword> _
+    <Token(TokenModifiers.Final, "OverrideKeyword", "override"), Keyword> _
     Friend Class OverrideKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -490,7 +490,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "PrivateKeyword", "private")> _
+    <Keyword, Token(TokenModifiers.Final, "PrivateKeyword", "private")> _
     Friend Class PrivateKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -501,7 +501,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "ProtectedKeyword", "protected"), Keyword> _
+    <Token(TokenModifiers.Final, "ProtectedKeyword", "protected"), Keyword> _
     Friend Class ProtectedKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -512,7 +512,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "PublicKeyword", "public")> _
+    <Keyword, Token(TokenModifiers.Final, "PublicKeyword", "public")> _
     Friend Class PublicKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -523,7 +523,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "ReadonlyKeyword", "readonly")> _
+    <Keyword, Token(TokenModifiers.Final, "ReadonlyKeyword", "readonly")> _
     Friend Class ReadonlyKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -534,7 +534,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "SealedKeyword", "sealed")> _
+    <Keyword, Token(TokenModifiers.Final, "SealedKeyword", "sealed")> _
     Friend Class SealedKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -545,7 +545,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "SizeofKeyword", "sizeof")> _
+    <Keyword, Token(TokenModifiers.Final, "SizeofKeyword", "sizeof")> _
     Friend Class SizeofKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -556,7 +556,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "StaticKeyword", "static"), Keyword> _
+    <Token(TokenModifiers.Final, "StaticKeyword", "static"), Keyword> _
     Friend Class StaticKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -567,7 +567,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "UnsafeKeyword", "unsafe"), Keyword> _
+    <Token(TokenModifiers.Final, "UnsafeKeyword", "unsafe"), Keyword> _
     Friend Class UnsafeKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -578,7 +578,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "VirtualKeyword", "virtual"), Keyword> _
+    <Token(TokenModifiers.Final, "VirtualKeyword", "virtual"), Keyword> _
     Friend Class VirtualKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -589,7 +589,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "VolatileKeyword", "volatile")> _
+    <Keyword, Token(TokenModifiers.Final, "VolatileKeyword", "volatile")> _
     Friend Class VolatileKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -600,7 +600,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "ParamsKeyword", "params"), Keyword> _
+    <Token(TokenModifiers.Final, "ParamsKeyword", "params"), Keyword> _
     Friend Class ParamsKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -616,7 +616,7 @@ Partial Public Class CSharpModule
     ''' property and event accessors. All four are declared here with the same attributes as the
     ''' reserved words.
     ''' </summary>
-    <Token(CType(1, TokenModifiers), "GetKeyword", "get"), Keyword> _
+    <Token(TokenModifiers.Final, "GetKeyword", "get"), Keyword> _
     Friend Class GetKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -627,7 +627,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "SetKeyword", "set"), Keyword> _
+    <Token(TokenModifiers.Final, "SetKeyword", "set"), Keyword> _
     Friend Class SetKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -638,7 +638,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "EventKeyword", "event"), Keyword> _
+    <Token(TokenModifiers.Final, "EventKeyword", "event"), Keyword> _
     Friend Class EventKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -649,7 +649,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Keyword, Token(CType(1, TokenModifiers), "AddKeyword", "add")> _
+    <Keyword, Token(TokenModifiers.Final, "AddKeyword", "add")> _
     Friend Class AddKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -660,7 +660,7 @@ Partial Public Class CSharpModule
         
     End Class
     
-    <Token(CType(1, TokenModifiers), "RemoveKeyword", "remove"), Keyword> _
+    <Token(TokenModifiers.Final, "RemoveKeyword", "remove"), Keyword> _
     Friend Class RemoveKeyword
         Public Shared __ReturnType As ParseTokenReference
         
@@ -675,7 +675,7 @@ Partial Public Class CSharpModule
     ''' "struct" closes this run of keywords, and its literal type has the highest number in the
     ''' sequence.
     ''' </summary>
-    <Token(CType(1, TokenModifiers), "StructKeyword", "struct"), Keyword> _
+    <Token(TokenModifiers.Final, "StructKeyword", "struct"), Keyword> _
     Friend Class StructKeyword
         Public Shared __ReturnType As ParseTokenReference
         

@@ -12,12 +12,12 @@ Partial Public Class CSharpModule
     Partial Public Class InvocationArguments
         Public Class __Production0
             <Term(0)> _
-            <InvocationNotification(CType(0, InvocationNotificationPiece))> _
+            <InvocationNotification(InvocationNotificationPiece.Name)> _
             Friend Shared __Term0 As CSharpModule.OParen
             <Term(1, "argList")> _
             Friend Shared __Term1 As ICollection(Of lit0, lit1, CSharpModule.ArgumentList)
             <Term(2)> _
-            <InvocationNotification(CType(2, InvocationNotificationPiece))> _
+            <InvocationNotification(InvocationNotificationPiece.Parameter)> _
             Friend Shared __Term2 As CSharpModule.CParen
             ''' <summary>
             ''' Passes the parsed argument list through unchanged. The parentheses contribute only
@@ -152,7 +152,7 @@ Partial Public Class CSharpModule
             <TypeCompletionNotification()> _
             Friend Shared __Term1 As CSharpModule.Type
             <Term(2)> _
-            <InvocationNotification(CType(0, InvocationNotificationPiece))> _
+            <InvocationNotification(InvocationNotificationPiece.Name)> _
             Friend Shared __Term2 As CSharpModule.OParen
             ''' <summary>
             ''' The argument list between the parentheses is optional, so new T() matches as well.
@@ -160,7 +160,7 @@ Partial Public Class CSharpModule
             ''' </summary>
             <Term(3, "args")> _
             Friend Shared __Term3 As ICollection(Of lit0, lit1, CSharpModule.ArgumentList)
-            <InvocationNotification(CType(2, InvocationNotificationPiece))> _
+            <InvocationNotification(InvocationNotificationPiece.Parameter)> _
             <Term(4)> _
             Friend Shared __Term4 As CSharpModule.CParen
             ''' <summary>
@@ -441,7 +441,7 @@ Partial Public Class CSharpModule
         ''' in - -x or !!b. They apply innermost first.
         ''' </summary>
         Public Class __Production1
-            <Term(0, CType(2, TermModifier), 1)> _
+            <Term(0, TermModifier.RightAssociative, 1)> _
             Friend Shared __Term0 As CSharpModule.Plus
             <Term(1, "expr")> _
             Friend Shared __Term1 As CSharpModule.UnaryExpression
@@ -450,7 +450,7 @@ Partial Public Class CSharpModule
             End Function
         End Class
         Public Class __Production2
-            <Term(0, CType(2, TermModifier), 1)> _
+            <Term(0, TermModifier.RightAssociative, 1)> _
             Friend Shared __Term0 As CSharpModule.Minus
             <Term(1, "expr")> _
             Friend Shared __Term1 As CSharpModule.UnaryExpression
@@ -459,7 +459,7 @@ Partial Public Class CSharpModule
             End Function
         End Class
         Public Class __Production3
-            <Term(0, CType(2, TermModifier), 1)> _
+            <Term(0, TermModifier.RightAssociative, 1)> _
             Friend Shared __Term0 As CSharpModule.Exclamation
             <Term(1, "expr")> _
             Friend Shared __Term1 As CSharpModule.UnaryExpression
@@ -468,7 +468,7 @@ Partial Public Class CSharpModule
             End Function
         End Class
         Public Class __Production4
-            <Term(0, CType(2, TermModifier), 1)> _
+            <Term(0, TermModifier.RightAssociative, 1)> _
             Friend Shared __Term0 As CSharpModule.Tilde
             <Term(1, "expr")> _
             Friend Shared __Term1 As CSharpModule.UnaryExpression

@@ -427,7 +427,7 @@ Partial Public Class CSharpModule
             <Term(2, "expr")> Friend Shared __Term2 As BooleanExpression
             <Term(3)> Friend Shared __Term3 As CParen
             <Term(4, "stmt1")> Friend Shared __Term4 As EmbeddedStatement
-            <Term(5, CType(1, TermModifier), 2)> Friend Shared __Term5 As ElseKeyword
+            <Term(5, TermModifier.LeftAssociative, 2)> Friend Shared __Term5 As ElseKeyword
             <Term(6, "stmt2")> Friend Shared __Term6 As EmbeddedStatement
         Public Shared Function __Action(ByVal expr As IExpression, ByVal stmt1 As IStatement, ByVal stmt2 As IStatement) As Statements.IfStatement
             Return Statements.CreateIfStatement(expr, stmt1, stmt2)

@@ -366,7 +366,7 @@ Partial Public Class CCSharp20Parser
     ''' This rule holds the tokens allowed between other tokens. Its name is the string
     ''' GetInterleaveName returns for tags 0 and 1, so renaming either one means renaming the other.
     ''' </summary>
-    <Syntax(CType(128, SyntaxModifiers))> Private Class Skippable
+    <Syntax(SyntaxModifiers.Interleave)> Private Class Skippable
 
         Public Shared __ReturnType As Object
 
@@ -405,7 +405,7 @@ Partial Public Class CCSharp20Parser
 
     End Class
 
-    <Syntax(CType(1, SyntaxModifiers))> Public Class CompilationUnit
+    <Syntax(SyntaxModifiers.Start)> Public Class CompilationUnit
 
         ''' <summary>
         ''' This is the type that Parse casts the ParseObject result to. Changing it here without
